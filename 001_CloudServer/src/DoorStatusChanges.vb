@@ -1,0 +1,2 @@
+Public Class DoorStatusChanges
+End Class

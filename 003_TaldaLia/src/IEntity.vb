@@ -1,0 +1,7 @@
+Public MustInherit Class IEntity
+    Public Overridable ReadOnly Property ToMyString() As String
+        Get
+            Return String.Empty
+        End Get
+    End Property
+End Class

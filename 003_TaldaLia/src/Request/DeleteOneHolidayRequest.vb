@@ -1,0 +1,31 @@
+Namespace Request
+Public Class DeleteOneHolidayRequest
+    Inherits IRequest
+    Private _HolidayID As Integer = 0
+    Public Sub New(ByVal TerminalID As Integer, ByVal HolidayID As UInt16)
+        Me.TerminalID = TerminalID
+        _HolidayID = HolidayID
+    End Sub
+    Private Function GetByteData() As Byte()
+        Dim result(0 To 11) As Byte
+        ParentRequest.SetACK_STX_ETX(result)
+        ParentRequest.SetLength(result)
+        ParentRequest.SetTerminlID(result, CType(Me.TerminalID, UInt16))
+        result(8) = CType(Me.CommandType, Byte)
+        result(9) = CType(_HolidayID, Byte)
+        result(10) = CType(ParentRequest.GetCheckSum(result), Byte)
+        Return result
+    End Function
+    Friend Overrides ReadOnly Property ByteData() As Byte()
+        Get
+            Return GetByteData()
+        End Get
+    End Property
+    Public Overrides ReadOnly Property CommandType() As Define.CommandType
+        Get
+            Return Define.CommandType.DeleteOneHoliday
+        End Get
+    End Property
+
+End Class
+End Namespace

@@ -1,0 +1,45 @@
+Namespace Request
+''' <summary>
+''' Asks for one user's anti-passback level. The user ID fills bytes 9..12 of a 15-byte frame, and
+''' the checksum goes at byte 13.
+''' </summary>
+Public Class GetCurrentUserAntiPassBackLevelRequest
+    Inherits Request.IRequest
+
+    Private _UserID As UInteger = 0
+
+    ''' <summary>
+    ''' Only the user ID is taken. TerminalID is not set here, so the frame carries whatever value
+    ''' it already holds.
+    ''' </summary>
+    Public Sub New(ByVal UserID As UInteger)
+        _UserID = UserID
+    End Sub
+
+    Private Function GetByteData() As Byte()
+        Dim MessageBuffers((9 + 5 + 1) - 1) As Byte
+        ParentRequest.SetACK_STX_ETX(MessageBuffers)
+        ParentRequest.SetLength(MessageBuffers)
+        ParentRequest.SetTerminlID(MessageBuffers, TerminalID)
+        MessageBuffers(8) = CommandType
+        ParentRequest.SetUIntegerIntoBytes(MessageBuffers, 9, _UserID)
+        MessageBuffers(MessageBuffers.Length - 2) = ParentRequest.GetCheckSum(MessageBuffers)
+        Return MessageBuffers
+    End Function
+
+#Region "IRequest"
+    Friend Overrides ReadOnly Property ByteData() As Byte()
+        Get
+            Return GetByteData()
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property CommandType() As Define.CommandType
+        Get
+            Return Define.CommandType.GetCurrentUserAntiPassBackLevel
+        End Get
+    End Property
+#End Region
+
+End Class
+End Namespace

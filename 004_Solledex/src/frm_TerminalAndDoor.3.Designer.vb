@@ -1,0 +1,4 @@
+Partial Class frm_TerminalAndDoor
+    Inherits System.Windows.Forms.Form
+
+End Class
