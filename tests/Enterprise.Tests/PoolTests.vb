@@ -1,0 +1,65 @@
+Imports Pool
+
+''' <summary>
+''' Pool's core without the database: the settings file, the settings record of frm_SMS, password
+''' encryption, role rights and input checks.
+''' </summary>
+Public Class PoolTests
+    <Fact>
+    Public Sub Settings_WrittenValuesAreInTheFileAndReadBack_MissingNodeReadsEmpty()
+        Dim User As String = "管理员" & Now.Ticks ' new each run, so a file left by an earlier run proves nothing
+        Func.WriteConfig("PoolTest/Logon/LastLogonUser", User)
+        Func.WriteConfig(New Dictionary(Of String, String) From {{"ServerName", "127.0.0.1"}}, "PoolTest")
+        Func.WriteConfigChildrenValue(New Dictionary(Of String, String) From {{"12", "a"}, {"7", "b"}}, "PoolTest/AlarmEvent")
+        Func.WriteConfigChildrenValue(New Dictionary(Of String, String) From {{"3", "c"}}, "PoolTest/AlarmEvent")
+
+        Dim Doc As New Xml.XmlDocument
+        Doc.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Config.xml"))
+        Assert.Equal(User, Doc.SelectSingleNode("/Config/PoolTest/Logon/LastLogonUser").InnerText)
+        Assert.Equal(User, Func.GetNodeValue("PoolTest/Logon/LastLogonUser"))
+        Assert.Equal("127.0.0.1", Func.GetNodeValue("PoolTest/ServerName"))
+        Assert.Equal(New List(Of String) From {"c"}, Func.GetNodeChildrenValues("PoolTest/AlarmEvent"))
+        Assert.Equal("", Func.GetNodeValue("PoolTest/Missing"))
+        Assert.Empty(Func.GetNodeChildrenValues("PoolTest/Missing/List"))
+    End Sub
+
+    <Fact>
+    Public Sub SmsSettingsRecord_RoundTripsThroughBytes()
+        Dim Xml As New XMLFunc(String.Empty)
+        Xml.WriteConfig("SMS/COMPort", "3")
+        Xml.WriteConfigChildrenValue(New Dictionary(Of String, String) From {{"Phone0", "13800000000"}}, "SMS/Trigger1/NumberList")
+
+        Dim Loaded As New XMLFunc(Tools.GetStringFromBytes(Xml.ToByteArray))
+        Assert.Equal("3", Loaded.GetNodeValue("SMS/COMPort"))
+        Assert.Equal(New List(Of String) From {"13800000000"}, Loaded.GetNodeChildrenValues("SMS/Trigger1/NumberList"))
+        Assert.Equal("", New XMLFunc("not xml").GetNodeValue("SMS/COMPort"))
+    End Sub
+
+    <Fact>
+    Public Sub Encrypt_RoundTripsWithStableCiphertext_InvalidInputGivesEmpty()
+        Dim Cipher As String = Encrypt.EncryptString("密码Ab1")
+        Assert.Equal("CcGcLLwrqRA5hVOZBhBOGQ==", Cipher)
+        Assert.Equal("密码Ab1", Encrypt.DeEncryptString(Cipher))
+        Assert.Equal("", Encrypt.DeEncryptString(""))
+        Assert.Equal("", Encrypt.DeEncryptString("not base64!"))
+        Assert.Equal("", Encrypt.DeEncryptString(Cipher.Substring(4)))
+    End Sub
+
+    <Fact>
+    Public Sub AppAccession_DecodesEachBit()
+        Dim Acc As AppAccession = AppAccession.GetInstance(1 + 8)
+        Assert.Equal({True, False, False, True, False}, {Acc.Read, Acc.WriteDatabase, Acc.OperateTerminal, Acc.Print, Acc.Export})
+        Acc = AppAccession.GetInstance(2 + 4 + 16)
+        Assert.Equal({False, True, True, False, True}, {Acc.Read, Acc.WriteDatabase, Acc.OperateTerminal, Acc.Print, Acc.Export})
+        Acc = AppAccession.GetEmptyOne
+        Assert.Equal({False, False, False, False, False}, {Acc.Read, Acc.WriteDatabase, Acc.OperateTerminal, Acc.Print, Acc.Export})
+    End Sub
+
+    <Fact>
+    Public Sub Verify_ChannelNumberRuleRejectsBadInput()
+        Assert.True(Verify.IsPureNumberInRangeAndNotEmpty("4", 1, 4))
+        For Each Bad As String In {"", "0", "5", "-1", "2a", "1.5"}
+            Assert.False(Verify.IsPureNumberInRangeAndNotEmpty(Bad, 1, 4), Bad)
+        Next
+    End Sub
+End Class
