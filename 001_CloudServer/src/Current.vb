@@ -146,7 +146,7 @@ End Module
         sck = Nothing
         Exit Sub
        End If
-       If DBFunction.IsAccountPasswordMatch(_Client.Account, _Client.Password) = False Then
+       If DBFunction.IsAccountPasswordMatch(_Client.Account, _Client.Password, _Client.PasswordType) = False Then
         sck.Send(GetReturnByte_Error(CommandType.Login, ErrorCode.AccountPasswordIsNotMatch))
         Thread.Sleep(1000)
         sck.Close()
@@ -155,20 +155,21 @@ End Module
        End If
        _Setting = New ServerSetting
        With _Setting
-        .KeepAliveInterval = My.Settings.KeepAliveInterval
+        .KeepAliveInterval = Settings.KeepAliveInterval
        End With
        sck.Send(GetBuffer.GetOne(_Setting, CommandType.Login, 0))
+       _Client.IP = sck.RemoteEndPoint.ToString
        clientWorker = New Worker(_Client.Clone)
        clientWorker.WorkSocket = sck
        clientWorker.ChannelID = _Client.ChannelID
        _StateObject = New StateObject
        _StateObject.workSocket = sck
        sck.BeginReceive(_StateObject.Buffer, 0, _StateObject.BufferSize, SocketFlags.None, AddressOf clientWorker.ReadCallback, _StateObject)
-       _Client.IP = sck.RemoteEndPoint.ToString
        AccountCollection.Add(_Client.ChannelID, _Client.Account)
        SyncLock channelCollection
         channelCollection.Add(clientWorker.ChannelID, clientWorker)
        End SyncLock
+       channelid = clientWorker.ChannelID
        'call onconnected event
        ClientData.OnConnected(_Client)
        Message.RaiseConnected(_Client)

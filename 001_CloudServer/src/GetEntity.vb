@@ -8,6 +8,7 @@ Friend Class GetEntity
    Case Dfn.CommandType.Login
     Return Get_ClientInfoEntity(Docu)
    Case Dfn.CommandType.SetParameters
+    Return Get_0x04(Docu)
    Case Dfn.CommandType.TerminalDataTransfer
     Return Get_0x80(Docu)
    Case Else
@@ -52,6 +53,7 @@ Friend Class GetEntity
    .Account = GetNodeValue(Dc, "account")
    .Password = GetNodeValue(Dc, "password")
    Dim pswType As String = GetNodeValue(Dc, "password_type")
+   .PasswordType = CInt(Val(pswType))
    If pswType = "0" Then
     .Password = Encrypt.EncryptString(.Password)
    End If

@@ -320,6 +320,14 @@ Class Worker
                                 Dim iPara As Int32 = GetEntity.GetInteger(xd, CmdType)
                                 DBFunction.SetSysPara(iPara)
 
+                            Case Dfn.CommandType.QueryEntryLog
+                                Dim L As List(Of iEntity) = DBFunction.QueryEntryLog(GetEntity.GetString(xd, CmdType))
+                                Send(GetBuffer.GetOneByList(L, CmdType, 0))
+
+                            Case Dfn.CommandType.QueryUserFirstInLastOutLog
+                                Dim L As List(Of iEntity) = DBFunction.QueryUserFirstInLastOutLog(GetEntity.GetString(xd, CmdType))
+                                Send(GetBuffer.GetOneByList(L, CmdType, 0))
+
                             Case Dfn.CommandType.OpenOneDoor
                                 Dim DoorID As Int32 = GetEntity.GetInteger(xd, CmdType)
 
@@ -471,6 +479,7 @@ Class Worker
 
     Private Sub OnDoorStatusChanged(ByVal B() As Byte)
         If Not Me.MyInfo.IsReceiveDoorStatusChangedNofification Then Exit Sub
+        Me.Send(B)
     End Sub
 
     Private Sub OnCommonMust(ByVal B() As Byte)

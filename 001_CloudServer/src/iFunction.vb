@@ -18,4 +18,16 @@ Public Interface iFunction
 
     Sub SetSysPara(ByVal iPara As Int32)
 
+    ''' <summary>
+    ''' The door logs (Entity.TerminalLog) of DoorLog that match SqlWhere, a run of " AND ..."
+    ''' conditions on DoorLog and Person.
+    ''' </summary>
+    Function QueryEntryLog(ByVal SqlWhere As String) As List(Of iEntity)
+
+    ''' <summary>
+    ''' Each person's first entry and last exit per day (Entity.UserFirstInLastOutLog) among the
+    ''' door logs that match SqlWhere, conditions as for QueryEntryLog.
+    ''' </summary>
+    Function QueryUserFirstInLastOutLog(ByVal SqlWhere As String) As List(Of iEntity)
+
 End Interface
