@@ -67,7 +67,7 @@ Public Class Func
     ''' A frame around the document, with ACK, STX, length, flag and ETX set. Command, result and
     ''' checksum are the caller's.
     ''' </summary>
-    Public Shared Function GenerateBytesByXML(ByVal Doc As Xml.XmlDocument) As Byte()
+    Public Shared Function GenerateBytesByXML(ByVal Doc As System.Xml.XmlDocument) As Byte()
         Dim Body As Byte() = Encoding.UTF8.GetBytes(Doc.OuterXml)
         If Settings.Flag = Dfn.FlagType.TripleDES Then Body = Crypt(Body, True)
         Dim B As Byte() = New Byte(Body.Length + 11) {}
@@ -84,12 +84,12 @@ Public Class Func
     ''' The XML body of a frame, decrypted when its flag says so; Nothing when there is no body or
     ''' it is no XML.
     ''' </summary>
-    Public Shared Function GetXMLDocument(ByVal B() As Byte) As Xml.XmlDocument
+    Public Shared Function GetXMLDocument(ByVal B() As Byte) As System.Xml.XmlDocument
         Try
             Dim Body As Byte() = New Byte(B.Length - Current.StaticLength - 3) {}
             Array.Copy(B, Current.StaticLength, Body, 0, Body.Length)
             If B(6) = Dfn.FlagType.TripleDES Then Body = Crypt(Body, False)
-            Dim Doc As New Xml.XmlDocument
+            Dim Doc As New System.Xml.XmlDocument
             Doc.LoadXml(Encoding.UTF8.GetString(Body))
             Return Doc
         Catch ex As Exception
@@ -103,8 +103,8 @@ Public Class Func
         End Using
     End Function
 
-    Public Shared Function GetDefaultXMLDocument() As Xml.XmlDocument
-        Dim Doc As New Xml.XmlDocument
+    Public Shared Function GetDefaultXMLDocument() As System.Xml.XmlDocument
+        Dim Doc As New System.Xml.XmlDocument
         Doc.LoadXml("<lists/>")
         Return Doc
     End Function
