@@ -132,6 +132,8 @@ Public Class Define
         DoorSettingForBF = &H90
         GetDoorSettingForBF = &H91
 
+        AuthenticatePasscodeWithKeyMD5 = &H68
+
         ''' <summary>
         ''' No single byte converts to -1, so GetCommandType never yields Unknown. A byte with no
         ''' member still converts to a CommandType without error.

@@ -4,7 +4,7 @@ Namespace Request
 ''' the follow-up frame carrying the hash.
 ''' </summary>
 Friend Class AuthenticateMD5PasscodeRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
 
     Private _Key(3) As Byte

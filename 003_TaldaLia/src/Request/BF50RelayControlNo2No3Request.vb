@@ -9,6 +9,9 @@ Public Class BF50RelayControlNo2No3Request
     Public NumberOfRelay As RelayNumber = RelayNumber.Number2
     Public Action As Define.EnabledDisabledType = Define.EnabledDisabledType.Disabled
 
+    Public Sub New(ByVal TerminalID As Integer)
+        Me.TerminalID = TerminalID
+    End Sub
 
     Private Function GetByteData() As Byte()
         Dim result(0 To 13) As Byte

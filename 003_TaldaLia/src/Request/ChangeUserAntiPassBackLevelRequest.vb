@@ -4,7 +4,8 @@ Public Class ChangeUserAntiPassBackLevelRequest
     Private _UserID As UInteger = 0
     Private _Level As Integer = 0
 
-    Public Sub New(ByVal UserID As UInteger, ByVal NewAPBLevel As Integer)
+    Public Sub New(ByVal TerminalID As Integer, ByVal UserID As UInteger, ByVal NewAPBLevel As Integer)
+        Me.TerminalID = TerminalID
         _UserID = UserID
         _Level = NewAPBLevel
     End Sub

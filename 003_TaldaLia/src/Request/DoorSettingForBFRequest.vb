@@ -4,7 +4,7 @@ Namespace Request
 ''' byte 10. One 5-byte entry per parameter follows, starting at byte 11.
 ''' </summary>
 Public Class DoorSettingForBFRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Public Enum ParameterType
         FirstAdminCardInTimeZone = 1

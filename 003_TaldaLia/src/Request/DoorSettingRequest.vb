@@ -4,7 +4,7 @@ Namespace Request
 ''' One 3-byte entry per parameter follows, starting at byte 11.
 ''' </summary>
 Public Class DoorSettingRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Public Enum ParameterType
         FirstAdminCardInTimeZone = 1

@@ -4,7 +4,7 @@ Namespace Request
 ''' checksum at byte 9.
 ''' </summary>
 Public Class GetAllHolidayRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Public Sub New(ByVal TerminalID As Integer)
         Me.TerminalID = TerminalID

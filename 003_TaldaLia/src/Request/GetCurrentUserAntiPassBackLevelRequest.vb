@@ -4,15 +4,12 @@ Namespace Request
 ''' the checksum goes at byte 13.
 ''' </summary>
 Public Class GetCurrentUserAntiPassBackLevelRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Private _UserID As UInteger = 0
 
-    ''' <summary>
-    ''' Only the user ID is taken. TerminalID is not set here, so the frame carries whatever value
-    ''' it already holds.
-    ''' </summary>
-    Public Sub New(ByVal UserID As UInteger)
+    Public Sub New(ByVal TerminalID As Integer, ByVal UserID As UInteger)
+        Me.TerminalID = TerminalID
         _UserID = UserID
     End Sub
 

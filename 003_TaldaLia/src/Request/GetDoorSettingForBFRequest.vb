@@ -4,7 +4,7 @@ Namespace Request
 ''' the GetDoorSettingForBF command.
 ''' </summary>
 Public Class GetDoorSettingForBFRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Private _DoorNo As Integer = 0
 

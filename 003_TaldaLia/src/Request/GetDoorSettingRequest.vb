@@ -4,7 +4,7 @@ Namespace Request
 ''' 10.
 ''' </summary>
 Public Class GetDoorSettingRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Private _DoorNo As Integer = 0
 

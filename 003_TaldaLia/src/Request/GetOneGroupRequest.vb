@@ -4,7 +4,7 @@ Namespace Request
 ''' not fit this frame.
 ''' </summary>
 Public Class GetOneGroupRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Private _Index As Integer = 0
 

@@ -4,7 +4,7 @@ Namespace Request
 ''' which is byte 10.
 ''' </summary>
 Public Class GetOneTimeSetRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Private _Index As UShort = 0
 

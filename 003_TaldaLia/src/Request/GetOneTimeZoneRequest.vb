@@ -3,7 +3,7 @@ Namespace Request
 ''' Reads one time zone. The 12-byte frame holds the zone ID in byte 9 and the checksum in byte 10.
 ''' </summary>
 Public Class GetOneTimeZoneRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Private _Index As Integer = 0
 

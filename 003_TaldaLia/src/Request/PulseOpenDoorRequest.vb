@@ -3,7 +3,7 @@ Namespace Request
 ''' Pulses one or more doors open with a single command. All the doors travel as one bitmask byte.
 ''' </summary>
 Public Class PulseOpenDoorRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Private _DoorList As List(Of Define.DoorNo)
 

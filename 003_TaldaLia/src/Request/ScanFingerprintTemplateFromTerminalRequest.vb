@@ -1,5 +1,5 @@
 Imports TaldaLia.Define
-Imports TaldaLia.Func
+Imports TaldaLia.Request.ParentRequest
 
 Namespace Request
     Public Class ScanFingerprintTemplateFromTerminalRequest

@@ -3,7 +3,7 @@ Namespace Request
 ''' Sends the alarm e-mail settings as fixed-width text fields in a 333-byte frame.
 ''' </summary>
 Public Class SetAlarmEmailAddressRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Public Enum AuthType
         No

@@ -3,7 +3,7 @@ Namespace Request
 ''' Sends a level for each listed alarm event. Byte 9 holds the entry count.
 ''' </summary>
 Public Class SetAlarmLevelRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Public Enum IsActive
         Deactivated

@@ -4,7 +4,7 @@ Namespace Request
 ''' 18-byte frame. The group goes in byte 9 and the latched time in bytes 10..11.
 ''' </summary>
 Public Class SetAlarmLevelRequestV2
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Public Enum IsActive
         Deactivated

@@ -4,7 +4,7 @@ Namespace Request
 ''' 15-byte definition from byte 11.
 ''' </summary>
 Public Class SetFunctionKeyRequest
-    Inherits Request.IRequest
+    Inherits IRequest
 
     Private _FKeyID As Integer = 0
     Private _FKeyDef As String = String.Empty

@@ -1,4 +1,5 @@
 Imports TaldaLia.Request
+Imports TaldaLia.Func
 
 Namespace Service
     ''' <summary>

@@ -4,7 +4,7 @@ Imports TaldaLia.Define
 Imports System.Net
 Imports System.Net.Sockets
 Imports TaldaLia.TerminalRepository
-Imports TaldaLia.Service.Func
+Imports TaldaLia.Func
 Imports TaldaLia.[Interface]
 Imports TaldaLia.Request
 

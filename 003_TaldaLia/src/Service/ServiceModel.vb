@@ -3,6 +3,8 @@ Imports System.Threading
 Imports TaldaLia.Entity
 Imports System.Net.Sockets
 Imports System.Security.Cryptography
+Imports TaldaLia.Define
+Imports TaldaLia.Func
 
 Namespace Service
     Class ServiceModel
