@@ -63,3 +63,41 @@ Public Class PoolTests
         Next
     End Sub
 End Class
+
+''' <summary>
+''' Pool's EventCenter between TaldaLia's listener (with stubs/Terminal) and the program.
+''' </summary>
+Public Class EventCenterTests
+    Implements IClassFixture(Of TerminalFixture)
+
+    Private ReadOnly T As TerminalFixture
+
+    Public Sub New(ByVal Fixture As TerminalFixture)
+        T = Fixture
+    End Sub
+
+    <Fact>
+    Public Sub EventCenter_PassesOnARealtimeLogFromATerminal()
+        Dim Logs As New Concurrent.ConcurrentQueue(Of TaldaLia.Entity.DoorLogEntity)
+        Dim Handler As New EventCenter.OnRealtimeTransactionEventHandler(
+            Sub(Ea)
+                For Each En As TaldaLia.Entity.DoorLogEntity In Ea.EntityList
+                    Logs.Enqueue(En)
+                Next
+            End Sub)
+        ini.DoIni()
+        ini.DoIni()
+        AddHandler EventCenter.OnRealtimeTransaction, Handler
+        Try
+            T.Channel()
+            T.Tell("log 1 1 6 1002 87654321")
+            Assert.True(TerminalFixture.WaitFor(Function() Logs.Count > 0))
+            Threading.Thread.Sleep(300)
+            Dim Log As TaldaLia.Entity.DoorLogEntity = Assert.Single(Logs)
+            Assert.Equal(1002UI, Log.UserID)
+            Assert.Equal("87654321", Log.CardNo)
+        Finally
+            RemoveHandler EventCenter.OnRealtimeTransaction, Handler
+        End Try
+    End Sub
+End Class
