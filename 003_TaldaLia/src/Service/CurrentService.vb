@@ -129,6 +129,17 @@ Namespace Service
             End Get
         End Property
 
+        ''' <summary>
+        ''' The door states a terminal reported last (keep-alive and door frames), one per door;
+        ''' empty while the terminal is not connected.
+        ''' </summary>
+        Public Shared Function GetDoorStatusList(ByVal TerminalID As Integer) As List(Of DoorStatusEntity)
+            SyncLock ServiceModel.doorCollection
+                If ServiceModel.doorCollection.ContainsKey(TerminalID) Then Return New List(Of DoorStatusEntity)(ServiceModel.doorCollection(TerminalID))
+            End SyncLock
+            Return New List(Of DoorStatusEntity)
+        End Function
+
         Public Shared Sub ShutDown(ByVal ChannelID As String)
             ServiceModel.ShutDown(ChannelID)
         End Sub
