@@ -53,13 +53,13 @@ Public Class AsyncExecuteControl
         Me.DoRelease()
         ' A stop request from the form detaches this control from all events and disposes the
         ' timer.
-        AddHandler frm_AsyncExecuteCommand.OnStopWork, AddressOf Me.DoRelease
+        AddHandler frm_AsyncExecuteCommand.OnStopWorkEvent, AddressOf Me.DoRelease
 
         '注册事件
-        AddHandler TaldaLia.Service.Events.OnEntityListArrival, AddressOf Me.HandleEntityList
+        AddHandler TaldaLia.Service.Events.OnEntityListArrivalEvent, AddressOf Me.HandleEntityList
         ' One handler serves both send errors and replies, and IsCompleted tells them apart.
-        AddHandler TaldaLia.Service.Events.OnSendError, AddressOf Me.HandleCommand
-        AddHandler TaldaLia.Service.Events.OnEntityDataArrival, AddressOf Me.HandleCommand
+        AddHandler TaldaLia.Service.Events.OnSendErrorEvent, AddressOf Me.HandleCommand
+        AddHandler TaldaLia.Service.Events.OnEntityDataArrivalEvent, AddressOf Me.HandleCommand
         AddHandler Pool.StatusBar.OnValueChanged, AddressOf Me.SetSaveProgress
     End Sub
 #End Region
@@ -115,7 +115,7 @@ Public Class AsyncExecuteControl
                 DoFinished("Error:" & exec.ErrorMessage)
             ElseIf exec.IsCompleted = True Then
                 Select Case exec.CommandType
-                    Case CommandType.RetrieveUserID
+                    Case CommandType.RetrievingUserIDList
                         '生成新的List消息,添加用户信息
                         _CmdList.Clear()
                         ' Reset to -1 so DoSend starts the new list at index 0.
@@ -158,15 +158,15 @@ Public Class AsyncExecuteControl
             '如果是终端上传操作，更新本地缓存信息
             _EntityList = Ea.EntityList
             Select Case Ea.CommandType
-                Case CommandType.OpenDoor, CommandType.RestartTerminal, _
-                    CommandType.RetrieveDoorLog, CommandType.SetTerminalParameter
+                Case CommandType.RetrievingAllEntryExitLog, CommandType.RetrievingAllLatestLogsOnTheDORTAVO, _
+                    CommandType.RetrievingAllNoneRetrievedLogsOnTheDORTAVO, CommandType.RetrievingTheOldestNoneRetrievedLogsOnTheDORTAVO
                     SetProgressMaxValue(_EntityList.Count.ToString, Nothing)
                     Solledex.WelsarexEventCenter.UpdateLogInfo(_EntityList)
                     '写到数据库
                     Module1.DBStore.SaveDoorLog(Ea)
                     Pool.Func.WriteLog("Download Logs From Terminal", "Success.TerminalID:" & _TerminalID.ToString & ",Amount:" & _EntityList.Count)
                     Select Case _CmdType
-                        Case CommandType.RetrieveDoorLog
+                        Case CommandType.RetrievingAllNoneRetrievedLogsOnTheDORTAVO
                             If _EntityList.Count > 0 Then
                                 Dim CurrentChannelId As String = Terminal.GetChannelID(_TerminalID)
                                 ' Without a channel the commit is skipped, but the batch still
@@ -174,7 +174,7 @@ Public Class AsyncExecuteControl
                                 If String.IsNullOrEmpty(CurrentChannelId) Then Exit Select
                                 ' Confirms the download to the terminal, and is sent only when at
                                 ' least one log arrived.
-                                Dim req As New TaldaLia.Request.CommonRequest(_TerminalID, CommandType.CommitRetrievedDoorLog)
+                                Dim req As New TaldaLia.Request.CommonRequest(_TerminalID, CommandType.DeleteAllNoneRetrievedLogsOnTheDORTAVO)
                                 Dim ear As New TaldaLia.Service.ExecuteArgz(CurrentChannelId, req)
                                 Dim _Proxy As New ExecuteOneCommand(ear)
                                 _Proxy.Send()
@@ -312,10 +312,10 @@ Public Class AsyncExecuteControl
             CheckTimer.Dispose()
             CheckTimer = Nothing
         End If
-        RemoveHandler TaldaLia.Service.Events.OnEntityListArrival, AddressOf Me.HandleEntityList
-        RemoveHandler TaldaLia.Service.Events.OnEntityDataArrival, AddressOf Me.HandleCommand
-        RemoveHandler TaldaLia.Service.Events.OnSendError, AddressOf Me.HandleCommand
-        RemoveHandler frm_AsyncExecuteCommand.OnStopWork, AddressOf Me.DoRelease
+        RemoveHandler TaldaLia.Service.Events.OnEntityListArrivalEvent, AddressOf Me.HandleEntityList
+        RemoveHandler TaldaLia.Service.Events.OnEntityDataArrivalEvent, AddressOf Me.HandleCommand
+        RemoveHandler TaldaLia.Service.Events.OnSendErrorEvent, AddressOf Me.HandleCommand
+        RemoveHandler frm_AsyncExecuteCommand.OnStopWorkEvent, AddressOf Me.DoRelease
         '保存卡户资料
         RemoveHandler Pool.StatusBar.OnValueChanged, AddressOf Me.SetSaveProgress
     End Sub

@@ -29,7 +29,7 @@ Partial Public Class AutoSMSControl
                 AddHandler frm_SMS.SettingChanged, New frm_SMS.SettingChangedEventHandler(AddressOf Me.OnRefresh)
                 sTitle = "自动短信通知"
                 OnRefresh(frm_SMS.GetData)
-            Case TypeOfLog.Mail
+            Case TypeOfLog.Email
                 AddHandler frm_Email.SettingChanged, New frm_Email.SettingChangedEventHandler(AddressOf Me.OnRefresh)
                 sTitle = "自动邮件通知"
                 OnRefresh(frm_Email.GetData)
@@ -132,7 +132,7 @@ Partial Public Class AutoSMSControl
                         If Pool.SMSCenter.Send(myEn.NumberList, s, sError) = False Then
                             Pool.Func.WriteLog(sTitle & ".RealtimeLog", sError)
                         End If
-                    Case TypeOfLog.Mail
+                    Case TypeOfLog.Email
                         For Each sT As String In myEn.NumberList
                             If Pool.MailCenter.Send(sT, s, sError) = False Then
                                 Pool.Func.WriteLog(sTitle & ".RealtimeLog", sError)
@@ -379,7 +379,7 @@ Partial Public Class AutoSMSControl
         Select Case myT
             Case TypeOfLog.SMS
                 iT = 0
-            Case TypeOfLog.Mail
+            Case TypeOfLog.Email
                 iT = 1
         End Select
         Dim s As String = String.Empty

@@ -210,7 +210,7 @@ Public Class AutoSyncPersonControl
                 Dim dr As DataRow = dtTer.Rows(i)
                 Dim TerminalID As Integer = dr("TerminalID")
                 Dim ChannelID As String = dr("ChannelID")
-                Dim crq As New CommonRequest(TerminalID, TaldaLia.Define.CommandType.RETRIEVE_USER_ID_LIST)
+                Dim crq As New CommonRequest(TerminalID, TaldaLia.Define.CommandType.RetrievingUserIDList)
                 Dim ea As New ExecuteArgz(ChannelID, crq)
                 Dim eoc As New ExecuteOneCommand(ea)
                 AddHandler eoc.OnExecuteArgzArrival, AddressOf OnUserIDList
@@ -254,7 +254,7 @@ Public Class AutoSyncPersonControl
                         rq.ExpiredFrom = .Item("CardExpireFrom")
                         rq.ExpiredTo = .Item("CardExpireDate")
                         rq.EnabledStatus = .Item("CardState")
-                        rq.UserType = TaldaLia.Define.UserType.USER_TYPE_COMMON_USER
+                        rq.UserType = TaldaLia.Define.UserType.NormalUser
                         Select Case tmtype
                             ' DortavoS3 takes its group from LiftGroup mapped per terminal; other
                             ' models get groups 1 to 4 looked up per user and terminal.
@@ -268,7 +268,7 @@ Public Class AutoSyncPersonControl
                                 rq.Group04 = myLink.GetGroupIDByUserID(rq.UserID, tid, 4)
                         End Select
 
-                        rq.BypassTimeZoneLevel = TaldaLia.Define.BypassTimeZoneLevel.LEVEL_ONE_TO_NONE_TIME_ZONE
+                        rq.BypassTimeZoneLevel = TaldaLia.Define.BypassTimeZoneLevel.Level1
                         rq.PersonalPassword = .Item("PersonalPassword")
                         rq.FingerSize = FingerSize
                     End With
@@ -325,7 +325,7 @@ Public Class AutoSyncPersonControl
     ''' returned ID missing from UserIDList is queued for deletion on that terminal's channel.
     ''' </summary>
     Private Sub OnUserIDList(ByVal Ea As TaldaLia.Service.ExecuteArgz)
-        If Ea.CommandType <> TaldaLia.Define.CommandType.RETRIEVE_USER_ID_LIST Then
+        If Ea.CommandType <> TaldaLia.Define.CommandType.RetrievingUserIDList Then
             Exit Sub
         End If
         Try

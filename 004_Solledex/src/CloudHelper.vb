@@ -15,7 +15,7 @@ Public Class CloudHelper
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function IsAccountLogIn(ByVal Account As String) As Boolean Implements CloudServer.iFunction.IsAccountLogIn
-        Return False
+        Return Not IsNothing(Para.LogonUser) AndAlso String.Equals(Para.LogonUser.UserName, Account, StringComparison.OrdinalIgnoreCase)
     End Function
 
     ''' <summary>
@@ -37,6 +37,24 @@ Public Class CloudHelper
     ''' <remarks></remarks>
     Public Function GetDoorList() As System.Collections.Generic.List(Of CloudServer.iEntity) Implements CloudServer.iFunction.GetDoorList
         Dim Lst As New List(Of CloudServer.iEntity)
+        Dim Dt As DataTable = DBCommon.GetDatatable("select DoorID,TerminalID,DoorIndex,DoorName,Note from Door order by DoorID")
+        For Each Dr As DataRow In Dt.Rows
+            Dim En As New CloudServer.Entity.Door
+            With En
+                .DoorID = Dr("DoorID")
+                .TerminalID = Dr("TerminalID")
+                .DoorName = Dr("DoorName").ToString
+                .Note = Dr("Note").ToString
+                For Each St As TaldaLia.Entity.DoorStatusEntity In TaldaLia.Service.CurrentService.GetDoorStatusList(.TerminalID)
+                    If St.DoorNo = Dr("DoorIndex") Then
+                        .IsOnline = (St.Alive = TaldaLia.Entity.DoorStatusEntity.AliveStatus.OnLine)
+                        .DoorSensorStatus = St.DoorSensorStatus
+                        .DoorSecurityStatus = St.SecurityStatus
+                    End If
+                Next
+            End With
+            Lst.Add(En)
+        Next
         Return Lst
     End Function
 
@@ -166,13 +184,100 @@ Public Class CloudHelper
         Dim sysPara As Para.SysParaType = iPara
         Try
             Select Case sysPara
-                Case Para.SysParaType.邮件配置
+                Case Para.SysParaType.EmailNotify
                     MailCenter.UpdateSetting()
-                Case Para.SysParaType.短信配置
+                Case Para.SysParaType.SMSNotify
                     SMSCenter.UpdateSetting()
             End Select
         Catch ex As Exception
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' 查询进出记录
+    ''' </summary>
+    ''' <param name="SqlWhere">云端生成的条件(" AND ...")</param>
+    ''' <returns></returns>
+    ''' <remarks></remarks>
+    Public Function QueryEntryLog(ByVal SqlWhere As String) As List(Of CloudServer.iEntity) Implements CloudServer.iFunction.QueryEntryLog
+        Dim Lst As New List(Of CloudServer.iEntity)
+        For Each Dr As DataRow In GetDoorLogTable(SqlWhere).Rows
+            Dim En As New CloudServer.Entity.TerminalLog
+            With En
+                .LogID = Dr("LogIndex")
+                .DateTime = Dr("DateTime")
+                .UserID = Dr("UserID").ToString
+                .UserName = Dr("UserName").ToString
+                .EmployeeID = Dr("EmployeeID").ToString
+                .CardNo = Dr("CardNo").ToString
+                .Department = Dr("Department").ToString
+                .TerminalID = Dr("TerminalID")
+                .DoorNo = Dr("DoorNo")
+                If Not IsDBNull(Dr("DoorID")) Then .DoorID = Dr("DoorID")
+                .DoorName = Dr("DoorName").ToString
+                .InOutIndication = Dr("InOutIndication").ToString
+                .EventDescription = Dr("EventAlarmCode").ToString
+                .Verification = Dr("VerificationSource").ToString
+                .FunctionKey = TaldaLia.Define.GetFunctionKeyString(CInt(Dr("FKeyID")))
+                .EventID = Dr("EventID")
+            End With
+            Lst.Add(En)
+        Next
+        Return Lst
+    End Function
+
+    ''' <summary>
+    ''' 查询每人每天的首次进入与最后离开
+    ''' </summary>
+    ''' <param name="SqlWhere">云端生成的条件(" AND ...")</param>
+    ''' <returns></returns>
+    ''' <remarks>进出方向按 Pool.PubDefine.InDirectionList / OutDirectionList 判断</remarks>
+    Public Function QueryUserFirstInLastOutLog(ByVal SqlWhere As String) As List(Of CloudServer.iEntity) Implements CloudServer.iFunction.QueryUserFirstInLastOutLog
+        Dim Days As New Dictionary(Of String, CloudServer.Entity.UserFirstInLastOutLog)
+        For Each Dr As DataRow In GetDoorLogTable(SqlWhere).Rows
+            Dim IsIn As Boolean = PubDefine.InDirectionList.Contains(CInt(Dr("InOutID")))
+            If Not IsIn AndAlso Not PubDefine.OutDirectionList.Contains(CInt(Dr("InOutID"))) Then Continue For
+            Dim LogTime As Date = Dr("DateTime")
+            Dim Key As String = Dr("UserID").ToString & "_" & LogTime.ToString("yyyyMMdd")
+            Dim En As CloudServer.Entity.UserFirstInLastOutLog = Nothing
+            If Not Days.TryGetValue(Key, En) Then
+                En = New CloudServer.Entity.UserFirstInLastOutLog
+                With En
+                    .Datetime = LogTime.Date
+                    .UserID = Dr("UserID").ToString
+                    .UserName = Dr("UserName").ToString
+                    .EmployeeID = Dr("EmployeeID").ToString
+                    .CardNo = Dr("CardNo").ToString
+                    .Department = Dr("Department").ToString
+                End With
+                Days.Add(Key, En)
+            End If
+            If IsIn Then
+                If En.FirstInTime = Nothing Then
+                    En.FirstInTime = LogTime
+                    En.FirstInDoor = Dr("DoorName").ToString
+                End If
+            Else
+                En.LastOutTime = LogTime
+                En.LastOutDoor = Dr("DoorName").ToString
+            End If
+        Next
+        Return New List(Of CloudServer.iEntity)(Days.Values)
+    End Function
+
+    ''' <summary>
+    ''' The door logs that match SqlWhere, oldest first, with the person and the door. The cloud's
+    ''' conditions name the people "Person" (EmployeeID, Name, Department): here each non-empty
+    ''' EmployeeID that a person's logs carry, with that person's name and department.
+    ''' </summary>
+    Private Function GetDoorLogTable(ByVal SqlWhere As String) As DataTable
+        Dim Sql As String = "WITH Person AS (SELECT DISTINCT DoorLog.EmployeeID,Persons.UserName AS Name,DepartmentHouse.Department FROM DoorLog " & _
+            "INNER JOIN Persons ON DoorLog.UserID=Persons.UserID LEFT JOIN DepartmentHouse ON DepartmentHouse.Did=Persons.Department WHERE DoorLog.EmployeeID<>'') " & _
+            "SELECT DoorLog.LogIndex,DoorLog.[DateTime],DoorLog.UserID,Persons.UserName,DoorLog.EmployeeID,DoorLog.CardNo,DepartmentHouse.Department,DoorLog.TerminalID,DoorLog.DoorNo," & _
+            "Door.DoorID,Door.DoorName,DoorLog.InOutID,DoorLog.InOutIndication,DoorLog.VerificationSource,DoorLog.EventAlarmCode,DoorLog.EventID,DoorLog.FKeyID " & _
+            "FROM DoorLog LEFT JOIN Persons ON DoorLog.UserID=Persons.UserID LEFT JOIN DepartmentHouse ON DepartmentHouse.Did=Persons.Department " & _
+            "LEFT JOIN Door ON Door.TerminalID=DoorLog.TerminalID AND Door.DoorIndex=DoorLog.DoorNo WHERE 1=1 " & SqlWhere & " ORDER BY DoorLog.[DateTime],DoorLog.ID"
+        Return DBCommon.GetDatatable(Sql)
+    End Function
 End Class

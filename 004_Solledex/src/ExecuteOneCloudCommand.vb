@@ -33,9 +33,9 @@ Public Class ExecuteOneCloudCommand
                 CheckTimer = Nothing
             End If
             Select Case CmdType
-                Case CommandType.OpenDoor, CommandType.RestartTerminal, _
-                CommandType.RetrieveDoorLog, CommandType.SetTerminalParameter
-                    ' Door, restart, log and parameter commands use the standard timeout, and
+                Case CommandType.RetrievingAllEntryExitLog, CommandType.RetrievingAllLatestLogsOnTheDORTAVO, _
+                CommandType.RetrievingAllNoneRetrievedLogsOnTheDORTAVO, CommandType.RetrievingTheOldestNoneRetrievedLogsOnTheDORTAVO
+                    ' The four log downloads use the standard timeout, and
                     ' every other command waits 12 minutes (720,000 ms). Both timers fire
                     ' once.
                     Me.CheckTimer = New System.Threading.Timer(AddressOf checktimeout, Nothing, Pool.PubDefine.CommandTimeout, System.Threading.Timeout.Infinite)

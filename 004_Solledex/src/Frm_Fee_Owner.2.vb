@@ -53,7 +53,7 @@ Partial Public Class frm_Fee_Owner
         ' named.
         Me.cmbHouseFeeRatio.DataSource = Me.FeeRatioTbl
 
-        LogCtr = New OwnerFeeDetailControl(National.None)
+        LogCtr = New OwnerFeeDetailControl(Para.TypeOfFeeKind.None)
         With LogCtr
             .Dock = DockStyle.Fill
         End With

@@ -1,6 +1,3 @@
-Public Class Func
-End Class
-
 Public Class FuncInst
     Private _MappingTbl As DataTable = Nothing
     Private TerDic As New Dictionary(Of String, Integer)

@@ -44,7 +44,7 @@ Friend Class Law
                                     sPsw = doc.SelectSingleNode("lists/PasswordOfTempCar").InnerText
                                     Pool.MifareCenter.SetPasswordOfTempCar(sPsw)
                                     Pool.MifareCenter.SetSectorOfTempCar(iPort)
-                                Case Para.SysParaType.MacList
+                                Case Para.SysParaType.TerminalMacAddress
                                     sValue = doc.SelectSingleNode("lists/Data").InnerText
                                     Dim arr() As String = sValue.Split(Chr(13))
                                     For Each s As String In arr
@@ -60,13 +60,13 @@ Friend Class Law
                                 Case Para.SysParaType.TrialInfo
                                     TrialExpireDay = CDate(doc.SelectSingleNode("lists/ExpireDate").InnerText)
                                     TimeUsed = CLng(doc.SelectSingleNode("lists/TimeElapsed").InnerText)
-                                Case Para.SysParaType.LicenseInfo
+                                Case Para.SysParaType.RegInfo
                                     sValue = doc.SelectSingleNode("lists/ApplyCode").InnerText
                                     If sValue = Para.GetDiskSerialNo() Then
                                         Call Law.ReleaseTrial()
                                     End If
 
-                                Case Para.SysParaType.CardNoList
+                                Case Para.SysParaType.CardNo
                                     sValue = doc.SelectSingleNode("lists/Data").InnerText
                                     Dim arr() As String = sValue.Split(Chr(13))
                                     For Each s As String In arr

@@ -1,6 +1,6 @@
 Imports System.Data.Common
 Imports Pool
-Imports Para
+Imports Solledex.Para
 
 Partial Class MSSQLDB
     Implements iDBStore
@@ -166,7 +166,7 @@ Partial Class MSSQLDB
     End Sub
 
 
-    Public Function GetOneCarPlaceEntityByCarNo(ByVal CarNo As String) As DBData.CarPlace
+    Public Function GetOneCarPlaceEntityByCarNo(ByVal CarNo As String) As DBData.CarPlace Implements iDBStore.GetOneCarPlaceEntityByCarNo
 
         If String.IsNullOrEmpty(CarNo) Then Return Nothing
 
@@ -267,9 +267,9 @@ Partial Class MSSQLDB
 
             Dim LogType As String = String.Empty
             Select Case En.DepType
-                Case TypeOfPerson.Owner
+                Case TypeOfPerson.House
                     LogType = "新增业主"
-                Case TypeOfPerson.Car
+                Case TypeOfPerson.HouseCar
                     LogType = "新增业主的车辆"
                 Case TypeOfPerson.Company
                     LogType = "新增公司员工"
@@ -307,9 +307,9 @@ Partial Class MSSQLDB
 
             Dim LogType As String = String.Empty
             Select Case DepType
-                Case TypeOfPerson.Owner
+                Case TypeOfPerson.House
                     LogType = "删除业主"
-                Case TypeOfPerson.Car
+                Case TypeOfPerson.HouseCar
                     LogType = "删除业主的车辆"
                 Case TypeOfPerson.Company
                     LogType = "删除公司员工"
@@ -381,13 +381,13 @@ Partial Class MSSQLDB
     '得到所有业主，带模糊查询
     Public Function LoadOwnerPage(ByVal CurrentPage As Integer, ByVal PageSize As Integer, ByVal FindStr As String, ByRef TotalCount As Integer, ByVal Obj As Object) As DataTable Implements iDBStore.LoadOwnerPage
         PatchHouseFindstr(FindStr, "Persons")
-        Return LoadOwnerPageExetutor(CurrentPage, PageSize, FindStr, TotalCount, TypeOfPerson.Owner)
+        Return LoadOwnerPageExetutor(CurrentPage, PageSize, FindStr, TotalCount, TypeOfPerson.House)
 
     End Function
 
     Public Function LoadOwnerCarPage(ByVal CurrentPage As Integer, ByVal PageSize As Integer, ByVal FindStr As String, ByRef TotalCount As Integer, ByVal Obj As Object) As DataTable Implements iDBStore.LoadOwnerCarPage
         PatchHouseFindstr(FindStr, "Persons")
-        Return LoadOwnerPageExetutor(CurrentPage, PageSize, FindStr, TotalCount, TypeOfPerson.Car)
+        Return LoadOwnerPageExetutor(CurrentPage, PageSize, FindStr, TotalCount, TypeOfPerson.HouseCar)
 
     End Function
     '得到公司员工，带模糊查询
@@ -412,7 +412,7 @@ Partial Class MSSQLDB
         sql = "select Persons.ID,UserID,UserName,CardNo,CardType,CheckExpire,CardExpireFrom,CardExpireDate,CardState,PersonalPassword,LiftGroup,Sex,DepartmentHouse.Did,DepartmentHouse.Department,DepType,Email,CredentialNo,BirthDate,Nation,BirthPlace,PersonalPhone,FamilyPhone,IsOwner,IsRenter,Note,CarNo,CarStyle,CarColor,CarPlaceNo,CarBrand,CarBrandMinor,AddDate,Operator, (case Sex when 1 then '男' when 2 then '女' else '' end) as SexString,(case CarStyle when 0 then '小型车' when 1 then '中型车' when 2 then '大型车' when 3 then '电动车' when 4 then '摩托车' else '' end) as CarStyleString,  (case CardState when 0 then '关闭' when 1 then '正常' when 2 then '挂失'  when 3 then '销户' else '' end) as CardStateString FROM [Persons] left join DepartmentHouse ON Persons.Department=DepartmentHouse.Did "
 
         Select Case CarOrUser
-            Case TypeOfPerson.Car, TypeOfPerson.CompanyCar
+            Case TypeOfPerson.HouseCar, TypeOfPerson.CompanyCar
                 sql = sql & "  where DepType IN(1,3) " & Findstr
             Case Else
                 sql = sql & " where DepType IN(0,2) " & Findstr
@@ -509,7 +509,7 @@ Partial Class MSSQLDB
         End If
     End Function
     '判断一个车号是否显著，排除自身
-    Public Function IsOwnerCarNoInUsingExceptMe(ByVal CarNo As String, ByVal PlaceNo As String) As Boolean
+    Public Function IsOwnerCarNoInUsingExceptMe(ByVal CarNo As String, ByVal PlaceNo As String) As Boolean Implements iDBStore.IsOwnerCarNoInUsingExceptMe
         If String.IsNullOrEmpty(CarNo) Then Return False
 
         If DBCommon.ExecuteScalar("select count(*) from CarPlace where CarNo=N'" & Replace(CarNo, "'", "''") & "' and PlaceNo=N'" & Replace(PlaceNo, "'", "''") & "'") > 0 Then

@@ -1,6 +1,6 @@
 Imports Solledex.DBData
 Imports Pool
-Imports Para
+Imports Solledex.Para
 Imports System.IO
 
 
@@ -73,11 +73,11 @@ Partial Class MSSQLDB
             tn.Commit()
             Dim LogFunName As String = String.Empty
             Select Case En.DepType
-                Case Para.TypeOfPerson.Owner
+                Case Para.TypeOfPerson.House
                     LogFunName = "修改业主"
-                Case Para.TypeOfPerson.OwnerCar
+                Case Para.TypeOfPerson.HouseCar
                     LogFunName = "修改业主的车辆"
-                Case Para.TypeOfPerson.CompanyPerson
+                Case Para.TypeOfPerson.Company
                     LogFunName = "修改公司员工"
                 Case Else
                     LogFunName = "修改业主"
@@ -219,9 +219,9 @@ Partial Class MSSQLDB
             tn.Commit()
             Dim LogFunName As String = String.Empty
             Select Case En.DepType
-                Case Para.TypeOfPerson.Owner, Para.TypeOfPerson.CompanyPerson
+                Case Para.TypeOfPerson.House, Para.TypeOfPerson.Company
                     LogFunName = "修改人行通道权限"
-                Case Para.TypeOfPerson.OwnerCar, Para.TypeOfPerson.CompanyCar
+                Case Para.TypeOfPerson.HouseCar, Para.TypeOfPerson.CompanyCar
                     LogFunName = "修改车行通道权限"
                 Case Else
                     LogFunName = "修改通行权限"
@@ -451,7 +451,7 @@ Partial Class MSSQLDB
         Return DBCommon.GetDatatable(s)
     End Function
 
-    Public Sub AddTerminal(ByVal En As Terminal) Implements iDBStore.AddTerminal
+    Public Sub AddTerminal(ByVal En As DBData.Terminal) Implements iDBStore.AddTerminal
         Dim sql As String
         sql = "insert into Terminal(TerminalID,TerminalName,Department,Note) " & _
               " values(" & En.TerminalID & ",N'" & Replace(En.TerminalName, "'", "''") & _
@@ -506,13 +506,13 @@ Partial Class MSSQLDB
         Return DBCommon.GetDatatable(s)
     End Function
 
-    Public Function GetOneTerminalByTID(ByVal TerminalID As Integer) As Terminal Implements iDBStore.GetOneTerminalByTID
-        Dim t As Terminal
+    Public Function GetOneTerminalByTID(ByVal TerminalID As Integer) As DBData.Terminal Implements iDBStore.GetOneTerminalByTID
+        Dim t As DBData.Terminal
         Dim dt As DataTable = DBCommon.GetDatatable("select * from Terminal where TerminalID=" & TerminalID)
         Dim dr As DataRow
         Try
             If dt.Rows.Count > 0 Then
-                t = New Terminal
+                t = New DBData.Terminal
                 dr = dt.Rows(0)
                 t.TerminalID = CInt(dr("TerminalID"))
                 t.TerminalName = CStr(dr("TerminalName"))
@@ -527,7 +527,7 @@ Partial Class MSSQLDB
         End Try
     End Function
 
-    Public Sub ModifyTerminal(ByVal En As Terminal) Implements iDBStore.ModifyTerminal
+    Public Sub ModifyTerminal(ByVal En As DBData.Terminal) Implements iDBStore.ModifyTerminal
         Dim sql As String
         sql = "update Terminal set TerminalName=N'" & Replace(En.TerminalName, "'", "''") & _
                     "',Note=N'" & Replace(En.Note, "'", "''") & "' " & _

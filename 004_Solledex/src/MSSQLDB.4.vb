@@ -111,7 +111,7 @@ Partial Class MSSQLDB
 
 #Region " 物业缴费 "
 
-    Public Sub AddOwnerFee(ByVal En As DBData.DetailFeeOwner)
+    Public Sub AddOwnerFee(ByVal En As DBData.DetailFeeOwner) Implements iDBStore.AddOwnerFee
         Dim DBC As Common.DbConnection = DBFactory.CreateConnection()
         DBC.Open()
         Dim trans As Common.DbTransaction = DBC.BeginTransaction
@@ -133,10 +133,10 @@ Partial Class MSSQLDB
             DBC = Nothing
 
             Select Case En.DepType
-                Case CmonObject.CtcRsc.E2ProbeTypeNS.HouseDepositType.RESIDENTIAL
+                Case Para.TypeOfDepartment.Owner
                     WriteLog("新增住宅物业缴费", En.UserName & "," & En.OwnerDep & "," & En.Amount)
 
-                Case CmonObject.CtcRsc.E2ProbeTypeNS.HouseDepositType.BUSINESS
+                Case Para.TypeOfDepartment.Company
                     WriteLog("新增商铺物业缴费", En.UserName & "," & En.OwnerDep & "," & En.Amount)
             End Select
 

@@ -518,7 +518,15 @@ Partial Class MSSQLDB
         Return En
     End Function
 
-    Public Function ini_Dep_Ter_FindStr() As Integer
+    ''' <summary>
+    ''' Called once the logon has set Para.LogonUser: builds that user's terminal scope afresh.
+    ''' </summary>
+    Public Sub ini() Implements iDBStore.ini
+        _Ter_FindStr = String.Empty
+        ini_Dep_Ter_FindStr()
+    End Sub
+
+    Public Function ini_Dep_Ter_FindStr() As Integer Implements iDBStore.ini_Dep_Ter_FindStr
         If Not Para.LogonUser.IsTerminalEnabled Then Exit Function
         If String.IsNullOrEmpty(_Ter_FindStr) Then
             Dim s As String = String.Empty

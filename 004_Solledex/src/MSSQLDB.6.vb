@@ -135,39 +135,6 @@ Partial Class MSSQLDB
         Return En
     End Function
 
-    Private Sub CreateParameterOfUser(ByVal En As DBData.UserEntity, ByRef cmd As Common.DbCommand)
-        Dim pUserName As Common.DbParameter = cmd.CreateParameter
-        pUserName.ParameterName = "@UserName"
-        pUserName.Value = En.UserName
-        pUserName.DbType = DbType.String
-        cmd.Parameters.Add(pUserName)
-
-        pUserName = cmd.CreateParameter
-        pUserName.ParameterName = "@NickName"
-        pUserName.Value = En.NickName
-        pUserName.DbType = DbType.String
-        cmd.Parameters.Add(pUserName)
-
-        pUserName = cmd.CreateParameter
-        pUserName.ParameterName = "@Password"
-        pUserName.Value = En.Password
-        pUserName.DbType = DbType.String
-        cmd.Parameters.Add(pUserName)
-
-
-        pUserName = cmd.CreateParameter
-        pUserName.ParameterName = "@RoleID"
-        pUserName.Value = En.RoleID
-        pUserName.DbType = DbType.Int32
-        cmd.Parameters.Add(pUserName)
-
-        pUserName = cmd.CreateParameter
-        pUserName.ParameterName = "@Note"
-        pUserName.Value = En.Note
-        pUserName.DbType = DbType.String
-        cmd.Parameters.Add(pUserName)
-    End Sub
-
 #End Region
 
 
@@ -507,7 +474,7 @@ Partial Class MSSQLDB
     '抓拍图片       
     Public Sub SaveRealtimeCapturedImageData(ByVal Ea As ExecuteArgz) Implements iDBStore.SaveRealtimeCapturedImageData
 
-        If Ea.CommandType <> TaldaLia.Define.CommandType.SaveCapturedImage Then Return
+        If Ea.CommandType <> TaldaLia.Define.CommandType.IPCameraCapturedinJPEG Then Return
 
         If IsNothing(Ea.CallbackEntity) Then Return
         ThreadPool.QueueUserWorkItem(AddressOf SaveRealtimeCapturedImageDataAsync, Ea)

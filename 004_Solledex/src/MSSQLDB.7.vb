@@ -11,6 +11,14 @@ Partial Friend Class MSSQLDB
     Private ReadOnly MinVisitorUserID As Int32
     Private ReadOnly MaxVisitorUserID As Int32
 
+    ''' <summary>
+    ''' Owners take the user IDs 1 to Para.MaxUserID; visitor cards take the IDs above it, up to 99999.
+    ''' </summary>
+    Public Sub New()
+        MinVisitorUserID = Para.MaxUserID + 1
+        MaxVisitorUserID = 99999
+    End Sub
+
     Public Function LoadDoorlogPageExecutor(ByVal CurrentPage As Integer, ByVal PageSize As Integer, ByVal FindStr As String, ByRef TotalCount As Integer, ByVal Note As Object, ByVal DepStr As String) As System.Data.DataTable
         Dim ds As New DataSet, SelectStr As String
         Dim cmd As DbCommand, adp As DataAdapter
@@ -202,7 +210,7 @@ Partial Friend Class MSSQLDB
         End Try
     End Sub
 
-    Public Function GetVisitorMinorPhoto(ByVal UniqueID As String) As Image
+    Public Function GetVisitorMinorPhoto(ByVal UniqueID As String) As Image Implements iDBStore.GetVisitorMinorPhoto
         Dim o As Object = DBCommon.ExecuteScalar("select Photo from VisitorMinorPhoto where UniqueID=N'" & Replace(UniqueID, "'", "''") & "'")
         If Not IsNothing(o) Then
             Dim v() As Byte = o
@@ -212,7 +220,7 @@ Partial Friend Class MSSQLDB
         Return Nothing
     End Function
 
-    Public Function GetVisitorPhoto(ByVal VisitorID As ULong) As Image
+    Public Function GetVisitorPhoto(ByVal VisitorID As ULong) As Image Implements iDBStore.GetVisitorPhoto
         Dim o As Object = DBCommon.ExecuteScalar("select Photo from VisitorPhoto where ID=" & VisitorID)
         If Not IsNothing(o) Then
             Dim v() As Byte = o

@@ -9,9 +9,9 @@ Partial Friend Class MSSQLDB
         sqlTxt = String.Empty
         Dim TypeStr As String = " 1=1 "
         Select Case LogType
-            Case DBData.SMSLog.TypeOfLog.邮件
+            Case DBData.SMSLog.TypeOfLog.Email
                 TypeStr = " LogType=1 "
-            Case DBData.SMSLog.TypeOfLog.短信
+            Case DBData.SMSLog.TypeOfLog.SMS
                 TypeStr = " LogType=0 "
         End Select
         If CurrentPage = 1 Then
@@ -34,7 +34,7 @@ Partial Friend Class MSSQLDB
         conn = Nothing
         Return Data.Tables(0)
     End Function
-    Public Sub WriteSMSLog(ByVal En As DBData.SMSLog)
+    Public Sub WriteSMSLog(ByVal En As DBData.SMSLog) Implements iDBStore.WriteSMSLog
         Dim conn As Data.Common.DbConnection = Pool.DBFactory.CreateConnection()
         conn.Open()
         Dim cmd As Data.Common.DbCommand = conn.CreateCommand
@@ -46,7 +46,7 @@ Partial Friend Class MSSQLDB
         conn.Close()
         conn = Nothing
     End Sub
-    Public Sub DeleteSMSLog(ByVal IDList As List(Of ULong), ByVal LogType As DBData.SMSLog.TypeOfLog)
+    Public Sub DeleteSMSLog(ByVal IDList As List(Of ULong), ByVal LogType As DBData.SMSLog.TypeOfLog) Implements iDBStore.DeleteSMSLog
         Dim conn As Data.Common.DbConnection = Pool.DBFactory.CreateConnection()
         conn.Open()
         Dim trans As Data.Common.DbTransaction = conn.BeginTransaction
@@ -60,9 +60,9 @@ Partial Friend Class MSSQLDB
             trans.Commit()
             Dim str As String = "删除发送记录"
             Select Case LogType
-                Case DBData.SMSLog.TypeOfLog.邮件
+                Case DBData.SMSLog.TypeOfLog.Email
                     str = "删除邮件发送日志"
-                Case DBData.SMSLog.TypeOfLog.短信
+                Case DBData.SMSLog.TypeOfLog.SMS
                     str = "删除短信发送日志"
             End Select
             Pool.Func.WriteLog(str, "成功.数量:" & IDList.Count.ToString)
@@ -192,7 +192,7 @@ Partial Friend Class MSSQLDB
         End If
     End Sub
 
-    Public Function GetOneAvailableUserID() As UInteger
+    Public Function GetOneAvailableUserID() As UInteger Implements iDBStore.GetOneAvailableUserID
         Dim f As String = "select MAX(UserID) from Persons"
         Dim i = Pool.DBCommon.ExecuteScalar(f)
         If i Is DBNull.Value = False Then
@@ -225,7 +225,7 @@ Partial Friend Class MSSQLDB
         End If
     End Function
 
-    Public Sub AddSysPara(ByVal En As DBData.SysPara)
+    Public Sub AddSysPara(ByVal En As DBData.SysPara) Implements iDBStore.AddSysPara
         Dim conn As Data.Common.DbConnection = Pool.DBFactory.CreateConnection()
         conn.Open()
         Dim trans As Data.Common.DbTransaction = conn.BeginTransaction
@@ -246,12 +246,12 @@ Partial Friend Class MSSQLDB
             cmd.Parameters.Add(para)
 
             Select Case En.Flag
-                Case Para.SysParaType.CardInfo, Para.SysParaType.CardPersonType, Para.SysParaType.CustomName, Para.SysParaType.ConnectPara
+                Case Solledex.Para.SysParaType.TempCardInfo
                     cmd.CommandText = " if (select count(*) from sysPara where Flag=@Flag) > 0 " & _
                         "begin update sysPara set Data=@Data where Flag=@Flag end " & _
                         "else  begin insert into sysPara(Flag,Data) values(@Flag,@Data) end"
                     cmd.ExecuteNonQuery()
-                Case Para.SysParaType.Customer, Para.SysParaType.Controller
+                Case Solledex.Para.SysParaType.TerminalMacAddress
                     cmd.CommandText = "insert into sysPara(Flag,Data) values(@Flag,@Data)"
                     cmd.ExecuteNonQuery()
                 Case Else
@@ -265,11 +265,11 @@ Partial Friend Class MSSQLDB
             conn.Close()
             conn = Nothing
             Select Case En.Flag
-                Case Para.SysParaType.CardInfo
+                Case Solledex.Para.SysParaType.TempCardInfo
                     Pool.Func.WriteLog("系统参数.读入系统卡", "成功")
-                Case Para.SysParaType.CardData
+                Case Solledex.Para.SysParaType.CardNo
                     Pool.Func.WriteLog("系统参数.读入卡资料", "成功")
-                Case Para.SysParaType.Controller
+                Case Solledex.Para.SysParaType.TerminalMacAddress
                     Pool.Func.WriteLog("系统参数.读入控制器", "成功")
             End Select
         Catch ex As Exception
@@ -278,7 +278,7 @@ Partial Friend Class MSSQLDB
         End Try
     End Sub
 
-    Public Sub AddSysParaCardType(ByVal En As DBData.SysParaCardType)
+    Public Sub AddSysParaCardType(ByVal En As DBData.SysParaCardType) Implements iDBStore.AddSysParaCardType
         Dim conn As Data.Common.DbConnection = Pool.DBFactory.CreateConnection()
         conn.Open()
         Dim cmd As Data.Common.DbCommand = conn.CreateCommand
@@ -295,10 +295,10 @@ Partial Friend Class MSSQLDB
         End Try
     End Sub
 
-    Public Function LoadSysPara() As DataTable
+    Public Function LoadSysPara() As DataTable Implements iDBStore.LoadSysPara
         Return Pool.DBCommon.GetDatatable("select * from sysPara order by Flag ASC")
     End Function
-    Public Function GetOneSysPara(ByVal P As Para.SysParaType) As DBData.SysPara
+    Public Function GetOneSysPara(ByVal P As Para.SysParaType) As DBData.SysPara Implements iDBStore.GetOneSysPara
         Dim r As DBData.SysPara = Nothing
         Using Data As DataTable = Pool.DBCommon.GetDatatable("select top 1 *  from sysPara where Flag=" & CInt(P))
             If Data.Rows.Count <= 0 Then
@@ -312,17 +312,17 @@ Partial Friend Class MSSQLDB
         End Using
         Return r
     End Function
-    Public Sub SetSysParaDefault()
+    Public Sub SetSysParaDefault() Implements iDBStore.SetSysParaDefault
     End Sub
 
-    Public Function GetSysSettingByPara(ByVal P As Para.SysSettingType) As String
+    Public Function GetSysSettingByPara(ByVal P As Para.SysSettingType) As String Implements iDBStore.GetSysSettingByPara
         Dim v = Pool.DBCommon.ExecuteScalar("select top 1 ParaValue from sysSetting where Para=" & CInt(P))
         If Not IsNothing(v) Then
             Return v.ToString
         End If
         Return String.Empty
     End Function
-    Public Sub UpdateSysSetting(ByVal P As Para.SysSettingType, ByVal Value As String)
+    Public Sub UpdateSysSetting(ByVal P As Para.SysSettingType, ByVal Value As String) Implements iDBStore.UpdateSysSetting
         Dim sql As String = "delete from sysSetting where Para=" & CInt(P) & _
             "" & vbCrLf & " insert into sysSetting(Para,ParaValue) values(" & CInt(P) & _
                         ",N'" & Replace(Value, "'", "''") & "')"
@@ -471,7 +471,7 @@ Partial Friend Class MSSQLDB
         End If
         cmd.Parameters.Add(para)
     End Sub
-    Public Sub AddInputExcel(ByVal En As DBData.InputData)
+    Public Sub AddInputExcel(ByVal En As DBData.InputData) Implements iDBStore.AddInputExcel
         Dim sql As String = "insert into tbInput(A,B,C,D,E,F,G,H,I,J,K,L,M,N,O,P,Q,R,S,T,U,V,W,X,Y,Z) " & _
         "values (@A,@B,@C,@D,@E,@F,@G,@H,@I,@J,@K,@L,@M,@N,@O,@P,@Q,@R,@S,@T,@U,@V,@W,@X,@Y,@Z)"
         Dim conn As Data.Common.DbConnection = Pool.DBFactory.CreateConnection()

@@ -543,7 +543,7 @@ Partial Class MSSQLDB
         Return Effected
     End Function
 
-    Public Function IsExistGroupID(ByVal En As DBData.GroupEntity) As Boolean Implements iDBStore.IsExitGroupID
+    Public Function IsExistGroupID(ByVal En As DBData.GroupEntity) As Boolean Implements iDBStore.IsExistGroupID
         Dim str As String = "select count(*) from [Group] where GroupID=" & En.GroupID
         If Pool.DBCommon.ExecuteScalar(str) > 0 Then
             Return True

@@ -7,6 +7,11 @@ Partial Friend Class MSSQLDB
 
 #Region "物业权限相关操作"
 
+    Public Function AddCompanyDepartment(ByVal En As CommonDepartment) As String Implements Solledex.iDBStore.AddCompanyDepartment
+        Dim cmt As String = AddHouseDepartment(En, 1)
+        WriteLog("新增商铺子级", En.Department)
+        Return cmt
+    End Function
     Public Sub DeleteCompanyDepartment(ByVal En As CommonDepartment) Implements Solledex.iDBStore.DeleteCompanyDepartment
         Dim conn As DbConnection = DBFactory.CreateConnection, comm As DbCommand
         conn.Open()
@@ -153,6 +158,87 @@ Partial Friend Class MSSQLDB
             conn = Nothing
         End Try
     End Sub
+
+    Public Function AddOwnerDepartment(ByVal En As CommonDepartment) As String Implements Solledex.iDBStore.AddOwnerDepartment
+        Dim cmt As String = AddHouseDepartment(En, 0)
+        WriteLog("新增住宅子级", En.Department)
+        Return cmt
+    End Function
+    Public Sub DeleteOwnerDepartment(ByVal En As CommonDepartment) Implements Solledex.iDBStore.DeleteOwnerDepartment
+        ExecuteWithParameters("delete from Persons where DepType IN(0,1) AND Department IN(select Did from DepartmentHouse where Flag=0 and Department like @Dep + '%') " & _
+            "delete from House where DepType=0 AND Department IN(select Did from DepartmentHouse where Flag=0 and Department like @Dep + '%') " & _
+            "delete from DepartmentHouse where Flag=0 and Department like @Dep + '%'", False, "@Dep", En.Department)
+        WriteLog("删除住宅", En.Department)
+    End Sub
+    Public Function LoadOwnerDepartment() As DataTable Implements Solledex.iDBStore.LoadOwnerDepartment
+        Return LoadHouseDepartment(0, Para.LogonUser.IsHouseEnabled, Para.LogonUser.HouseName)
+    End Function
+    Public Sub UpdateOwnerDepartment(ByVal En As CommonDepartment, ByVal OldDep As String) Implements Solledex.iDBStore.UpdateOwnerDepartment
+        UpdateHouseDepartment(En, OldDep, 0)
+        WriteLog("修改住宅名称", "原:" & OldDep & ",新:" & En.Department)
+    End Sub
+
+    Public Function AddDevicesDepartment(ByVal En As CommonDepartment) As String Implements Solledex.iDBStore.AddDevicesDepartment
+        Dim cmt As String = AddHouseDepartment(En, 2)
+        WriteLog("新增物品设施子级", En.Department)
+        Return cmt
+    End Function
+    Public Sub DeleteDevicesDepartment(ByVal En As CommonDepartment) Implements Solledex.iDBStore.DeleteDevicesDepartment
+        ExecuteWithParameters("delete from DevicesWB where DeviceID IN(select ID from Devices where Department IN(select Did from DepartmentHouse where Flag=2 and Department like @Dep + '%')) " & _
+            "delete from Devices where Department IN(select Did from DepartmentHouse where Flag=2 and Department like @Dep + '%') " & _
+            "delete from DepartmentHouse where Flag=2 and Department like @Dep + '%'", False, "@Dep", En.Department)
+        WriteLog("删除物品设施", En.Department)
+    End Sub
+    Public Function LoadDevicesDepartment() As DataTable Implements Solledex.iDBStore.LoadDevicesDepartment
+        Return LoadHouseDepartment(2, False, String.Empty)
+    End Function
+    Public Sub UpdateDevicesDepartment(ByVal En As CommonDepartment, ByVal OldDep As String) Implements Solledex.iDBStore.UpdateDevicesDepartment
+        UpdateHouseDepartment(En, OldDep, 2)
+        WriteLog("修改物品设施名称", "原:" & OldDep & ",新:" & En.Department)
+    End Sub
+
+    ''' <summary>
+    ''' The advertising tree has no table of its own: its nodes are DepartmentHouse rows with Flag 3.
+    ''' </summary>
+    Public Function AddGuanggaoDepartment(ByVal En As CommonDepartment) As String Implements Solledex.iDBStore.AddGuanggaoDepartment
+        Dim cmt As String = AddHouseDepartment(En, 3)
+        WriteLog("新增广告位子级", En.Department)
+        Return cmt
+    End Function
+    Public Sub DeleteGuanggaoDepartment(ByVal En As CommonDepartment) Implements Solledex.iDBStore.DeleteGuanggaoDepartment
+        ExecuteWithParameters("delete from DepartmentHouse where Flag=3 and Department like @Dep + '%'", False, "@Dep", En.Department)
+        WriteLog("删除广告位", En.Department)
+    End Sub
+    Public Function LoadGuanggaoDepartment() As DataTable Implements Solledex.iDBStore.LoadGuanggaoDepartment
+        Return LoadHouseDepartment(3, False, String.Empty)
+    End Function
+    Public Sub UpdateGuanggaoDepartment(ByVal En As CommonDepartment, ByVal OldDep As String) Implements Solledex.iDBStore.UpdateGuanggaoDepartment
+        UpdateHouseDepartment(En, OldDep, 3)
+        WriteLog("修改广告位名称", "原:" & OldDep & ",新:" & En.Department)
+    End Sub
+
+    ''' <summary>
+    ''' Adds a node to DepartmentHouse (Flag 0 houses, 1 shops, 2 devices, 3 advertising) and
+    ''' returns its Did, the text of its new ID.
+    ''' </summary>
+    Private Function AddHouseDepartment(ByVal En As CommonDepartment, ByVal Flag As Integer) As String
+        Return ExecuteWithParameters("insert into DepartmentHouse(Department,DType,Did,Flag) values(@Dep,@DType,@Did,@Flag)" & _
+            " declare @ID numeric select @ID=SCOPE_IDENTITY()  Update DepartmentHouse set Did=@ID where ID=@ID select @ID", True, _
+            "@Dep", En.Department, "@DType", CInt(En.DType), "@Did", En.Department & Now.ToString, "@Flag", Flag).ToString
+    End Function
+    Private Sub UpdateHouseDepartment(ByVal En As CommonDepartment, ByVal OldDep As String, ByVal Flag As Integer)
+        ExecuteWithParameters("update DepartmentHouse set Department=Replace([Department],@OldDep,@NewDep)   where Flag=@Flag and Department like @OldDep + '%'", False, _
+            "@OldDep", OldDep, "@NewDep", En.Department, "@Flag", Flag)
+    End Sub
+    ''' <summary>
+    ''' With IsScoped, only the nodes under ScopeName (the logon user's house scope).
+    ''' </summary>
+    Private Function LoadHouseDepartment(ByVal Flag As Integer, ByVal IsScoped As Boolean, ByVal ScopeName As String) As DataTable
+        Dim comm As String = "select * from DepartmentHouse  where Flag=@Flag "
+        If IsScoped Then comm &= " AND Department Like @Scope + '%'"
+        comm = comm & " order by Department DESC"
+        Return GetDatatableWithParameters(comm, "@Flag", Flag, "@Scope", ScopeName)
+    End Function
 
 #End Region
 

@@ -23,6 +23,7 @@ Public Class Para
         None = 0
         Elevator = 1
         ExceptElevator = 2
+        Camera = 3
     End Enum
 
     Public Enum SysParaType
@@ -33,6 +34,9 @@ Public Class Para
         TerminalMacAddress = 4
         EmailNotify = 5
         SMSNotify = 6
+        TempCardInfo = 7
+        DiskSerialNoForThisApplySoftware_Teacher = 8
+        DiskSerialNoForThisApplySoftware_Student = 9
     End Enum
 
     Public Enum DepartmentLevel
@@ -42,6 +46,20 @@ Public Class Para
         Level3 = 3
         Level4 = 4
         Top = 65535
+        '住宅树:区域、房屋; 商铺树:区域、商铺
+        Rooms = 5
+        Owner = 6
+        Company = 7
+        House = 8
+        '控制器树:区域、控制器、门
+        Zone = 9
+        Item = 10
+        ReaderAndDoor = 11
+        '通道树:中心、节点、控制器、门
+        CenterLevel = 12
+        NodeLevel = 13
+        TermianlLevel = 14
+        DoorLevel = 15
     End Enum
 
 
@@ -95,6 +113,19 @@ Public Class Para
     Public Enum TypeOfFeeStyle
         Monthly = 1
         DirectCash = 2
+        Electricity = 3
+        Water = 4
+        GreenWater = 5
+        GreenElectricity = 6
+        Other = 7
+    End Enum
+
+    ''' <summary>
+    ''' 缴费明细: None 物业费(DetailFeeOwner), Car 固定车辆(DetailFeeStaticCar)
+    ''' </summary>
+    Public Enum TypeOfFeeKind
+        None = 0
+        Car = 1
     End Enum
 
     Public Enum TypeOfDepartment
@@ -134,13 +165,10 @@ Public Class Para
         Get
             If IsNothing(_DownloadCommandList) Then
                 _DownloadCommandList = New List(Of Define.CommandType)
-                _DownloadCommandList.Add(Define.CommandType.AuthOwnerCarVenter)
-                _DownloadCommandList.Add(Define.CommandType.EnableOwnerCarVenter)
-                _DownloadCommandList.Add(Define.CommandType.AuthOwnerCardDoorAddr)
-                _DownloadCommandList.Add(Define.CommandType.EnableOwnerCardDoorAddr)
-
-                _DownloadCommandList.Add(Define.CommandType.SendCarStyleTable)
-                _DownloadCommandList.Add(Define.CommandType.SendZoneCodeTable)
+                _DownloadCommandList.Add(Define.CommandType.RetrievingAllEntryExitLog)
+                _DownloadCommandList.Add(Define.CommandType.RetrievingAllLatestLogsOnTheDORTAVO)
+                _DownloadCommandList.Add(Define.CommandType.RetrievingAllNoneRetrievedLogsOnTheDORTAVO)
+                _DownloadCommandList.Add(Define.CommandType.RetrievingTheOldestNoneRetrievedLogsOnTheDORTAVO)
 
             End If
             Return _DownloadCommandList

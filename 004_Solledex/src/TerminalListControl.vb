@@ -64,9 +64,9 @@ Public Class TerminalListControl
                 Return
             End If
             dgv1.DataSource = Nothing
-            ' Any filter value other than All or Camera leaves the grid with no data source.
+            ' Any filter value other than None or Camera leaves the grid with no data source.
             Select Case _Filter
-                Case Solledex.Para.TerminalDisplayType.All
+                Case Solledex.Para.TerminalDisplayType.None
                     dgv1.DataSource = Terminal.Copy
                 Case Solledex.Para.TerminalDisplayType.Camera
                     Dim dt As System.Data.DataTable = Terminal.Copy

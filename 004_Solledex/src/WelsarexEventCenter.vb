@@ -183,7 +183,7 @@ Public Class WelsarexEventCenter
 
                 Dim Ea As New TaldaLia.Service.ExecuteArgz(String.Empty, Nothing)
                 Ea.CallbackEntity = CapturedEntity
-                Ea.CommandType = TaldaLia.Define.CommandType.摄像头抓拍照片
+                Ea.CommandType = TaldaLia.Define.CommandType.IPCameraCapturedinJPEG
                 Ea.IsCompleted = True
                 TaldaLia.Tools.RaiseIPCameraCaptured(Ea)
             Else

@@ -31,7 +31,7 @@ Public Class frmFindHouse
                 End With
             ' Headers are changed before the combo is filled, so the new header text is what the
             ' combo shows.
-            Case Para.TypeOfDepartment.Junxian
+            Case Para.TypeOfDepartment.Company
                 With Me.DataGridView1
                     .Columns("HNo").HeaderText = "商铺号"
                     .Columns("HSize").HeaderText = "面积"
@@ -116,7 +116,7 @@ Public Class frmFindHouse
             Select Case DepType
                 Case Para.TypeOfDepartment.Owner
                     Me.DataGridView1.DataSource = DBStore.LoadHousePage(1, Integer.MaxValue, strValue, 0, Nothing)
-                Case Para.TypeOfDepartment.Junxian
+                Case Para.TypeOfDepartment.Company
                     Me.DataGridView1.DataSource = DBStore.LoadCompanyPage(1, Integer.MaxValue, strValue, 0, Nothing)
             End Select
 

@@ -11,7 +11,7 @@ Public Class frmFindOwner
         ' Must run before the column loop below: which columns are visible decides which fields
         ' the combo box offers.
         Select Case myT
-            Case Para.TypeOfPerson.TemCar, Para.TypeOfPerson.MonthCar
+            Case Para.TypeOfPerson.HouseCar, Para.TypeOfPerson.CompanyCar
                 Me.CredentialNO.Visible = False
             Case Else
                 UserID.HeaderText = "编号"
@@ -83,7 +83,7 @@ Public Class frmFindOwner
                     val = " AND " & col & " like N'" & val.Replace("'", "''") & "%'"
             End Select
             Select Case myT
-                Case Para.TypeOfPerson.TemCar, Para.TypeOfPerson.MonthCar
+                Case Para.TypeOfPerson.HouseCar, Para.TypeOfPerson.CompanyCar
                     DataGridView1.DataSource = DBStore.LoadAllCar(val)
                 Case Else
                     DataGridView1.DataSource = DBStore.LoadAllOwner(val)

@@ -957,9 +957,9 @@ Public Class frm_Fee_CarStatic
                 .Amount = tbl.Rows(0).Item("fcFee").ToString
 
                 If Me.rbtn_water.Checked Then
-                    .FeeStyle = Para.TypeOfFeeStyle.Gongtan_water
+                    .FeeStyle = Para.TypeOfFeeStyle.GreenWater
                 Else
-                    .FeeStyle = Para.TypeOfFeeStyle.Gongtan_power
+                    .FeeStyle = Para.TypeOfFeeStyle.GreenElectricity
                 End If
 
                 .ExpireDate = tbl.Rows(0).Item("adddate").ToString

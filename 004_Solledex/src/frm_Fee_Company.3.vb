@@ -529,7 +529,7 @@ Partial Public Class frm_Fee_Company
                 ' water row.
                 .AddDate = CDate(datatable.Rows(0).Item("AddDate").ToString())
                 .Amount = CDec(datatable.Rows(0).Item("AmountTotal").ToString())
-                .FeeStyle = Para.TypeOfFeeStyle.IsWater
+                .FeeStyle = Para.TypeOfFeeStyle.Water
                 .ExpireDate = CDate(datatable.Rows(0).Item("chaobiaoDate").ToString())
 
 

@@ -1,5 +1,5 @@
 Imports Solledex.DBData
-Imports Para
+Imports Solledex.Para
 Imports Pool
 Partial Public Class frm_Fee_Owner
     Inherits System.Windows.Forms.Form
@@ -76,7 +76,7 @@ Partial Public Class frm_Fee_Owner
             With t
                 .AddDate = CDate(dt.Rows(0)("AddDate").ToString)
                 .Amount = CDec(dt.Rows(0)("AmountTotal").ToString)
-                .FeeStyle = TypeOfFeeStyle.住宅电费缴费
+                .FeeStyle = TypeOfFeeStyle.Electricity
                 .ExpireDate = CDate(dt.Rows(0)("chaobiaoDate").ToString)
                 .UserName = txtHouseUsername.Text.Trim
                 .OwnerDep = CurrentDep
@@ -154,13 +154,13 @@ Partial Public Class frm_Fee_Owner
                 .AddDate = CDate(dt.Rows(0)("AddDate").ToString)
                 .Amount = CDec(dt.Rows(0)("fcFee").ToString)
                 If rbtn_others.Checked = True Then
-                    .FeeStyle = TypeOfFeeStyle.所有其他费用
+                    .FeeStyle = TypeOfFeeStyle.Other
                     .Note = cbx_feeStyle.Text
                 Else
                     If rbtn_water.Checked = True Then
-                        .FeeStyle = TypeOfFeeStyle.水费
+                        .FeeStyle = TypeOfFeeStyle.GreenWater
                     Else
-                        .FeeStyle = TypeOfFeeStyle.公摊费
+                        .FeeStyle = TypeOfFeeStyle.GreenElectricity
                     End If
                 End If
 

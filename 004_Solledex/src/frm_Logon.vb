@@ -25,6 +25,10 @@ Public Class frm_Logon
         End Select
     End Sub
 
+    Private Sub frm_Logon_MouseDown(sender As Object, e As MouseEventArgs)
+        _startPoint = e.Location
+    End Sub
+
     Private Sub frm_Logon_MouseMove(sender As Object, e As MouseEventArgs) Handles MyBase.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' The form has no border, so it is moved here: while the left button is held, it

@@ -257,7 +257,7 @@ Public Class frm_Monitor_Image
     End Sub
 
     Public Sub Add(En As TaldaLia.Service.ExecuteArgz)
-        If En.CommandType <> TaldaLia.Define.CommandType.IPEG Then Exit Sub
+        If En.CommandType <> TaldaLia.Define.CommandType.IPCameraCapturedinJPEG Then Exit Sub
         ' BeginInvoke throws before the window handle exists, so early events are dropped.
         If Not Me.IsHandleCreated Then Exit Sub
 
@@ -267,7 +267,7 @@ Public Class frm_Monitor_Image
     End Sub
 
     Public Sub AddRealtime(Ea As TaldaLia.Service.ExecuteArgz)
-        If Ea.CommandType <> TaldaLia.Define.CommandType.RealtimeCheckinLog Then Exit Sub
+        If Ea.CommandType <> TaldaLia.Define.CommandType.RealtimeTransaction Then Exit Sub
         If Not Me.IsHandleCreated Then Exit Sub
         If Not IsNothing(Ea.EntityList) Then
             For Each rtl As DoorLogEntity In Ea.EntityList

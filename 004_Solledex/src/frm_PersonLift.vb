@@ -69,11 +69,11 @@ Public Class frm_PersonLift
         End With
     End Sub
 
-    Public Sub LoadConfig() Implements Pool.IForm.LoadConfig
+    Public Sub LoadConfig()
 
     End Sub
 
-    Public Sub LoadData() Implements Pool.IForm.LoadData
+    Public Sub LoadData()
         Dim SelectedIndexs As New List(Of Integer)
         Dim SortedColumnIndex As Integer = -1
         ' Sort column and selected rows are saved before the data source is cleared, because
@@ -146,7 +146,7 @@ Public Class frm_PersonLift
     ''' A search always restarts at the first page and does not restore sort or selection. Refresh
     ''' uses this overload with an empty string, so it also returns to the unfiltered first page.
     ''' </summary>
-    Public Sub LoadData(ByVal FindStr As String) Implements Pool.IForm.LoadData
+    Public Sub LoadData(ByVal FindStr As String)
         DataGridView1.DataSource = Nothing
         Try
             Application.DoEvents()

@@ -11,7 +11,7 @@ Public Class frm_Roles
 
         LoadData()
     End Sub
-    Public Sub LoadData() Implements Pool.IForm.LoadData
+    Public Sub LoadData()
         Try
             Cursor = Cursors.WaitCursor
             ' Lets the wait cursor show before the role query blocks the UI thread.
@@ -102,7 +102,7 @@ Public Class frm_Roles
         LoadData()
     End Sub
 
-    Public Sub SetRight(ByVal Smc As Pool.AppAccession)
+    Public Sub SetRight(ByVal Smc As Pool.AppAccession) Implements Pool.IForm.SetRight
         If Not Smc.Read Then
             ' Without read rights the whole toolbar is disabled, including Refresh.
             ToolStrip1.Enabled = False

@@ -15,12 +15,12 @@ Public Class frm_SMSLog
         InitializeComponent()
         LogType = T
         Select Case T
-            Case DBData.SMSLog.TypeOfLog.SMSLog
-                Me.Tag = "715"
+            Case DBData.SMSLog.TypeOfLog.SMS
+                Me.Tag = "717"
                 MultiPageDatagridViewControl1 = New Pool.MultiPageDatagridviewControl(AddressOf DBStore.LoadSMSLogPage)
                 Me.Text = "短信发送日志"
-            Case DBData.SMSLog.TypeOfLog.EmailLog
-                Me.Tag = "716"
+            Case DBData.SMSLog.TypeOfLog.Email
+                Me.Tag = "718"
                 MultiPageDatagridViewControl1 = New Pool.MultiPageDatagridviewControl(AddressOf DBStore.LoadEmailLogPage)
                 Me.Text = "邮件发送日志"
             Case Else
@@ -44,7 +44,7 @@ Public Class frm_SMSLog
         btn_Query_Click(Nothing, Nothing)
     End Sub
 
-    Public Sub ini() Implements Pool.IForm.ini
+    Public Sub ini()
         Try
             DirectCast(MultiPageDatagridViewControl1, Control).Dock = DockStyle.Fill
             MultiPageDatagridViewControl1.AutoGenerateColumns = False
@@ -82,9 +82,9 @@ Public Class frm_SMSLog
 
                 ' For e-mail logs the Phone field holds the address.
                 Select Case LogType
-                    Case DBData.SMSLog.TypeOfLog.SMSLog
+                    Case DBData.SMSLog.TypeOfLog.SMS
                         .Columns("Phone").HeaderText = "电话号码"
-                    Case DBData.SMSLog.TypeOfLog.EmailLog
+                    Case DBData.SMSLog.TypeOfLog.Email
                         .Columns("Phone").HeaderText = "邮件地址"
 
                 End Select

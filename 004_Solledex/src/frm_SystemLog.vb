@@ -68,7 +68,7 @@ Public Class frm_SystemLog
         End Try
     End Sub
 
-    Sub LoadData(Optional ByVal FindStr As String = "") Implements IForm.LoadData
+    Sub LoadData(Optional ByVal FindStr As String = "")
         Try
             Cursor = Cursors.WaitCursor
             Application.DoEvents()

@@ -342,17 +342,17 @@ Partial Public Class frm_TerminalAndDoor
 
         ' Each reply carries one parameter, so only the fields for that parameter are filled.
         Select Case ent.DORTAVOParameter
-            Case ConfigureSystemParameterRequest.ParameterType.IPAddress
+            Case ConfigureSystemParameterRequest.ParameterType.SEMACIPAddress
                 txt_DortavoIPAddress.Text = ent.DortavoIPAddress
-            Case ConfigureSystemParameterRequest.ParameterType.SubnetMask
+            Case ConfigureSystemParameterRequest.ParameterType.DORTAVOSubnetMask
                 txt_DortavoSubnetMask.Text = ent.DortavoSubnetMask
-            Case ConfigureSystemParameterRequest.ParameterType.Gateway
+            Case ConfigureSystemParameterRequest.ParameterType.DORTAVOGateway
                 txt_DortavoGateway.Text = ent.DortavoGateway
-            Case ConfigureSystemParameterRequest.ParameterType.DNS
+            Case ConfigureSystemParameterRequest.ParameterType.SEMACDNSServer
                 txt_DortavoDNS.Text = ent.DortavoDNS
             Case ConfigureSystemParameterRequest.ParameterType.SoftwareIPAddress
                 txt_SoftIPAddress.Text = ent.SoftwareIPAddress
-            Case ConfigureSystemParameterRequest.ParameterType.ListenPort
+            Case ConfigureSystemParameterRequest.ParameterType.ListenPortNumber
                 txt_ListenPort.Text = ent.ListenPort
             Case ConfigureSystemParameterRequest.ParameterType.AntiPassBack
                 cbo_AntiPassBack.SelectedIndex = ent.AntiPassBack
@@ -360,7 +360,7 @@ Partial Public Class frm_TerminalAndDoor
             Case ConfigureSystemParameterRequest.ParameterType.AntiDuress
                 cbo_AntiDuress.SelectedIndex = ent.AntiDuress
                 txt_AntiDuress_Password.Text = ent.AntiDuressPassword
-            Case ConfigureSystemParameterRequest.ParameterType.NextDortavoIP
+            Case ConfigureSystemParameterRequest.ParameterType.NextSEMACIP
                 txt_NextDortavoIP.Text = ent.NextDortavoIP
             Case ConfigureSystemParameterRequest.ParameterType.WebManagementPort
                 txt_WebManagementPort.Text = ent.WebManagementPort
@@ -411,7 +411,7 @@ Partial Public Class frm_TerminalAndDoor
                         req.Value = CStr(cbo_AntiDuress.SelectedIndex) & "|" & txt_AntiDuress_Password.Text.Trim
                     Case ConfigureSystemParameterRequest.ParameterType.AntiPassBack
                         req.Value = CStr(cbo_AntiPassBack.SelectedIndex) & "|" & txt_AntiPassBack_Time.Text.Trim
-                    Case ConfigureSystemParameterRequest.ParameterType.NextDortavoIP
+                    Case ConfigureSystemParameterRequest.ParameterType.NextSEMACIP
                         req.Value = txt_NextDortavoIP.Text.Trim
                     Case Else
                         Continue For
@@ -421,7 +421,7 @@ Partial Public Class frm_TerminalAndDoor
             Next
 
             ' UpdateEEPROM is added last, after all the parameter writes.
-            Dim Ear0 As New Request.ConfigureSystemParameterRequest(CurrentTid, ConfigureSystemParameterRequest.ParameterType.UpdateEEPROM)
+            Dim Ear0 As New Request.ConfigureSystemParameterRequest(CurrentTid, ConfigureSystemParameterRequest.ParameterType.SaveConfiguration)
             Dim Ea As New Service.ExecuteArgz(CurrentChID, Ear0)
             ExecuteArgzs.Add(Ea)
 

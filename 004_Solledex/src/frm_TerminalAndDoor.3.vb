@@ -96,31 +96,31 @@ Partial Public Class frm_TerminalAndDoor
                 ' combos must list zones in the same order as Zonelst. With no selection, the
                 ' index is -1 and Zonelst throws; the Catch reports it after the database is
                 ' already saved.
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.首张合法卡时间, Zonelst(cbo_FirstSpecifiedCardINTimeZoneIndex.SelectedIndex), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.FirstAdminCardInTimeZone, Zonelst(cbo_FirstSpecifiedCardINTimeZoneIndex.SelectedIndex), 0))
                 ' The second value is the type combo's SelectedIndex. Parameters with no second
                 ' value send 0.
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.多卡_卡加管理密码, Zonelst(cbo_MultipleBadgeAndAdminPasswordTimeZoneIndex.SelectedIndex), cbo_MultipleBadgeAndAdminPasswordTimeZoneIndex_Type.SelectedIndex))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.多卡_卡加个人密码, Zonelst(cbo_MultipleBadgeAndPersonalPasswordTimeZoneIndex.SelectedIndex), cbo_MultipleBadgeAndPersonalPasswordTimeZoneIndex_Type.SelectedIndex))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.多卡_Normal卡, Zonelst(cbo_MultipleBadgeTimeZoneIndex.SelectedIndex), cbo_MultipleBadgeTimeZoneIndex_Type.SelectedIndex))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.卡加管理密码, Zonelst(cbo_CardAndAdminPasswordTimeZoneIndex.SelectedIndex), 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.管理密码, Zonelst(cbo_AdminPasswordTimeZoneIndex.SelectedIndex), 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.卡加个人密码, Zonelst(cbo_CardAndPersonalPasswordTimeZoneIndex.SelectedIndex), 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.通用密码, Zonelst(cbo_CommonPasswordTimeZoneIndex.SelectedIndex), 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.单卡, Zonelst(cbo_CardOnlyTimeZoneIndex.SelectedIndex), 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.卡或通用密码, Zonelst(cbo_CardOrCommonPasswordTimeZoneIndex.SelectedIndex), 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.开锁时间段, Zonelst(cbo_LockReleaseTimeZoneIndex.SelectedIndex), cbo_LockReleaseTimeZoneIndex_AfterFirstCardNeeded.SelectedIndex))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.出门按钮时间段, Zonelst(cbo_ExitButtonTimeZoneIndex.SelectedIndex), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.MultipleBadgeAndAdminPasswordTimeZone, Zonelst(cbo_MultipleBadgeAndAdminPasswordTimeZoneIndex.SelectedIndex), cbo_MultipleBadgeAndAdminPasswordTimeZoneIndex_Type.SelectedIndex))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.MultipleBadgeAndPersonalPasswordTimeZone, Zonelst(cbo_MultipleBadgeAndPersonalPasswordTimeZoneIndex.SelectedIndex), cbo_MultipleBadgeAndPersonalPasswordTimeZoneIndex_Type.SelectedIndex))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.MultipleBadgeTimeZone, Zonelst(cbo_MultipleBadgeTimeZoneIndex.SelectedIndex), cbo_MultipleBadgeTimeZoneIndex_Type.SelectedIndex))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.CardAndAdminPasswordTimeZone, Zonelst(cbo_CardAndAdminPasswordTimeZoneIndex.SelectedIndex), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.AdminPasswordTimeZone, Zonelst(cbo_AdminPasswordTimeZoneIndex.SelectedIndex), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.CardAndPersonalPasswordTimeZone, Zonelst(cbo_CardAndPersonalPasswordTimeZoneIndex.SelectedIndex), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.CommonPasswordTimeZone, Zonelst(cbo_CommonPasswordTimeZoneIndex.SelectedIndex), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.CardOnlyTimeZone, Zonelst(cbo_CardOnlyTimeZoneIndex.SelectedIndex), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.CardOrCommonPasswordTimeZone, Zonelst(cbo_CardOrCommonPasswordTimeZoneIndex.SelectedIndex), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.LockReleaseTimeZone, Zonelst(cbo_LockReleaseTimeZoneIndex.SelectedIndex), cbo_LockReleaseTimeZoneIndex_AfterFirstCardNeeded.SelectedIndex))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.ExitButtonTimeZone, Zonelst(cbo_ExitButtonTimeZoneIndex.SelectedIndex), 0))
                 ' The IN level goes in the first value and the OUT level in the second. Decimal
                 ' values are rounded to Int32.
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.反潜控制, Convert.ToInt32(nup_AntiPassBackINLevel.Value), Convert.ToInt32(nup_AntiPassBackOutLevel.Value)))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.AntiPassBack, Convert.ToInt32(nup_AntiPassBackINLevel.Value), Convert.ToInt32(nup_AntiPassBackOutLevel.Value)))
                 ' For these settings the combo's SelectedIndex is sent as the value itself, so the
                 ' order of the combo items is the controller encoding.
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.双门互锁, cbo_DualInterlockingChecking.SelectedIndex, 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.远程授权开锁, cbo_RemoteGrantNeeded.SelectedIndex, 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.开锁时间, Convert.ToInt32(nup_LockReleaseTime.Value), 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.门开延时, Convert.ToInt32(nup_DoorOpenDelayTime.Value), 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.存取记录记录, cbo_AccessLogRecord.SelectedIndex, 0))
-                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.门磁检测模式, cbo_DoorSensorMode.SelectedIndex, 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.DualInterlockingChecking, cbo_DualInterlockingChecking.SelectedIndex, 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.RemoteGrantNeeded, cbo_RemoteGrantNeeded.SelectedIndex, 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.LockReleaseTime, Convert.ToInt32(nup_LockReleaseTime.Value), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.DoorOpenDelayTime, Convert.ToInt32(nup_DoorOpenDelayTime.Value), 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.AccessLogRecord, cbo_AccessLogRecord.SelectedIndex, 0))
+                para.Add(New TaldaLia.Request.DoorSettingRequest.DoorPara(TaldaLia.Request.DoorSettingRequest.ParameterType.DoorSensorMode, cbo_DoorSensorMode.SelectedIndex, 0))
                 ' The request targets the controller by CurrentTid and the door by
                 ' CurrentDoorIndex, not by the cmbDoorIndex value written to the database above.
                 Dim req As New Request.DoorSettingRequest(CurrentTid, CurrentDoorIndex, para)

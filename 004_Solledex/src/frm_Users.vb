@@ -47,7 +47,7 @@ Public Class frm_Users
         Dim sObj As frm_Users_Add
         sObj = New frm_Users_Add
         sObj.IsAdd = True
-        AddHandler sObj.OnRefresh, AddressOf Me.LoadData
+        AddHandler sObj.OnRefreshEvent, AddressOf Me.LoadData
         sObj.ShowDialog()
     End Sub
 
