@@ -55,6 +55,7 @@ End Class
 
 Public Class Engine
     Private Shared ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
+    Private Const GetDate = "strftime('%Y-%m-%d %H:%M:%f','now','localtime')"
     Private Shared ReadOnly CanonRx As New Regex("^\d{4}-\d\d-\d\d \d\d:\d\d:\d\d\.\d{3}$")
     Private Shared ReadOnly Starts As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {
         "SELECT", "INSERT", "UPDATE", "DELETE", "DECLARE", "SET", "IF", "ELSE", "BEGIN", "END", "DROP", "TRUNCATE",
@@ -64,6 +65,7 @@ Public Class Engine
     Private vars As Dictionary(Of String, Object)
     Private ReadOnly used As New HashSet(Of String)
     Private dateCols As HashSet(Of String)
+    Private ReadOnly varTypes As New Dictionary(Of String, String)   ' DECLAREd type of a variable, as a declared column type
     Public Database As String
     Public ReadOnly Out As New List(Of Object)           ' per statement: a Result, or the rows a DML statement touched
 
@@ -123,6 +125,7 @@ Public Class Engine
     ' ---- batches ----
     Public Sub Run(sql As String, variables As Dictionary(Of String, Object))
         Out.Clear()
+        varTypes.Clear()
         vars = variables
         Dim list = Split(Tokenize(sql)), i = 0
         While i < list.Count
@@ -162,8 +165,10 @@ Public Class Engine
                 Out.Add(CLng(Exe(Rw(t, 0, t.Count))))
             Case "DECLARE"
                 For Each r In Commas(t, 1, n)
-                    Dim eq = Find(t, "=", r.Item1, r.Item2)
-                    vars(t(r.Item1).Text.ToLowerInvariant()) = If(eq < 0, DBNull.Value, Eval(t, eq + 1, r.Item2))
+                    Dim eq = Find(t, "=", r.Item1, r.Item2), type = t(r.Item1 + 1).Text.ToLowerInvariant()
+                    If type = "decimal" OrElse type = "numeric" Then type &= If(r.Item1 + 2 < r.Item2 AndAlso t(r.Item1 + 2).O("("), "_" & Txt(t, r.Item1 + 3, r.Item1 + 6).Replace(",", "_"), "_18_0")
+                    varTypes(Name(t(r.Item1))) = type & " var"
+                    vars(Name(t(r.Item1))) = If(eq < 0, DBNull.Value, Eval(t, eq + 1, r.Item2))
                 Next
             Case "SET"                                           ' SET @v = expr; session options are accepted as they are
                 If t(1).Kind = "v"c Then vars(Name(t(1))) = Eval(t, 3, n)
@@ -181,7 +186,7 @@ Public Class Engine
             Case "ALTER"
                 If t(1).W("TABLE") AndAlso n > 4 AndAlso t(3).W("ADD") AndAlso Not t(4).W("CONSTRAINT") Then
                     For Each r In Commas(t, 4, n)
-                        Exe("ALTER TABLE " & Q(t(2).Text) & " ADD COLUMN " & Column(t, r.Item1, r.Item2))
+                        Exe("ALTER TABLE " & Q(t(2).Text) & " ADD COLUMN " & Column(t, r.Item1, r.Item2, True))
                     Next
                     Triggers(t(2).Text)
                 Else
@@ -243,7 +248,7 @@ Public Class Engine
                     End While
                     defs.Add(Rw(t, r.Item1, e))
                 Else
-                    defs.Add(Column(t, r.Item1, r.Item2))
+                    defs.Add(Column(t, r.Item1, r.Item2, False))
                 End If
             Next
             Exe("CREATE TABLE " & Q(t(2).Text) & " (" & String.Join(", ", defs) & ")")
@@ -261,7 +266,7 @@ Public Class Engine
     End Sub
 
     ' A column definition of CREATE TABLE / ALTER TABLE ADD, its T-SQL type kept in the declared type.
-    Private Function Column(t As List(Of Tok), a As Integer, b As Integer) As String
+    Private Function Column(t As List(Of Tok), a As Integer, b As Integer, alter As Boolean) As String
         Dim type = t(a + 1).Text.ToLowerInvariant(), args = "", i = a + 2, identity = False, rest As New List(Of Tok)
         If i < b AndAlso t(i).O("(") Then
             args = Txt(t, i + 1, Match(t, i))
@@ -283,22 +288,29 @@ Public Class Engine
             End If
             i += 1
         End While
+        ' SQLite adds no column with DEFAULT (getdate()) to a table; the insert trigger fills it in instead
+        Dim d = rest.FindIndex(Function(k) k.W("DEFAULT")), now = alter AndAlso d >= 0 AndAlso rest.Skip(d).Any(Function(k) k.W("GETDATE"))
+        If now Then
+            rest.RemoveRange(d, If(rest(d + 1).O("("), Match(rest, d + 1), d + 1) - d + 1)
+            If d >= 2 AndAlso rest(d - 2).W("CONSTRAINT") Then rest.RemoveRange(d - 2, 2)
+        End If
         Dim aff = Affinity(type)
         If type = "decimal" OrElse type = "numeric" Then
             Dim ps = (args & ",0").Split(","c)
             type &= "_" & If(ps(0) = "", "18", ps(0)) & "_" & ps(1)
         End If
-        Return Q(t(a).Text) & " " & type & " " & If(identity, "int identity", aff) &
+        Return Q(t(a).Text) & " " & type & " " & If(identity, "int identity", aff) & If(now, " now", "") &
             If(aff = "text" AndAlso Not IsDateType(type), " COLLATE NOCASE ", " ") & Rw(rest, 0, rest.Count)
     End Function
 
     ' Triggers that give identity columns their value and bring text written into datetime columns to one form.
     Private Sub Triggers(table As String)
-        Dim sets As New List(Of String), dates As New List(Of String)
+        Dim sets As New List(Of String), dates As New List(Of String), nows As New List(Of String)
         Using rd = Cmd("SELECT name, type FROM pragma_table_info(" & New Tok("s"c, table).Sql() & ")").ExecuteReader()
             While rd.Read()
                 If rd.GetString(1).EndsWith(" identity") Then sets.Add(Q(rd.GetString(0)) & "=new.rowid")
                 If IsDateType(rd.GetString(1).Split(" "c)(0)) Then dates.Add(Q(rd.GetString(0)) & "=tsql_date(" & Q(rd.GetString(0)) & ")")
+                If rd.GetString(1).EndsWith(" now") Then nows.Add(Q(rd.GetString(0)) & "=ifnull(tsql_date(" & Q(rd.GetString(0)) & ")," & GetDate & ")")
             End While
         End Using
         For Each kind In {"INSERT", "UPDATE"}
@@ -306,6 +318,7 @@ Public Class Engine
             Exe("DROP TRIGGER IF EXISTS " & name)
             If kind = "UPDATE" Then sets.Clear()
             sets.AddRange(dates)
+            If kind = "INSERT" Then sets.AddRange(nows)          ' the rightmost of two settings of a column wins
             If sets.Count > 0 Then Exe("CREATE TRIGGER " & name & " AFTER " & kind & " ON " & Q(table) & " BEGIN UPDATE " & Q(table) &
                                        " SET " & String.Join(",", sets) & " WHERE rowid=new.rowid; END")
         Next
@@ -382,8 +395,8 @@ Public Class Engine
             r.Names = New String(n - 1) {} : r.Types = New String(n - 1) {}
             For i = 0 To n - 1
                 r.Names(i) = rd.GetName(i)
+                decl(i) = If(varTypes.ContainsKey(r.Names(i)), varTypes(r.Names(i)), If(r.Names(i) = "last_insert_rowid()", "numeric_38_0 id", rd.GetDataTypeName(i)))
                 If r.Names(i) = "" OrElse r.Names(i).IndexOfAny({"("c, " "c}) >= 0 OrElse "@'-0123456789".Contains(r.Names(i)(0)) Then r.Names(i) = ""
-                decl(i) = rd.GetDataTypeName(i)
             Next
             While rd.Read()
                 Dim row(n - 1) As Object
@@ -548,7 +561,7 @@ Public Class Engine
                     used.Add(Name(k)) : sb.Add(Name(k))
                 End If
                 i += 1
-            ElseIf k.O("+") AndAlso (IsText(t, i - 1, a, b) OrElse IsText(t, i + 1, a, b)) Then
+            ElseIf k.O("+") AndAlso i > a AndAlso i + 1 < b AndAlso (IsText(t, i - 1) OrElse IsText(t, i + 1)) AndAlso t(i - 1).Kind <> "n"c AndAlso t(i + 1).Kind <> "n"c Then
                 sb.Add("||") : i += 1
             ElseIf k.Kind = "s"c AndAlso DateSide(t, i, a, b) Then
                 sb.Add("'" & Canon(ToDate(k.Text)) & "'") : i += 1
@@ -566,7 +579,7 @@ Public Class Engine
     Private Function Func(name As String, t As List(Of Tok), a As Integer, e As Integer) As String
         Dim c = Find(t, ",", a, e)
         Select Case name.ToUpperInvariant()
-            Case "GETDATE" : Return "strftime('%Y-%m-%d %H:%M:%f','now','localtime')"
+            Case "GETDATE" : Return GetDate
             Case "ISNULL" : Return "ifnull(" & Rw(t, a, e) & ")"
             Case "SCOPE_IDENTITY" : Return "last_insert_rowid()"
             Case "LEFT", "RIGHT" : Return "tsql_" & name.ToLowerInvariant() & "(" & Rw(t, a, e) & ")"
@@ -582,8 +595,8 @@ Public Class Engine
         Return Nothing
     End Function
 
-    Private Function IsText(t As List(Of Tok), i As Integer, a As Integer, b As Integer) As Boolean
-        Return i >= a AndAlso i < b AndAlso (t(i).Kind = "s"c OrElse (t(i).Kind = "v"c AndAlso vars.ContainsKey(Name(t(i))) AndAlso TypeOf vars(Name(t(i))) Is String))
+    Private Function IsText(t As List(Of Tok), i As Integer) As Boolean
+        Return (t(i).Kind = "s"c OrElse (t(i).Kind = "v"c AndAlso vars.ContainsKey(Name(t(i))) AndAlso TypeOf vars(Name(t(i))) Is String))
     End Function
 
     ' A date written as text and compared with a datetime column: brought to the form the column holds.
