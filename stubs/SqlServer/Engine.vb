@@ -86,7 +86,7 @@ Public Class Engine
         Close()
         conn = New SqliteConnection("Data Source=" & file & ";Pooling=False;Default Timeout=60")
         conn.Open()
-        conn.CreateFunction(Of Object, Object)("tsql_date", Function(v) If(ParseDate(v, Nothing), Canon(ToDate(v)), v), True)
+        conn.CreateFunction(Of Object, Object)("tsql_date", Function(v) If(TypeOf v Is String, Canon(If(CStr(v).Trim() = "", New DateTime(1900, 1, 1), ToDate(v))), v), True)
         conn.CreateFunction(Of String, Object, Object, Object)("datediff", AddressOf DateDiff, True)
         conn.CreateFunction(Of Object)("tsql_convert", AddressOf ConvertTo, True)
         conn.CreateFunction(Of Object, Object)("len", Function(v) If(v Is Nothing OrElse v Is DBNull.Value, Nothing, CObj(CLng(ToText(v).TrimEnd(" "c).Length))), True)
@@ -221,6 +221,11 @@ Public Class Engine
         End While
         Dim r = Query(Rw(t, 0, t.Count))
         If targets.Count = 0 Then
+            For Each row In r.Rows                               ' converted before anything is sent: a value that does not convert is an error
+                For i = 0 To row.Length - 1
+                    If row(i) IsNot DBNull.Value Then row(i) = Typed(r.Types(i), row(i))
+                Next
+            Next
             Out.Add(r)
         ElseIf r.Rows.Count > 0 Then
             For k = 0 To targets.Count - 1
@@ -437,8 +442,20 @@ Public Class Engine
         Return If(dbl, "float", If(big, "bigint", "int"))
     End Function
 
+    ' A value as the TDS writer sends the column type: Long, Boolean, Double, DateTime, Byte() or String.
+    Private Shared Function Typed(type As String, v As Object) As Object
+        Select Case type
+            Case "tinyint", "smallint", "int", "bigint" : Return ToLong(v)
+            Case "bit" : Return If(TypeOf v Is String AndAlso Not IsNumeric(v), Boolean.Parse(CStr(v)), ToDouble(v) <> 0)
+            Case "datetime" : Return ToDate(v)
+            Case "varbinary" : Return If(TryCast(v, Byte()), Encoding.Unicode.GetBytes(ToText(v)))
+            Case "nvarchar" : Return ToText(v)
+        End Select
+        Return ToDouble(v)
+    End Function
+
     ' ---- T-SQL text: tokens, statements, rewriting ----
-    Public Shared Function Tokenize(sql As String) As List(Of Tok)
+    Private Shared Function Tokenize(sql As String) As List(Of Tok)
         Dim r As New List(Of Tok), i = 0, n = sql.Length
         While i < n
             Dim c = sql(i), s = i
@@ -681,7 +698,7 @@ Public Class Engine
     Private Shared ReadOnly Formats As String() = {"yyyy-MM-dd HH:mm:ss.fff", "yyyyMMdd", "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss",
         "yyyy-MM-dd HH:mm", "yyyy-MM-ddTHH:mm:ss", "yyyyMMdd HH:mm:ss", "yyyy/M/d", "yyyy/M/d H:mm:ss"}
 
-    Public Shared Function ParseDate(v As Object, ByRef d As DateTime) As Boolean
+    Private Shared Function ParseDate(v As Object, ByRef d As DateTime) As Boolean
         Dim s = TryCast(v, String)
         If s Is Nothing Then Return False
         s = s.Trim()
@@ -693,25 +710,21 @@ Public Class Engine
         Return d.ToString("yyyy-MM-dd HH:mm:ss.fff", Inv)
     End Function
 
-    Public Shared Function ToDate(v As Object) As DateTime
+    Private Shared Function ToDate(v As Object) As DateTime
         Dim d As DateTime
         If ParseDate(v, d) Then Return d
         Throw New SqlError(241, "Conversion failed when converting date and/or time from character string.")
     End Function
 
-    Public Shared Function ToDouble(v As Object) As Double
+    Private Shared Function ToDouble(v As Object) As Double
         Return If(TypeOf v Is String, Double.Parse(CStr(v), Inv), Convert.ToDouble(v, Inv))
     End Function
 
-    Public Shared Function ToLong(v As Object) As Long
+    Private Shared Function ToLong(v As Object) As Long
         Return CLng(Math.Truncate(ToDouble(v)))
     End Function
 
-    Public Shared Function ToBool(v As Object) As Boolean
-        Return If(TypeOf v Is String AndAlso Not IsNumeric(v), Boolean.Parse(CStr(v)), ToDouble(v) <> 0)
-    End Function
-
-    Public Shared Function ToText(v As Object) As String
+    Private Shared Function ToText(v As Object) As String
         Return Convert.ToString(v, Inv)
     End Function
 

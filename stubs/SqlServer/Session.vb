@@ -291,28 +291,27 @@ Public Class Session
             Return
         End If
         Select Case t
-            Case "tinyint" : w.Write(CByte(1)) : w.Write(CByte(Engine.ToLong(v)))
-            Case "smallint" : w.Write(CByte(2)) : w.Write(CShort(Engine.ToLong(v)))
-            Case "int" : w.Write(CByte(4)) : w.Write(CInt(Engine.ToLong(v)))
-            Case "bigint" : w.Write(CByte(8)) : w.Write(Engine.ToLong(v))
-            Case "bit" : w.Write(CByte(1)) : w.Write(CByte(If(Engine.ToBool(v), 1, 0)))
-            Case "real" : w.Write(CByte(4)) : w.Write(CSng(Engine.ToDouble(v)))
-            Case "float" : w.Write(CByte(8)) : w.Write(Engine.ToDouble(v))
+            Case "tinyint" : w.Write(CByte(1)) : w.Write(CByte(v))
+            Case "smallint" : w.Write(CByte(2)) : w.Write(CShort(v))
+            Case "int" : w.Write(CByte(4)) : w.Write(CInt(v))
+            Case "bigint" : w.Write(CByte(8)) : w.Write(CLng(v))
+            Case "bit" : w.Write(CByte(1)) : w.Write(CByte(If(CBool(v), 1, 0)))
+            Case "real" : w.Write(CByte(4)) : w.Write(CSng(v))
+            Case "float" : w.Write(CByte(8)) : w.Write(CDbl(v))
             Case "money"
-                Dim n = CLng(Math.Round(CDec(Engine.ToDouble(v)) * 10000D))
+                Dim n = CLng(Math.Round(CDec(v) * 10000D))
                 w.Write(CByte(8)) : w.Write(CInt(n >> 32)) : w.Write(CUInt(n And &HFFFFFFFFL))
             Case "datetime"
-                Dim d = Engine.ToDate(v), day0 As New DateTime(1900, 1, 1)
+                Dim d = CDate(v), day0 As New DateTime(1900, 1, 1)
                 w.Write(CByte(8)) : w.Write(CInt((d.Date - day0).TotalDays))
                 w.Write(CUInt(Math.Round(d.TimeOfDay.TotalMilliseconds * 0.3)))
             Case "nvarchar", "varbinary"
-                Dim b = If(t = "varbinary", TryCast(v, Byte()), Nothing)
-                If b Is Nothing Then b = Encoding.Unicode.GetBytes(Engine.ToText(v))
+                Dim b = If(t = "varbinary", CType(v, Byte()), Encoding.Unicode.GetBytes(CStr(v)))
                 w.Write(CLng(b.Length))
                 If b.Length > 0 Then w.Write(b.Length) : w.Write(b)
                 w.Write(0)
             Case Else
-                Dim scale = CInt(t.Split("_"c)(2)), d = Math.Round(CDec(Engine.ToDouble(v)), scale, MidpointRounding.AwayFromZero)
+                Dim scale = CInt(t.Split("_"c)(2)), d = Math.Round(CDec(v), scale, MidpointRounding.AwayFromZero)
                 Dim bits = Decimal.GetBits(Decimal.Truncate(Math.Abs(d) * CDec(Math.Pow(10, scale))))
                 w.Write(CByte(17)) : w.Write(CByte(If(d < 0, 0, 1)))
                 w.Write(bits(0)) : w.Write(bits(1)) : w.Write(bits(2)) : w.Write(0)
