@@ -4,11 +4,14 @@ Imports System.Net.Sockets
 
 ''' <summary>
 ''' Starts the SQL Server stand-in (stubs/SqlServer, built with the solution) on a free 127.0.0.1 port with a
-''' fresh data folder, and stops it afterwards. Tests that share it join the "SqlServer" collection.
+''' fresh data folder, creates the program's database there, writes the settings file's Connection/* nodes
+''' that point the program at it (a SQL login), and stops it afterwards. Tests that share it join the
+''' "SqlServer" collection.
 ''' </summary>
 Public Class SqlServerFixture
     Implements IDisposable
 
+    Public Const Database As String = "Solledex"
     Public ReadOnly Port As Integer
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "sqlserver-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly Server As Process
@@ -25,16 +28,31 @@ Public Class SqlServerFixture
         Port = CType(Free.LocalEndpoint, IPEndPoint).Port
         Free.Stop()
         Server = Process.Start(New ProcessStartInfo("dotnet", """" & Dll & """ " & Port & " """ & Folder & """") With {.UseShellExecute = False})
+        Dim Started As Boolean = False
         For i = 1 To 300
             Try
                 Using c As New TcpClient("127.0.0.1", Port)
                 End Using
-                Return
+                Started = True
+                Exit For
             Catch ex As SocketException
                 Threading.Thread.Sleep(100)
             End Try
         Next
-        Throw New TimeoutException("the SQL Server stand-in did not start")
+        If Not Started Then Throw New TimeoutException("the SQL Server stand-in did not start")
+        Using Conn As New SqlClient.SqlConnection(ConnectionString()), Cmd As SqlClient.SqlCommand = Conn.CreateCommand
+            Conn.Open()
+            Cmd.CommandText = "CREATE DATABASE [" & Database & "]"
+            Cmd.ExecuteNonQuery()
+        End Using
+        PointProgramAt("127.0.0.1," & Port)
+    End Sub
+
+    ''' <summary>The Connection/* nodes as frm_DatabaseConnection writes them.</summary>
+    Public Shared Sub PointProgramAt(ByVal ServerName As String)
+        Pool.Func.WriteConfig(New Dictionary(Of String, String) From {
+            {"DBType", "3"}, {"ServerName", ServerName}, {"DatabaseName", Database}, {"IsNT", "0"},
+            {"Account", "sa"}, {"Password", Pool.Encrypt.EncryptString("sa")}}, "Connection")
     End Sub
 
     ''' <summary>A SQL login connection string in the program's own form.</summary>
