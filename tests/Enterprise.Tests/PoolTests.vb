@@ -67,6 +67,7 @@ End Class
 ''' <summary>
 ''' Pool's EventCenter between TaldaLia's listener (with stubs/Terminal) and the program.
 ''' </summary>
+<Collection("SqlServer")>
 Public Class EventCenterTests
     Implements IClassFixture(Of TerminalFixture)
 

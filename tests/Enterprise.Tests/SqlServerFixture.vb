@@ -3,6 +3,8 @@ Imports System.Net
 Imports System.Net.Sockets
 
 ''' <summary>
+''' Tests of the program's own wiring run in this collection: Pool's EventCenter reads the database
+''' on every real-time log, so the listener's tests need it running too.
 ''' Starts the SQL Server stand-in (stubs/SqlServer, built with the solution) on a free 127.0.0.1 port with a
 ''' fresh data folder, creates the program's database there, writes the settings file's Connection/* nodes
 ''' that point the program at it (a SQL login), and stops it afterwards. Tests that share it join the

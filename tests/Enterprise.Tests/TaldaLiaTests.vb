@@ -66,6 +66,7 @@ Public Class TerminalFixture
     End Sub
 End Class
 
+<Collection("SqlServer")>
 Public Class TaldaLiaTests
     Implements IClassFixture(Of TerminalFixture)
 
