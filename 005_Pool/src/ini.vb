@@ -6,5 +6,11 @@ Public Class ini
     Public Shared Sub DoIni()
         EventCenter.Hook()
         Tools.UpdateImageSize()
+        Try
+            SMSCenter.UpdateSetting()
+            MailCenter.UpdateSetting()
+        Catch ex As Exception
+            Func.WriteLog("ini.DoIni", ex.Message)
+        End Try
     End Sub
 End Class
