@@ -243,7 +243,7 @@ Skip:
                 If spCtr.TerminalID <> En.TerminalID Then Continue For
 
                 If spCtr.TerminalID = En.TerminalID Then
-                    spCtr.SetImage(DoorStatusEntity.BF50AliveType.Modern, DoorStatusEntity.AliveStatus.Sleep)
+                    spCtr.SetImage(LightControl.BF50AliveType.Modern, LightControl.AliveStatus.Sleep)
                 End If
             Next
 
@@ -322,7 +322,7 @@ Skip:
                     For Each MainMapPointRow As DataRow In mapPointTable.Rows
                         If MainMapPointRow("MapID") <> MapID Then Continue For
 
-                        Dim door As New LightControl(IIf(IsRemoteControl, LightControl.EditMode.RemoteControl, LightControl.EditMode.None), DoorStatusEntity.BF50AliveType.Classic)
+                        Dim door As New LightControl(IIf(IsRemoteControl, LightControl.EditMode.RemoteControl, LightControl.EditMode.None), LightControl.BF50AliveType.Classic)
                         door.DoorID = MainMapPointRow("DoorID")
                         ' Stored coordinates are in image pixels. OriginalX and OriginalY keep
                         ' them unscaled so they can be scaled again on resize.
@@ -407,7 +407,7 @@ Skip:
         For Each ctr As Control In Pic_MainMap.Controls
             If Not (TypeOf ctr Is LightControl) Then Continue For
             Dim osp As LightControl = ctr
-            door = New LightControl(LightControl.EditMode.Edit, DoorStatusEntity.BF50AliveType.Classic)
+            door = New LightControl(LightControl.EditMode.Edit, LightControl.BF50AliveType.Classic)
             door.DoorID = osp.DoorID
             door.Cursor = Cursors.Default
             door.X = osp.OriginalX

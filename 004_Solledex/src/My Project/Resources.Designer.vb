@@ -142,6 +142,18 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property LightClassic() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("LightClassic", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property LightModern() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("LightModern", resourceCulture), System.Drawing.Bitmap)
+            End Get
+        End Property
+
         Friend ReadOnly Property Mail() As System.Drawing.Bitmap
             Get
                 Return CType(ResourceManager.GetObject("Mail", resourceCulture), System.Drawing.Bitmap)
