@@ -32,6 +32,7 @@ Partial Class LightControl
         'pic_Image
         '
         Me.pic_Image.Location = New System.Drawing.Point(0, 0)
+        Me.pic_Image.Margin = New System.Windows.Forms.Padding(0)
         Me.pic_Image.Name = "pic_Image"
         Me.pic_Image.Size = New System.Drawing.Size(24, 24)
         Me.pic_Image.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
