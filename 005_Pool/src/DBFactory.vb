@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 ''' The connection to the program's SQL Server database, as frm_DatabaseConnection sets it in the
 ''' Connection/* settings.
 ''' </summary>
-Public Class DBFactory
+Partial Public Class DBFactory
     ''' <summary>
     ''' Windows authentication when Connection/IsNT is "1" or missing, else the SQL login with the
     ''' password stored by Encrypt.EncryptString. A missing database name means DefaultDBName.

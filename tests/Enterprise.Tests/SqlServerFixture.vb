@@ -6,8 +6,9 @@ Imports System.Net.Sockets
 ''' Tests of the program's own wiring run in this collection: Pool's EventCenter reads the database
 ''' on every real-time log, so the listener's tests need it running too.
 ''' Starts the SQL Server stand-in (stubs/SqlServer, built with the solution) on a free 127.0.0.1 port with a
-''' fresh data folder, creates the program's database there, writes the settings file's Connection/* nodes
-''' that point the program at it (a SQL login), and stops it afterwards. Tests that share it join the
+''' fresh data folder, creates the program's database there the way frm_DatabaseConnection does (CREATE DATABASE
+''' on master, then Pool.DBFactory.CreateDatabase on the same command), writes the settings file's Connection/*
+''' nodes that point the program at it (a SQL login), and stops it afterwards. Tests that share it join the
 ''' "SqlServer" collection.
 ''' </summary>
 Public Class SqlServerFixture
@@ -46,6 +47,7 @@ Public Class SqlServerFixture
             Conn.Open()
             Cmd.CommandText = "CREATE DATABASE [" & Database & "]"
             Cmd.ExecuteNonQuery()
+            Pool.DBFactory.CreateDatabase(Database, Cmd)
         End Using
         PointProgramAt("127.0.0.1," & Port)
     End Sub
