@@ -1,3 +1,4 @@
+Imports System.Data
 Imports Pool
 
 ''' <summary>
@@ -65,6 +66,49 @@ Public Class PoolTests
 End Class
 
 ''' <summary>
+''' Pool's database helpers on the SQL Server stand-in: the operation log and DBCommon.
+''' </summary>
+<Collection("SqlServer")>
+Public Class PoolDatabaseTests
+    Private ReadOnly Server As SqlServerFixture
+
+    Public Sub New(ByVal Server As SqlServerFixture)
+        Me.Server = Server
+    End Sub
+
+    <Fact>
+    Public Sub WriteLog_LeavesARowWithOperatorAndTime_AndNeverThrowsWithTheDatabaseDown()
+        Dim Detail As String = "日志" & Now.Ticks
+        Func.UserName = "操作员"
+        Func.WriteLog("测试", Detail)
+        Using Tbl As DataTable = DBCommon.GetDatatable("select UserName,LogDate,Operation from SystemLog where Detail=N'" & Detail & "'")
+            Assert.Equal(1, Tbl.Rows.Count)
+            Assert.Equal("操作员", Tbl.Rows(0)("UserName"))
+            Assert.InRange(CDate(Tbl.Rows(0)("LogDate")), Now.AddMinutes(-1), Now.AddMinutes(1))
+            Assert.Equal("测试", Tbl.Rows(0)("Operation"))
+        End Using
+        SqlServerFixture.PointProgramAt("127.0.0.1," & SchemaTests.ClosedPort())
+        Try
+            Func.WriteLog("测试", Detail)
+        Finally
+            SqlServerFixture.PointProgramAt("127.0.0.1," & Server.Port)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DBCommon_RoundTripsABatchAScalarAndARowCount()
+        Assert.Equal(2, DBCommon.ExecuteNonQuery("insert into EventColor(EventCode,ColorCode) values(901,255) insert into EventColor(EventCode,ColorCode) values(902,NULL)"))
+        Using Tbl As DataTable = DBCommon.GetDatatable("select EventCode,ColorCode from EventColor where EventCode>900 order by EventCode")
+            Assert.Equal({901, 902}, Tbl.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("EventCode"))))
+        End Using
+        Assert.Equal(255, DBCommon.ExecuteScalar("select ColorCode from EventColor where EventCode=901"))
+        Assert.Equal(DBNull.Value, DBCommon.ExecuteScalar("select ColorCode from EventColor where EventCode=902"))
+        Assert.Null(DBCommon.ExecuteScalar("select ColorCode from EventColor where EventCode=903"))
+        Assert.Equal(2, DBCommon.ExecuteNonQuery("delete from EventColor where EventCode>900"))
+    End Sub
+End Class
+
+''' <summary>
 ''' Pool's EventCenter between TaldaLia's listener (with stubs/Terminal) and the program.
 ''' </summary>
 <Collection("SqlServer")>
@@ -77,8 +121,9 @@ Public Class EventCenterTests
         T = Fixture
     End Sub
 
+    ' The person and door come from the database: Persons by UserID, Door by terminal and door index.
     <Fact>
-    Public Sub EventCenter_PassesOnARealtimeLogFromATerminal()
+    Public Sub EventCenter_PassesOnARealtimeLogFromATerminal_FilledFromTheDatabase()
         Dim Logs As New Concurrent.ConcurrentQueue(Of TaldaLia.Entity.DoorLogEntity)
         Dim Handler As New EventCenter.OnRealtimeTransactionEventHandler(
             Sub(Ea)
@@ -86,6 +131,8 @@ Public Class EventCenterTests
                     Logs.Enqueue(En)
                 Next
             End Sub)
+        DBCommon.ExecuteNonQuery("insert into Persons(UserID,UserName,Department,DepType) values(1002,N'王小明',N'7',2) " &
+                                 "insert into Door(DoorID,DoorName,TerminalID,DoorIndex,DoorType) values(1,N'东门',1,1,0)")
         ini.DoIni()
         ini.DoIni()
         AddHandler EventCenter.OnRealtimeTransaction, Handler
@@ -97,8 +144,10 @@ Public Class EventCenterTests
             Dim Log As TaldaLia.Entity.DoorLogEntity = Assert.Single(Logs)
             Assert.Equal(1002UI, Log.UserID)
             Assert.Equal("87654321", Log.CardNo)
+            Assert.Equal({"王小明", "7", "2", "1", "东门"}, {Log.UserName, Log.Department, CStr(Log.DepType), CStr(Log.DoorID), Log.DoorName})
         Finally
             RemoveHandler EventCenter.OnRealtimeTransaction, Handler
+            DBCommon.ExecuteNonQuery("delete from Persons where UserID=1002 delete from Door where DoorID=1")
         End Try
     End Sub
 End Class
