@@ -1,9 +1,11 @@
 Imports Pool
 Imports Solledex
+Imports TaldaLia.Entity
 
 ''' <summary>
-''' The event and terminal pick lists of the monitor and auto-run setting dialogs, through the dialogs.
+''' The monitors' setting dialogs and what the image monitor shows, through the forms.
 ''' </summary>
+<Collection("SqlServer")>
 Public Class MonitorControlTests
 
     Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
@@ -31,5 +33,30 @@ Public Class MonitorControlTests
         End Using
         Assert.Equal({"3", "6", "12"}, Func.GetNodeChildrenValues("MonitorMap/ActivatedEvent"))
         Assert.Equal({"17"}, Func.GetNodeChildrenValues("MonitorMap/AlarmEvent"))
+    End Sub
+
+    ' Job 28: the setting dialog keeps the event colours it loaded; the monitor shows an activated event in its
+    ' colour and drops the others.
+    <Fact>
+    Public Sub MonitorImage_ShowsActivatedEventInItsColour()
+        Gate.LogOn()
+        Module1.DBStore.UpdateRealtimeImageEventColor(New Dictionary(Of Integer, Integer) From {{3, Color.Red.ToArgb}})
+        Func.WriteConfigChildrenValue(New Dictionary(Of String, String), "MonitorImage/ActivatedEvent")
+        Using Frm As New frm_Monitor_Image_Setting
+            Frm.Show()
+            Application.DoEvents()
+            Tick(Find(Of CheckedListBox)(Find(Of Control)(Frm, "Tab_ActivatedEvent"), "clb1"), "3:")
+            Find(Of Button)(Frm, "btn_OK").PerformClick()
+        End Using
+        Dim Monitor As New frm_Monitor_Image
+        Using Main As Form = Gate.AddForm(Monitor)
+            For Each Code As Integer In {4, 3}
+                Monitor.AddIPCameraCapturedInJPEG(New IPCameraCapturedInJPEGEntity With {.EventAlarmCodeInt32 = Code, .UserName = "张三"}, EventArgs.Empty)
+            Next
+            Dim Rows = Find(Of Control)(Monitor, "pnl_Main").Controls.OfType(Of RealtimeMonitorControl)().Where(Function(r) Not r.IsBlank).ToList()
+            Dim Text As Control = Assert.Single(Rows).Controls.Find("txt_DateTime", True)(0)
+            Assert.Contains("姓名:张三", Text.Text)
+            Assert.Equal(Color.Red.ToArgb, Text.ForeColor.ToArgb)
+        End Using
     End Sub
 End Class
