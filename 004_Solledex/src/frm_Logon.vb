@@ -88,6 +88,7 @@ Public Class frm_Logon
 
             '初始化登陆用户每次都需要从数据库中读取，
             Dim _logonUser As UserEntity = DBStore.LoadUserByUserName(logonName)
+            If IsNothing(_logonUser) Then _logonUser = New UserEntity ' System on an empty user table: the administrator (RoleID 0)
             Dim _Role As RoleEntity = DBStore.Get_RoleEntityByID(_logonUser.RoleID)
 
             '用户的权限

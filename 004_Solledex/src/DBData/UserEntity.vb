@@ -29,11 +29,12 @@ Namespace DBData
 
         ''' <summary>
         ''' Role IDs run from 1 (frm_Roles_Add); the admin account is saved with RoleID 0
-        ''' (frm_Users_Add), so RoleID 0 is the administrator.
+        ''' (frm_Users_Add), and so logs on "system" on an empty user table. Any other user has
+        ''' RoleID 0 only when its role was deleted (DeleteRole), which leaves it no rights.
         ''' </summary>
         Public ReadOnly Property UserType() As LogonUserType
             Get
-                If RoleID = 0 Then Return LogonUserType.Administrator
+                If RoleID = 0 AndAlso (UserName.ToLower = "admin" OrElse UserName.ToLower = "system") Then Return LogonUserType.Administrator
                 Return LogonUserType.Normal
             End Get
         End Property
