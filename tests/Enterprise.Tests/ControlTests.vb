@@ -1,0 +1,129 @@
+Imports Solledex
+Imports Solledex.DBData
+
+''' <summary>
+''' 004's trees, floor list and fee history through the forms that host them, on the program's database.
+''' </summary>
+<Collection("SqlServer")>
+Public Class ControlTests
+
+    Public Sub New(ByVal Server As SqlServerFixture)
+        Gate.LogOn()
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
+        Return CType(Parent.Controls.Find(Name, True)(0), T)
+    End Function
+
+    ' Types Value into the next InputBox the form opens and presses OK, as the user would.
+    Private Shared Sub Answer(ByVal Value As String)
+        Dim Tick As New Timer With {.Interval = 50}
+        AddHandler Tick.Tick, Sub()
+                                  Dim Box As Pool.InputBox = Application.OpenForms.OfType(Of Pool.InputBox)().FirstOrDefault()
+                                  If Box Is Nothing Then Return
+                                  Tick.Stop()
+                                  Box.txtValue.Text = Value
+                                  Box.btnOK.PerformClick()
+                              End Sub
+        Tick.Start()
+    End Sub
+
+    <Fact>
+    Public Sub DepartmentTree_LoadsTheStoresDepartments_AddsAChild_RenamesIt()
+        DBStore.AddCarDepartment(New CommonDepartment With {.Department = "东区车库"})
+        DBStore.AddCarDepartment(New CommonDepartment With {.Department = "东区车库\地下一层"})
+        Using Main As Form = Gate.AddForm(New frm_CarPlace)
+            Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
+            Dim Area As TreeNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "东区车库")
+            Dim Floor As TreeNode = Area.Nodes(0)
+            Assert.Equal("地下一层", Floor.Text)
+
+            Tree.SelectedNode = Floor
+            Answer("B-001")
+            Find(Of Button)(Main, "btnAdd").PerformClick()
+            Dim Place As TreeNode = Floor.Nodes.Cast(Of TreeNode).Single()
+            Assert.Equal("B-001", Place.Text)
+            ' The new place row points at the new department row, which the place node's level opens.
+            Tree.SelectedNode = Place
+            Assert.True(Find(Of Button)(Main, "btnSaveHouse").Enabled)
+            Assert.Equal(1, DBStore.LoadCarPlacePage(1, 50, " AND CarPlace.Department=N'" & Place.Name & "'", 0, Nothing).Rows.Count)
+
+            Tree.SelectedNode = Floor
+            Answer("负一层")
+            Tree.ContextMenuStrip.Items("mnuRename").PerformClick()
+            Assert.Equal("负一层", Floor.Text)
+        End Using
+        Dim Paths As List(Of String) = DBStore.LoadCarDepartment().Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Department"))).ToList()
+        Assert.Contains("东区车库\负一层\B-001", Paths)
+        Assert.DoesNotContain("东区车库\地下一层", Paths)
+    End Sub
+
+    <Fact>
+    Public Sub DoorTree_ChecksThePersonsDoors_ReturnsThem()
+        Dim Did As String = DBStore.AddTerminalDepartment(New CommonDepartment With {.Department = "一号楼"})
+        DBStore.AddTerminal(New DBData.Terminal With {.TerminalID = 71, .TerminalName = "一号楼大门", .Department = Did})
+        Dim Doors As New List(Of Door)
+        For i As Integer = 1 To 2
+            Doors.Add(New Door With {.DoorName = "门" & i, .TerminalID = 71, .DoorIndex = i, .DoorType = Para.TypeOfDoor.UserWay})
+            DBStore.AddDoor(Doors.Last)
+        Next
+        DBStore.AddOwner(New Owner With {.UserID = 7101, .UserName = "张三", .DepType = Para.TypeOfPerson.House, .CardState = 1,
+                                        .CardExpireFrom = Today, .CardExpireDate = Today, .DoorList = New List(Of Integer) From {Doors(0).DoorID}})
+        Using Frm As New frm_OwnerAdd(Para.TypeOfPerson.House) With {.IsAdd = False}
+            Find(Of TextBox)(Frm, "txtUserID").Text = "7101"
+            Find(Of TextBox)(Frm, "txtUserName").Text = "张三"
+            Frm.Show()
+            Dim Entrance As TreeNode = Find(Of TreeView)(Frm, "TreeView1").Nodes(0).Nodes(0).Nodes(0)
+            Assert.Equal("一号楼大门", Entrance.Text)
+            Assert.Equal({True, False}, Entrance.Nodes.Cast(Of TreeNode).Select(Function(n) n.Checked))
+
+            Entrance.Nodes(1).Checked = True
+            Find(Of Button)(Frm, "btnOK").PerformClick()
+            Assert.Equal(DialogResult.OK, Frm.DialogResult)
+        End Using
+        Assert.Equal(Doors.Select(Function(d) d.DoorID).OrderBy(Function(x) x), DBStore.GetAccessibleDoorListByUserID(7101).OrderBy(Function(x) x))
+    End Sub
+
+    <Fact>
+    Public Sub FloorList_RoundTripsAFloorMap()
+        Dim Map(Para.MaxFloorNo - 1) As Byte
+        Map(0) = 1 : Map(2) = 1 : Map(Para.MaxFloorNo - 1) = 1
+        Dim People As New DataTable
+        People.Columns.Add("UserID", GetType(ULong))
+        People.Columns.Add("UserName", GetType(String))
+        People.Rows.Add(7201UL, "李四")
+        Para.StartFloorNumber = -2
+        Try
+            Using Frm As New frm_PersonLift_BatchModify(People, New Pool.Mifare.FloorAccession)
+                Frm.Show()
+                Frm.SetValue(Map)
+                Dim List As CheckedListBox = Find(Of CheckedListBox)(Frm, "CheckedListBox1")
+                ' Floors -2 and -1, then 1: without floor zero the ground floor is skipped.
+                Assert.Equal({"-2层", "-1层", "1层"}, List.Items.Cast(Of String).Take(3))
+                Assert.Equal({0, 2, Para.MaxFloorNo - 1}, List.CheckedIndices.Cast(Of Integer))
+                Find(Of Button)(Frm, "btn_OK").PerformClick()
+            End Using
+        Finally
+            Para.StartFloorNumber = Integer.MinValue
+        End Try
+        Assert.Equal(Map, DBStore.GetPersonFloorData(7201))
+    End Sub
+
+    <Fact>
+    Public Sub FeeHistory_ShowsTheFeesOfAHouse()
+        DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = "花园小区"})
+        Dim Did As String = DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = "花园小区\1-101", .DType = Para.DepartmentLevel.Level1})
+        DBStore.AddHouse(New House With {.HouseNo = "1-101", .Department = Did})
+        Dim HouseID As ULong = CULng(DBStore.LoadHousePage(1, 50, " AND House.Department=N'" & Did & "'", 0, Nothing).Rows(0)("ID"))
+        DBStore.AddOwnerFee(New DetailFeeOwner With {.HouseID = HouseID, .FeeStyle = Para.TypeOfFeeStyle.DirectCash, .Amount = 360, .RawAmount = 360,
+                                                    .BeginDate = #1/1/2025#, .ExpireDate = #12/31/2025#, .DepType = Para.TypeOfDepartment.Owner})
+        Using Main As Form = Gate.AddForm(New frm_Fee_Owner)
+            ' The house node is named by the house's ID.
+            Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
+            Tree.SelectedNode = Tree.Nodes.Find(HouseID.ToString, True).Single()
+            Dim Grid As DataGridView = Find(Of DataGridView)(Find(Of OwnerFeeDetailControl)(Main, "OwnerFeeDetailControl"), "DataGridView1")
+            Assert.Equal(1, Grid.RowCount)
+            Assert.Equal(360D, CDec(Grid.Rows(0).Cells("Amount").Value))
+        End Using
+    End Sub
+End Class
