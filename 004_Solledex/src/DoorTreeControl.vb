@@ -79,8 +79,8 @@ Public Class DoorTreeControl
     ''' <summary>
     ''' Stores the checked doors as the person's rights (UpdateOwnerAccession), then sends the person
     ''' to every terminal of the tree that is online, with the groups of the doors the person may pass
-    ''' there, as AutoSyncPersonControl does, through the progress dialog. Throws when no terminal is
-    ''' online.
+    ''' there, as AutoSyncPersonControl does, through the progress dialog. A terminal that is offline
+    ''' gets the stored rights at the next person sync.
     ''' </summary>
     Public Sub UploadPersonToTerminal(ByVal o As DBData.Owner)
         o.DoorList = GetValue()
@@ -118,8 +118,7 @@ Public Class DoorTreeControl
             End With
             EaList.Add(New ExecuteArgz(ChannelID, rq))
         Next
-        If EaList.Count = 0 Then Throw New Exception("没有在线的控制器")
-        Executor.CreateForm(EaList).ShowDialog()
+        If EaList.Count > 0 Then Executor.CreateForm(EaList).ShowDialog()
     End Sub
 
     Private Function NodesOf(ByVal Level As Para.DepartmentLevel) As List(Of TreeNode)

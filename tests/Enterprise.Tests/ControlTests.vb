@@ -43,7 +43,7 @@ Public Class ControlTests
             Find(Of Button)(Main, "btnAdd").PerformClick()
             Dim Place As TreeNode = Floor.Nodes.Cast(Of TreeNode).Single()
             Assert.Equal("B-001", Place.Text)
-            ' The new place row points at the new department row, which the place node's level opens.
+            ' A car place node: its Did is the department of the new place row.
             Tree.SelectedNode = Place
             Assert.True(Find(Of Button)(Main, "btnSaveHouse").Enabled)
             Assert.Equal(1, DBStore.LoadCarPlacePage(1, 50, " AND CarPlace.Department=N'" & Place.Name & "'", 0, Nothing).Rows.Count)
@@ -62,24 +62,25 @@ Public Class ControlTests
     Public Sub DoorTree_ChecksThePersonsDoors_ReturnsThem()
         Dim Did As String = DBStore.AddTerminalDepartment(New CommonDepartment With {.Department = "一号楼"})
         DBStore.AddTerminal(New DBData.Terminal With {.TerminalID = 71, .TerminalName = "一号楼大门", .Department = Did})
+        Solledex.Terminal.LoadTerminalFromDB()
         Dim Doors As New List(Of Door)
         For i As Integer = 1 To 2
             Doors.Add(New Door With {.DoorName = "门" & i, .TerminalID = 71, .DoorIndex = i, .DoorType = Para.TypeOfDoor.UserWay})
             DBStore.AddDoor(Doors.Last)
         Next
-        DBStore.AddOwner(New Owner With {.UserID = 7101, .UserName = "张三", .DepType = Para.TypeOfPerson.House, .CardState = 1,
-                                        .CardExpireFrom = Today, .CardExpireDate = Today, .DoorList = New List(Of Integer) From {Doors(0).DoorID}})
-        Using Frm As New frm_OwnerAdd(Para.TypeOfPerson.House) With {.IsAdd = False}
-            Find(Of TextBox)(Frm, "txtUserID").Text = "7101"
-            Find(Of TextBox)(Frm, "txtUserName").Text = "张三"
+        Dim Person As New Owner With {.UserID = 7101, .UserName = "张三", .DepType = Para.TypeOfPerson.House, .CardState = 1,
+                                      .CardExpireFrom = Today, .CardExpireDate = Today, .DoorList = New List(Of Integer) From {Doors(0).DoorID}}
+        DBStore.AddOwner(Person)
+        Using Frm As New frmSetAccession(Person)
             Frm.Show()
             Dim Entrance As TreeNode = Find(Of TreeView)(Frm, "TreeView1").Nodes(0).Nodes(0).Nodes(0)
             Assert.Equal("一号楼大门", Entrance.Text)
             Assert.Equal({True, False}, Entrance.Nodes.Cast(Of TreeNode).Select(Function(n) n.Checked))
 
+            ' The terminal is offline: the rights are stored and the form closes.
             Entrance.Nodes(1).Checked = True
-            Find(Of Button)(Frm, "btnOK").PerformClick()
-            Assert.Equal(DialogResult.OK, Frm.DialogResult)
+            Find(Of Button)(Frm, "btnUserWay").PerformClick()
+            Assert.True(Frm.IsDisposed)
         End Using
         Assert.Equal(Doors.Select(Function(d) d.DoorID).OrderBy(Function(x) x), DBStore.GetAccessibleDoorListByUserID(7101).OrderBy(Function(x) x))
     End Sub
@@ -118,9 +119,10 @@ Public Class ControlTests
         DBStore.AddOwnerFee(New DetailFeeOwner With {.HouseID = HouseID, .FeeStyle = Para.TypeOfFeeStyle.DirectCash, .Amount = 360, .RawAmount = 360,
                                                     .BeginDate = #1/1/2025#, .ExpireDate = #12/31/2025#, .DepType = Para.TypeOfDepartment.Owner})
         Using Main As Form = Gate.AddForm(New frm_Fee_Owner)
-            ' The house node is named by the house's ID.
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
-            Tree.SelectedNode = Tree.Nodes.Find(HouseID.ToString, True).Single()
+            Dim HouseNode As TreeNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "花园小区").Nodes(0)
+            Assert.Equal(HouseID.ToString, HouseNode.Name)
+            Tree.SelectedNode = HouseNode
             Dim Grid As DataGridView = Find(Of DataGridView)(Find(Of OwnerFeeDetailControl)(Main, "OwnerFeeDetailControl"), "DataGridView1")
             Assert.Equal(1, Grid.RowCount)
             Assert.Equal(360D, CDec(Grid.Rows(0).Cells("Amount").Value))
