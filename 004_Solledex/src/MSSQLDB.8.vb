@@ -246,7 +246,7 @@ Partial Friend Class MSSQLDB
             cmd.Parameters.Add(para)
 
             Select Case En.Flag
-                Case Solledex.Para.SysParaType.TempCardInfo
+                Case Solledex.Para.SysParaType.TempCardInfo, Solledex.Para.SysParaType.EmailNotify, Solledex.Para.SysParaType.SMSNotify
                     cmd.CommandText = " if (select count(*) from sysPara where Flag=@Flag) > 0 " & _
                         "begin update sysPara set Data=@Data where Flag=@Flag end " & _
                         "else  begin insert into sysPara(Flag,Data) values(@Flag,@Data) end"

@@ -109,7 +109,8 @@ Public Class frm_SMS
 
                 chkEnablePreoweFee.Checked = .IsEnablePreOweFeeNotify
                 txtPreoweMessage.Text = .PreOweFeeMessage
-                ' NumericUpDown accepts only 1 to 30. A stored value outside that range throws.
+                ' NumericUpDown accepts only 1 to 30, so GetData reads a missing value as 1. A stored
+                ' value outside that range throws.
                 numPreoweDay.Value = .PreOweFeeDays
                 dtpZQ2.Value = New Date(Now.Year, Now.Month, Now.Day, .PreOweFeeSendHour, .PreOweFeeSendMinute, 0)
                 cmbZQCount2.SelectedIndex = .PreOweFeeEveryCount
@@ -166,7 +167,7 @@ Public Class frm_SMS
             StrTmp = xml.GetNodeValue(TStr & "/Trigger2/EnablePreoweFee")
             If StrTmp = "1" Then .IsEnablePreOweFeeNotify = True Else .IsEnablePreOweFeeNotify = False
             .PreOweFeeMessage = xml.GetNodeValue(TStr & "/Trigger2/PreoweFeeMessage")
-            StrTmp = xml.GetNodeValue(TStr & "/Trigger2/PreoweFeeDay") : If IsNumeric(StrTmp) Then .PreOweFeeDays = StrTmp
+            StrTmp = xml.GetNodeValue(TStr & "/Trigger2/PreoweFeeDay") : If IsNumeric(StrTmp) Then .PreOweFeeDays = StrTmp Else .PreOweFeeDays = 1
             StrTmp = xml.GetNodeValue(TStr & "/Trigger2/PreoweFeeSendHour") : If IsNumeric(StrTmp) Then .PreOweFeeSendHour = StrTmp Else .PreOweFeeSendHour = Now.Hour
             StrTmp = xml.GetNodeValue(TStr & "/Trigger2/PreoweFeeSendMinute") : If IsNumeric(StrTmp) Then .PreOweFeeSendMinute = StrTmp Else .PreOweFeeSendMinute = Now.Minute
             StrTmp = xml.GetNodeValue(TStr & "/Trigger2/PreoweFeeZQCount") : If IsNumeric(StrTmp) Then .PreOweFeeEveryCount = StrTmp

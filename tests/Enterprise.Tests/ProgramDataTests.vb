@@ -146,6 +146,7 @@ Public Class ProgramDataTests
     Public Sub CloudServer_ClientLogsInListsTerminalsOpensADoorAndGetsRealtimeLogs()
         DBStore.AddUser(New UserEntity With {.UserName = "mobile", .Password = EncryptString("123")})
         DBStore.AddTerminal(New DBData.Terminal With {.TerminalID = 1, .TerminalName = "东门岗"})
+        Solledex.Terminal.LoadTerminalFromDB()
         Dim Door As New Door With {.TerminalID = 1, .DoorIndex = 2, .DoorName = "东门"}
         DBStore.AddDoor(Door)
         Dim Port As Integer = StandIn.FreePort
