@@ -61,14 +61,14 @@ Public Class SettingsTests
     End Function
 
     ''' <summary>
-    ''' Runs Act on the next window of type T a form opens, once Ready says it may (a modal dialog
-    ''' the test cannot reach otherwise).
+    ''' Runs Act on the next window of type T a form opens (a modal dialog the test cannot reach
+    ''' otherwise).
     ''' </summary>
-    Private Shared Sub Answer(Of T As Form)(ByVal Act As Action(Of T), Optional ByVal Ready As Func(Of T, Boolean) = Nothing)
+    Private Shared Sub Answer(Of T As Form)(ByVal Act As Action(Of T))
         Dim Tick As New Timer With {.Interval = 50}
         AddHandler Tick.Tick, Sub()
                                   Dim F As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
-                                  If F Is Nothing OrElse (Ready IsNot Nothing AndAlso Not Ready(F)) Then Return
+                                  If F Is Nothing Then Return
                                   Tick.Stop()
                                   Act(F)
                               End Sub
@@ -126,6 +126,7 @@ Public Class SettingsTests
             Tools.UpdateImageSize()
         End Try
     End Sub
+
     ' Job 61 (frm_Option): the options are written where MainForm, the listeners and the logon read them and
     ' shown again; a port out of range is refused and changes nothing.
     <Fact>
