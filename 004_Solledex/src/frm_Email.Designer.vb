@@ -535,7 +535,7 @@ Partial Class frm_Email
         '
         'btnRemoveAddressManual
         '
-        Me.btnRemoveAddressManual.Location = New System.Drawing.Point(115, 227)
+        Me.btnRemoveAddressManual.Location = New System.Drawing.Point(84, 200)
         Me.btnRemoveAddressManual.Name = "btnRemoveAddressManual"
         Me.btnRemoveAddressManual.Size = New System.Drawing.Size(60, 23)
         Me.btnRemoveAddressManual.TabIndex = 9
@@ -544,7 +544,7 @@ Partial Class frm_Email
         '
         'btnAddAddressManual
         '
-        Me.btnAddAddressManual.Location = New System.Drawing.Point(113, 155)
+        Me.btnAddAddressManual.Location = New System.Drawing.Point(18, 200)
         Me.btnAddAddressManual.Name = "btnAddAddressManual"
         Me.btnAddAddressManual.Size = New System.Drawing.Size(60, 23)
         Me.btnAddAddressManual.TabIndex = 9
@@ -556,16 +556,16 @@ Partial Class frm_Email
         Me.txtAddressManual.Location = New System.Drawing.Point(18, 155)
         Me.txtAddressManual.Multiline = True
         Me.txtAddressManual.Name = "txtAddressManual"
-        Me.txtAddressManual.Size = New System.Drawing.Size(89, 45)
+        Me.txtAddressManual.Size = New System.Drawing.Size(160, 40)
         Me.txtAddressManual.TabIndex = 8
         '
         'lstAddressManual
         '
         Me.lstAddressManual.FormattingEnabled = True
         Me.lstAddressManual.ItemHeight = 12
-        Me.lstAddressManual.Location = New System.Drawing.Point(18, 206)
+        Me.lstAddressManual.Location = New System.Drawing.Point(18, 228)
         Me.lstAddressManual.Name = "lstAddressManual"
-        Me.lstAddressManual.Size = New System.Drawing.Size(89, 100)
+        Me.lstAddressManual.Size = New System.Drawing.Size(160, 88)
         Me.lstAddressManual.TabIndex = 7
         '
         'TabControl2
