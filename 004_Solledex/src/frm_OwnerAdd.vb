@@ -99,8 +99,7 @@ Public Class frm_OwnerAdd
             .Items.Add("江苏宿迁")
         End With
 
-        ' The default validity is today from 00:00 to 23:29. Save stores only the end, and the
-        ' start is sent only on upload.
+        ' The default validity is today from 00:00 to 23:29.
         Me.dtpCardExpireFrom.Value = New Date(Now.Year, Now.Month, Now.Day, 0, 0, 0)
         Me.dtpCardExpireTo.Value = New Date(Now.Year, Now.Month, Now.Day, 23, 29, 0)
         Application.DoEvents()
@@ -200,6 +199,7 @@ Public Class frm_OwnerAdd
                 .UserID = CInt(Me.txtUserID.Text)
                 .UserName = Me.txtUserName.Text.Trim()
                 .CardNo = Me.txtCardNo.Text.Trim()
+                .CardExpireFrom = Me.dtpCardExpireFrom.Value
                 .CardExpireDate = Me.dtpCardExpireTo.Value
                 .Sex = Me.cmbSex.SelectedIndex + 1
                 .CheckExpire = Me.chkCheckExpire.Checked
