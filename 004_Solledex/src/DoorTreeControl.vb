@@ -85,10 +85,17 @@ Public Class DoorTreeControl
     Public Sub UploadPersonToTerminal(ByVal o As DBData.Owner)
         o.DoorList = GetValue()
         DBStore.UpdateOwnerAccession(o)
-        Dim myLink As New FuncInst
+        Dim EaList As List(Of ExecuteArgz) = UploadRequests(o, NodesOf(Para.DepartmentLevel.TermianlLevel).Select(Function(Node) CInt(Node.Name)), New FuncInst)
+        If EaList.Count > 0 Then Executor.CreateForm(EaList).ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' A RegisterModifyUserDataRequest for the person on each of the terminals that is online, with
+    ''' the groups of the doors the person may pass there (myLink reads them once).
+    ''' </summary>
+    Public Shared Function UploadRequests(ByVal o As DBData.Owner, ByVal TerminalIDs As IEnumerable(Of Integer), ByVal myLink As FuncInst) As List(Of ExecuteArgz)
         Dim EaList As New List(Of ExecuteArgz)
-        For Each Node As TreeNode In NodesOf(Para.DepartmentLevel.TermianlLevel)
-            Dim tid As Integer = CInt(Node.Name)
+        For Each tid As Integer In TerminalIDs
             Dim ChannelID As String = Terminal.GetChannelID(tid)
             If String.IsNullOrEmpty(ChannelID) Then Continue For
             Dim rq As New RegisterModifyUserDataRequest(tid)
@@ -118,8 +125,8 @@ Public Class DoorTreeControl
             End With
             EaList.Add(New ExecuteArgz(ChannelID, rq))
         Next
-        If EaList.Count > 0 Then Executor.CreateForm(EaList).ShowDialog()
-    End Sub
+        Return EaList
+    End Function
 
     Private Function NodesOf(ByVal Level As Para.DepartmentLevel) As List(Of TreeNode)
         Dim Lst As New List(Of TreeNode)

@@ -170,6 +170,7 @@ Partial Class MSSQLDB
             With x
                 .ID = DR.Item("ID")
                 .HouseID = DR.Item("HouseID")
+                .FeeStyle = DR.Item("FeeStyle")
                 .FeeID = DR.Item("FeeID")
                 .FeeValue = DR.Item("FeeValue")
                 .Amount = DR.Item("Amount")
@@ -266,6 +267,7 @@ Partial Class MSSQLDB
             With x
                 .ID = DR.Item("ID")
                 .HouseID = DR.Item("HouseID")
+                .FeeStyle = DR.Item("FeeStyle")
                 .FeeID = DR.Item("FeeID")
                 .FeeValue = DR.Item("FeeValue")
                 .Amount = DR.Item("Amount")

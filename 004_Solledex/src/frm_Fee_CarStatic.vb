@@ -608,6 +608,72 @@ Public Class frm_Fee_CarStatic
         End Try
     End Sub
 
+    ''' <summary>
+    ''' 缴费方式1 pays what the month calculation left from the car's rate (FeeEn); 缴费方式2 pays the
+    ''' amount typed up to the chosen date. As after an undo, the refresh copies the new expiry onto the
+    ''' person row and the Bluetooth card is rewritten with it.
+    ''' </summary>
+    Private Sub btnFee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If Me.CarID <= 0 Then
+            MessageBox.Show("请先选择车辆")
+            Return
+        End If
+        Dim En As New DetailFeeOwner
+        With En
+            .HouseID = CarID
+            .BeginDate = Me.dtpStartDate.Value.Date
+            If Me.radFee1.Checked Then
+                If String.IsNullOrEmpty(Me.txtFeeValue1.Text) OrElse IsNothing(FeeEn) Then
+                    MessageBox.Show("请输入缴费月数")
+                    Me.txtMonthCount.Focus()
+                    Return
+                End If
+                .FeeStyle = Para.TypeOfFeeStyle.Monthly
+                .FeeID = FeeEn.FeeID
+                .FeeValue = FeeEn.FeeValue
+                .RawAmount = Me.txtMonthCount.Text
+                .Amount = Me.txtFeeValue1.Text
+                .ExpireDate = CDate(Me.txtExpireDate.Text)
+                If Not String.IsNullOrEmpty(Me.txtDiscountValue.Text.Trim) Then
+                    ' 个月 (index 0) is TypeOfDiscount.Months, 金额 (index 1) TypeOfDiscount.Money.
+                    .DiscountType = Me.cmbDiscountUnit.SelectedIndex + 1
+                    .DiscountAmount = Me.txtDiscountValue.Text
+                    .Memo = "折扣" & Me.txtDiscountValue.Text.Trim & Me.cmbDiscountUnit.Text
+                End If
+            Else
+                If Not Pool.Verify.IsNumericInRangeInTextBoxAndNotEmpty(Me.txtFeeValue2, 0.01, 99999999) Then Return
+                If Me.dtpExpireDate.Value.Date <= .BeginDate Then
+                    MessageBox.Show("截至日期必须晚于起缴日期")
+                    Return
+                End If
+                .FeeStyle = Para.TypeOfFeeStyle.DirectCash
+                .Amount = Me.txtFeeValue2.Text
+                .ExpireDate = Me.dtpExpireDate.Value.Date
+            End If
+            .DepType = Para.TypeOfDepartment.Car
+            .OwnerDep = CurrentDep
+            .UserName = Me.txtUserName.Text.Trim
+        End With
+        If MessageBox.Show("请确认输入的数据是否正确，真的开始缴费吗?" & vbCrLf & vbCrLf & CurrentDep, "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then
+            Return
+        End If
+
+        Try
+            Module1.DBStore.AddStaticCarFee(En)
+            Me.RefreshLatestFee()
+            ' Clearing the month count clears the amount and expiry worked out from it.
+            Me.txtMonthCount.Text = String.Empty
+            Me.txtFeeValue2.Text = String.Empty
+            WriteBlueCardExpireDate()
+            If MessageBox.Show("缴费成功，打印缴费凭条吗?", "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                Me.btnPrint_Click(sender, e)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+
+        End Try
+    End Sub
+
     Private Sub btnUnFee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnFee.Click
         If Me.CarID <= 0 Then
             MessageBox.Show("请先选择车辆")

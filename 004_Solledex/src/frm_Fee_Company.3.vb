@@ -185,6 +185,70 @@ Partial Public Class frm_Fee_Company
         Me.GetHouseInfo(WhereStr)
     End Sub
 
+    ''' <summary>
+    ''' 缴费方式1 pays what the month calculation left in txtFeeValue1 and txtExpireDate; 缴费方式2 pays
+    ''' the amount typed up to the chosen date. The period starts at dtpStartDate, which is locked to
+    ''' the last expiry once the shop has paid.
+    ''' </summary>
+    Private Sub btnFee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFee.Click
+        If HouseID <= 0 Then
+            MessageBox.Show("请先选择物业")
+            Return
+        End If
+        Dim FeeDetail As New DBData.DetailFeeOwner
+        With FeeDetail
+            .HouseID = HouseID
+            .BeginDate = Me.dtpStartDate.Value.Date
+            If Me.radFee1.Checked Then
+                If String.IsNullOrEmpty(Me.txtFeeValue1.Text) Then
+                    MessageBox.Show("请输入缴费月数")
+                    Me.txtMonthCount.Focus()
+                    Return
+                End If
+                .FeeStyle = Para.TypeOfFeeStyle.Monthly
+                .FeeID = Me.cmbHouseFeeRatio.SelectedValue
+                .FeeValue = FeeRatioTbl.Select("FID=" & .FeeID)(0)("FValue")
+                .RawAmount = Me.txtMonthCount.Text
+                .Amount = Me.txtFeeValue1.Text
+                .ExpireDate = CDate(Me.txtExpireDate.Text)
+                If Not String.IsNullOrEmpty(Me.txtDiscountValue.Text.Trim) Then
+                    ' 个月 (index 0) is TypeOfDiscount.Months, 金额 (index 1) TypeOfDiscount.Money.
+                    .DiscountType = Me.cmbDiscountUnit.SelectedIndex + 1
+                    .DiscountAmount = Me.txtDiscountValue.Text
+                    .Memo = "折扣" & Me.txtDiscountValue.Text.Trim & Me.cmbDiscountUnit.Text
+                End If
+            Else
+                If Not Pool.Verify.IsNumericInRangeInTextBoxAndNotEmpty(Me.txtFeeValue2, 0.01, 99999999) Then Return
+                If Me.dtpExpireDate.Value.Date <= .BeginDate Then
+                    MessageBox.Show("截至日期必须晚于起缴日期")
+                    Return
+                End If
+                .FeeStyle = Para.TypeOfFeeStyle.DirectCash
+                .Amount = Me.txtFeeValue2.Text
+                .ExpireDate = Me.dtpExpireDate.Value.Date
+            End If
+            .DepType = Para.TypeOfDepartment.Company
+            .OwnerDep = CurrentDep
+            .UserName = Me.txtHouseUsername.Text.Trim
+        End With
+        If MessageBox.Show("请确认输入的数据是否正确，真的开始缴费吗?" & vbCrLf & vbCrLf & CurrentDep, "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then
+            Exit Sub
+        End If
+
+        Try
+            DBStore.AddOwnerFee(FeeDetail)
+            Me.RefreshLatestFee()
+            ' Clearing the month count clears the amount and expiry worked out from it.
+            Me.txtMonthCount.Text = String.Empty
+            Me.txtFeeValue2.Text = String.Empty
+            If MessageBox.Show("缴费成功，打印缴费凭条吗?", "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                Me.btnPrint_Click(sender, e)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
     Private Sub btnUnFee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnFee.Click
         If HouseID <= 0 Then
             MessageBox.Show("请先选择物业")

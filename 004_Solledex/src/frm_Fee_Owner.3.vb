@@ -148,6 +148,67 @@ Partial Public Class frm_Fee_Owner
         End Try
     End Sub
 
+    ''' <summary>
+    ''' 缴费方式1 pays what the month calculation left in txtFeeValue1 and txtExpireDate; 缴费方式2 pays
+    ''' the amount typed up to the chosen date. The period starts at dtpStartDate, which is locked to
+    ''' the last expiry once the house has paid.
+    ''' </summary>
+    Private Sub btnFee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFee.Click
+        If Not HouseID > 0 Then
+            MessageBox.Show("请先选择物业")
+            Exit Sub
+        End If
+        Dim VO As New DBData.DetailFeeOwner
+        With VO
+            .HouseID = HouseID
+            .BeginDate = dtpStartDate.Value.Date
+            If radFee1.Checked Then
+                If String.IsNullOrEmpty(txtFeeValue1.Text) Then
+                    MessageBox.Show("请输入缴费月数")
+                    txtMonthCount.Focus()
+                    Exit Sub
+                End If
+                .FeeStyle = TypeOfFeeStyle.Monthly
+                .FeeID = cmbHouseFeeRatio.SelectedValue
+                .FeeValue = FeeRatioTbl.Select("FID=" & .FeeID)(0)("FValue")
+                .RawAmount = txtMonthCount.Text
+                .Amount = txtFeeValue1.Text
+                .ExpireDate = CDate(txtExpireDate.Text)
+                If Not String.IsNullOrEmpty(txtDiscountValue.Text.Trim) Then
+                    ' 个月 (index 0) is TypeOfDiscount.Months, 金额 (index 1) TypeOfDiscount.Money.
+                    .DiscountType = cmbDiscountUnit.SelectedIndex + 1
+                    .DiscountAmount = txtDiscountValue.Text
+                    .Memo = "折扣" & txtDiscountValue.Text.Trim & cmbDiscountUnit.Text
+                End If
+            Else
+                If Not Verify.IsNumericInRangeInTextBoxAndNotEmpty(txtFeeValue2, 0.01, 99999999) Then Exit Sub
+                If dtpExpireDate.Value.Date <= .BeginDate Then
+                    MessageBox.Show("截至日期必须晚于起缴日期")
+                    Exit Sub
+                End If
+                .FeeStyle = TypeOfFeeStyle.DirectCash
+                .Amount = txtFeeValue2.Text
+                .ExpireDate = dtpExpireDate.Value.Date
+            End If
+            .DepType = TypeOfDepartment.Owner
+            .OwnerDep = CurrentDep
+            .UserName = txtHouseUsername.Text.Trim
+        End With
+        If MessageBox.Show("请确认输入的数据是否正确，真的开始缴费吗?" & vbNewLine & vbNewLine & CurrentDep, "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then Exit Sub
+        Try
+            DBStore.AddOwnerFee(VO)
+            RefreshLatestFee()
+            ' Clearing the month count clears the amount and expiry worked out from it.
+            txtMonthCount.Text = String.Empty
+            txtFeeValue2.Text = String.Empty
+            If MessageBox.Show("缴费成功，打印缴费凭条吗?", "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                btnPrint_Click(sender, e)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
+    End Sub
+
     Private Sub btnUnFee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnFee.Click
         If Not HouseID > 0 Then
             MessageBox.Show("请先选择物业")
