@@ -208,16 +208,16 @@ Public Class AsyncExecuteControl
     ''' </summary>
     Public Sub InvokeFinished(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeFinished), Nothing)
+            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeFinished), Nothing, EventArgs.Empty)
         Else
             AsyncExecuteHelp.Raise_ExecuteFinished(_TerminalID)
         End If
     End Sub
     Public Sub InvokeNoteString(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            ' WinForms hands a single BeginInvoke argument to an EventHandler as sender, so the
-            ' text arrives as sender.
-            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeNoteString), sender.ToString)
+            ' The text goes as the sender, with both arguments given: Mono's Windows Forms drops an
+            ' EventHandler call that carries a single argument or Nothing.
+            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeNoteString), sender.ToString, EventArgs.Empty)
         Else
             SetNoteString(sender.ToString)
         End If
@@ -237,7 +237,7 @@ Public Class AsyncExecuteControl
     Public Sub InvokeProgressValue(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
             ' The value crosses threads as text, and CInt converts it back.
-            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeProgressValue), sender.ToString)
+            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeProgressValue), sender.ToString, EventArgs.Empty)
         Else
             SetProgress(CInt(sender))
         End If
@@ -273,7 +273,7 @@ Public Class AsyncExecuteControl
     End Sub
     Public Sub SetImageVisible(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            Me.BeginInvoke(New System.EventHandler(AddressOf SetImageVisible), Nothing)
+            Me.BeginInvoke(New System.EventHandler(AddressOf SetImageVisible), Nothing, EventArgs.Empty)
         Else
             pic_Image.Visible = True
             pro_Status.Visible = False
@@ -283,7 +283,7 @@ Public Class AsyncExecuteControl
 
     Public Sub SetProgressMaxValue(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            Me.BeginInvoke(New System.EventHandler(AddressOf SetProgressMaxValue), sender)
+            Me.BeginInvoke(New System.EventHandler(AddressOf SetProgressMaxValue), sender, EventArgs.Empty)
         Else
             ' Non-numeric text leaves the maximum unchanged.
             Dim intValue As String = sender.ToString()

@@ -75,16 +75,18 @@ Public Class FeeAndReportTests
     End Sub
 
     ''' <summary>
-    ''' The card reader stand-in with the card put on it, and the settings pointing at it.
+    ''' Drives the first dialog of type T the form opens, once Ready, as the user would.
     ''' </summary>
-    Private Shared Function CardReader(ByVal CardNo As String) As StandIn
-        Dim Port As Integer = StandIn.FreePort
-        Dim Cards As String = IO.Path.Combine(IO.Path.GetTempPath(), "cards-" & Guid.NewGuid.ToString("N") & ".txt")
-        Pool.Func.WriteConfig("Devices/MifareReader", "127.0.0.1:" & Port)
-        Dim Reader As New StandIn("MifareReader", Port, Cards, "serve", Port.ToString)
-        StandIn.Run("MifareReader", Cards, "put", CardNo)
-        Return Reader
-    End Function
+    Private Shared Sub Drive(Of T As Form)(ByVal Ready As Func(Of T, Boolean), ByVal Act As Action(Of T))
+        Dim Tick As New Timer With {.Interval = 50}
+        AddHandler Tick.Tick, Sub()
+                                  Dim Dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso Ready(f))
+                                  If Dlg Is Nothing Then Return
+                                  Tick.Dispose()
+                                  Act(Dlg)
+                              End Sub
+        Tick.Start()
+    End Sub
 
     ''' <summary>
     ''' Opens a report as MainForm does (with the menu's Tag), searches Column for Value when given
@@ -176,5 +178,154 @@ Public Class FeeAndReportTests
             Assert.Equal({"撤销记录", "已撤销"}, Cells(Main, "状态", "dgv_waterlist"))
             Assert.Equal({"-75.00", "75.00"}, Cells(Main, "缴费总额", "dgv_waterlist"))
         End Using
+    End Sub
+
+    ' Job 17: a car whose place has the rate 300 for 3 months, found by its number; 6 months cost 600
+    ' (100 a month) and the new expiry goes onto the car and into 停车缴费明细表; undone; then the car
+    ' prepays its shared water.
+    <Fact>
+    Public Sub Job17_FixedCarFeePaid_ShowsInReport_ThenUndone_AndSharedWaterPaid()
+        DBStore.AddFeeRatioCar(New FeeRatioCar With {.FeeID = 171, .FeeName = "月租", .FeeValue = 300, .CountNumber = 3, .CountUnit = FeeRatioCar.UnitDefine.月, .Note = "月租300"})
+        DBStore.AddCarPlace(New CarPlace With {.PlaceNo = "P-171", .CarNo = "粤B17171", .FeeRatio = 171})
+        DBStore.AddOwner(New Owner With {.UserID = 1717, .UserName = "赵六", .DepType = Para.TypeOfPerson.HouseCar, .CardNo = "", .CardState = 1,
+                                         .CarNo = "粤B17171", .CarColor = "白", .PersonalPhone = "", .Email = "", .CardExpireFrom = Today, .CardExpireDate = Today})
+        Dim CarID As ULong = CULng(DBStore.LoadAllCar(" AND Persons.UserID=1717").Rows(0)("ID"))
+        ' A running system has its system parameters; the card type 0 there is the Mifare card, not Bluetooth.
+        Pool.DBCommon.ExecuteNonQuery("insert into sysPara(Flag,carCardType) values(0,0)")
+        Try
+            Using Main As Form = Gate.AddForm(New frm_Fee_CarStatic)
+                Drive(Of frmFindOwner)(Function(F) True, Sub(F)
+                                           Find(Of ComboBox)(F, "cmbBox").SelectedValue = "CarNo"
+                                           Find(Of TextBox)(F, "txtValue").Text = "粤B17171"
+                                           Click(F, "btnFind")
+                                           Find(Of DataGridView)(F, "DataGridView1").Rows(0).Selected = True
+                                           Click(F, "btnOK")
+                                       End Sub)
+                Click(Main, "btnFind")
+                Assert.Equal({"赵六", "P-171"}, {Find(Of TextBox)(Main, "txtUserName").Text, Find(Of TextBox)(Main, "txtCarPlaceNo").Text})
+                Dim Start As Date = Find(Of DateTimePicker)(Main, "dtpStartDate").Value.Date
+                Find(Of TextBox)(Main, "txtMonthCount").Text = "6"
+                Assert.Equal("600", Find(Of TextBox)(Main, "txtFeeValue1").Text)
+                Using B As New Boxes(Yes, No)
+                    Click(Main, "btnFee")
+                    Assert.Equal(2, B.Texts.Count)
+                End Using
+                Dim Fee As DetailFeeOwner = DBStore.GetLatestStaticCarFeeDetail(CarID)
+                Assert.Equal({600D, 6D, 171D}, {Fee.Amount, Fee.RawAmount, Fee.FeeID})
+                Assert.Equal({Start.AddMonths(6), Start.AddMonths(6)}, {Fee.ExpireDate, CDate(DBStore.LoadAllCar(" AND Persons.UserID=1717").Rows(0)("CardExpireDate"))})
+                Assert.Equal("600.00", Cells(Main, "Amount")(0))
+                Using Rep As Form = Report(New frmReportFee_Owner(1), 714)
+                    Assert.Equal({"月租300", "600.00"}, {"FName", "Amount"}.Select(Function(c) Cells(Rep, c)(0)))
+                End Using
+                Using B As New Boxes(Yes, OK)
+                    Click(Main, "btnUnFee")
+                    Assert.Equal("撤销成功", B.Texts.Last)
+                End Using
+                Assert.Null(DBStore.GetLatestStaticCarFeeDetail(CarID))
+
+                Find(Of TabControl)(Main, "TabControl1").SelectedIndex = 1
+                Find(Of RadioButton)(Main, "rbtn_water").Checked = True
+                Find(Of DateTimePicker)(Main, "edtfcoutdate").Value = Today.AddMonths(1)
+                Find(Of TextBox)(Main, "edtfcFee").Text = "120"
+                Using B As New Boxes(Yes, OK)
+                    Click(Main, "btn_feeGongtan")
+                    Assert.Equal("缴费成功", B.Texts.Last)
+                End Using
+                Assert.Equal({"水费", "120.00"}, {Cells(Main, "类型", "dgv_commonlist")(0), Cells(Main, "缴费总额", "dgv_commonlist")(0)})
+            End Using
+        Finally
+            Pool.DBCommon.ExecuteNonQuery("delete from sysPara")
+        End Try
+    End Sub
+
+    ' Job 18: a temporary card issued at the gate and read out at once falls in the first band (up to
+    ' 60 minutes, 5); paid, the card is marked paid and 临时停车收费明细表 shows the fee; undone.
+    <Fact>
+    Public Sub Job18_TempCarFeePaidFromItsCard_ShowsInReport_ThenUndone()
+        DBStore.AddFeeRatioTempCar(New FeeRatioTempCar With {.FeeID = 181, .FeeName = "首小时", .StartTime = 0, .EndTime = 60, .FeeValue = 5})
+        DBStore.AddFeeRatioTempCar(New FeeRatioTempCar With {.FeeID = 182, .FeeName = "全天", .StartTime = 61, .EndTime = 1440, .FeeValue = 20})
+        Dim Msg As String = Nothing, Car As Pool.Mifare.TempCar = Nothing
+        Dim Port As Integer = StandIn.FreePort, Cards As String = IO.Path.Combine(IO.Path.GetTempPath(), "FeeAndReportTests-cards.txt")
+        IO.File.Delete(Cards)
+        Pool.Func.WriteConfig("Devices/MifareReader", "127.0.0.1:" & Port)
+        Using Reader As New StandIn("MifareReader", Port, Cards, "serve", Port.ToString)
+            StandIn.Run("MifareReader", Cards, "put", "18001")
+            Assert.True(Pool.MifareCenter.SetTempCarIn(Msg), Msg)
+            ' As the gate monitor's 临时车出场 does once the card is checked: the fee dialog for the card read out.
+            Assert.True(Pool.MifareCenter.ReadTempCarOut(Car, Msg), Msg)
+            Using Frm As New frm_Fee_TempCar(Car, True)
+                Frm.ReadCard(Car.CardNo, Car.InTime)
+                Frm.Show()
+                Assert.Equal("5", Find(Of TextBox)(Frm, "txtFee").Text)
+                Using B As New Boxes(OK)
+                    Click(Frm, "btnFee")
+                    Assert.Equal({"缴费成功!"}, B.Texts)
+                End Using
+                Assert.Equal(DialogResult.OK, Frm.DialogResult)
+            End Using
+            Assert.False(Pool.MifareCenter.ReadTempCarOut(Car, Msg))
+            Assert.Equal("此卡已缴费", Msg)
+        End Using
+        Using Rep As Form = Report(New frmReportFee_TempCar, 715)
+            Assert.Equal({"18001", "5.00", "缴费成功"}, {"CardNo", "Amount", "FeeStateString"}.Select(Function(c) Cells(Rep, c)(0)))
+        End Using
+        Using Frm As New frm_Fee_TempCar
+            Frm.Show()
+            Frm.ReadCard("18001", Now)
+            Using B As New Boxes(Yes, OK)
+                Click(Frm, "btnUnFee")
+                Assert.Equal("撤销成功!", B.Texts.Last)
+            End Using
+        End Using
+        Assert.Null(DBStore.GetLatestTempCarFeeDetail("18001"))
+    End Sub
+
+    ' Jobs 12 and 13: 人员批量上传 and 车辆批量上传 list the people and the cars; the selected ones reach
+    ' the terminal of their doors (the stand-in) with the group of each door they may pass.
+    <Fact>
+    Public Sub Job12And13_PersonsAndCarsUploadedToTheTerminalsOfTheirDoors()
+        DBStore.AddTerminal(New DBData.Terminal With {.TerminalID = 1, .TerminalName = "北门岗"})
+        Dim UserDoor As New Door With {.DoorName = "北门", .TerminalID = 1, .DoorIndex = 1, .DoorType = Para.TypeOfDoor.UserWay}
+        Dim CarDoor As New Door With {.DoorName = "北车道", .TerminalID = 1, .DoorIndex = 2, .DoorType = Para.TypeOfDoor.CarWay}
+        DBStore.AddDoor(UserDoor)
+        DBStore.AddDoor(CarDoor)
+        DBStore.AddOwner(New Owner With {.UserID = 1201, .UserName = "钱七", .DepType = Para.TypeOfPerson.House, .CardState = 1, .CheckExpire = True,
+                                         .CardExpireFrom = Today, .CardExpireDate = Today.AddYears(1), .DoorList = New List(Of Integer) From {UserDoor.DoorID}})
+        DBStore.AddOwner(New Owner With {.UserID = 1301, .UserName = "孙八", .DepType = Para.TypeOfPerson.HouseCar, .CarNo = "粤B13131", .CardState = 1,
+                                         .CardExpireFrom = Today, .CardExpireDate = Today.AddYears(1), .DoorList = New List(Of Integer) From {CarDoor.DoorID}})
+        Try
+            Using T As New TerminalFixture
+                Dim Channel As String = T.Channel
+                ' As WelsarexEventCenter joins the listener's connections to the terminal list.
+                Solledex.Terminal.Add(T.Connected.First)
+                For Each Upload In {New With {.Dep = 4, .Tag = 112, .Name = "钱七", .UserID = 1201UI, .Groups = {251, 0}},
+                                    New With {.Dep = 3, .Tag = 113, .Name = "孙八", .UserID = 1301UI, .Groups = {0, 252}}}
+                    Using Main As Form = Report(New frm_OwnerBatchUpload(Upload.Dep), Upload.Tag)
+                        Find(Of TextBox)(Main, "txtValue").Text = Upload.Name
+                        Click(Main, "btnFind")
+                        Assert.Equal({Upload.Name}, Cells(Main, "UserName"))
+                        Find(Of ToolStrip)(Main, "ToolStrip1").Items("btnSelectAll").PerformClick()
+                        Dim Note As String = Nothing
+                        Drive(Of frm_AsyncExecuteCommand)(Function(F) F.Text = "执行完成", Sub(F)
+                                                                                          Note = F.Controls.Find("lbl_Note", True)(0).Text
+                                                                                          Click(F, "btn_Cancel")
+                                                                                      End Sub)
+                        Using B As New Boxes()
+                            Find(Of ToolStrip)(Main, "ToolStrip1").Items("btnUpload").PerformClick()
+                            Assert.Empty(B.Texts)
+                        End Using
+                        Assert.StartsWith("执行成功", Note)
+                    End Using
+                    Dim Read As TaldaLia.Entity.GetUserDataEntity = New TaldaLia.Service.Actor(New TaldaLia.Service.ExecuteArgz(Channel, New TaldaLia.Request.GetUserDataRequest(1, Upload.UserID))).SendAndReceive().CallbackEntity
+                    Assert.Equal(Upload.Name, Read.UserName)
+                    Assert.Equal(Upload.Groups, {CInt(Read.Group01), CInt(Read.Group02)})
+                Next
+                Solledex.Terminal.SetOffLine(T.Connected.First)
+            End Using
+        Finally
+            DBStore.DeleteDoor(UserDoor.DoorID)
+            DBStore.DeleteDoor(CarDoor.DoorID)
+            DBStore.DeleteTerminal(1)
+        End Try
     End Sub
 End Class
