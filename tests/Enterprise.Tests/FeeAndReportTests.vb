@@ -2,8 +2,9 @@ Imports Solledex
 Imports Solledex.DBData
 
 ''' <summary>
-''' The fee forms' pay, undo and print, the temporary-car fee, the batch upload to the terminal, the
-''' reports and the about box, driven as the user drives them (message boxes answered by Boxes).
+''' The fee forms' pay and undo, the temporary-car fee, the batch upload to the terminal, the reports
+''' and the about box, driven as the user drives them (message boxes answered by Boxes). The receipts
+''' are not printed: Mono has no printer here ("No printers are installed.").
 ''' </summary>
 <Collection("SqlServer")>
 Public Class FeeAndReportTests
@@ -53,10 +54,9 @@ Public Class FeeAndReportTests
     ''' <summary>
     ''' A house or shop under a new area of the tree, with its rate; returns the house's ID.
     ''' </summary>
-    Private Shared Function AddHouse(ByVal T As Para.TypeOfDepartment, ByVal Area As String, ByVal No As String, ByVal FeeID As Integer) As ULong
+    Private Shared Function AddHouse(ByVal T As Para.TypeOfDepartment, ByVal Area As String, ByVal No As String, ByVal FeeID As Integer, Optional ByRef Did As String = Nothing) As ULong
         Dim Dep As New CommonDepartment With {.Department = Area}
         Dim House As New CommonDepartment With {.Department = Area & "\" & No, .DType = Para.DepartmentLevel.Level1}
-        Dim Did As String
         If T = Para.TypeOfDepartment.Owner Then
             DBStore.AddOwnerDepartment(Dep)
             Did = DBStore.AddOwnerDepartment(House)
@@ -90,7 +90,7 @@ Public Class FeeAndReportTests
 
     ''' <summary>
     ''' Opens a report as MainForm does (with the menu's Tag), searches Column for Value when given
-    ''' (查询条件), presses 查找 and returns the host window.
+    ''' (查询条件), presses 查找 if it has one and returns the host window.
     ''' </summary>
     Private Shared Function Report(ByVal Frm As Form, ByVal Tag As Integer, Optional ByVal Column As String = Nothing, Optional ByVal Value As String = Nothing) As Form
         Frm.Tag = Tag
@@ -100,7 +100,7 @@ Public Class FeeAndReportTests
             Find(Of ComboBox)(Frm, "cmbItem").SelectedValue = Column
             Find(Of TextBox)(Frm, "txtValue").Text = Value
         End If
-        Click(Frm, "btnFind")
+        If Frm.Controls.Find("btnFind", True).Length > 0 Then Click(Frm, "btnFind")
         Return Main
     End Function
 
@@ -195,12 +195,12 @@ Public Class FeeAndReportTests
         Try
             Using Main As Form = Gate.AddForm(New frm_Fee_CarStatic)
                 Drive(Of frmFindOwner)(Function(F) True, Sub(F)
-                                           Find(Of ComboBox)(F, "cmbBox").SelectedValue = "CarNo"
-                                           Find(Of TextBox)(F, "txtValue").Text = "粤B17171"
-                                           Click(F, "btnFind")
-                                           Find(Of DataGridView)(F, "DataGridView1").Rows(0).Selected = True
-                                           Click(F, "btnOK")
-                                       End Sub)
+                                                             Find(Of ComboBox)(F, "cmbBox").SelectedValue = "CarNo"
+                                                             Find(Of TextBox)(F, "txtValue").Text = "粤B17171"
+                                                             Click(F, "btnFind")
+                                                             Find(Of DataGridView)(F, "DataGridView1").Rows(0).Selected = True
+                                                             Click(F, "btnOK")
+                                                         End Sub)
                 Click(Main, "btnFind")
                 Assert.Equal({"赵六", "P-171"}, {Find(Of TextBox)(Main, "txtUserName").Text, Find(Of TextBox)(Main, "txtCarPlaceNo").Text})
                 Dim Start As Date = Find(Of DateTimePicker)(Main, "dtpStartDate").Value.Date
@@ -327,5 +327,126 @@ Public Class FeeAndReportTests
             DBStore.DeleteDoor(CarDoor.DoorID)
             DBStore.DeleteTerminal(1)
         End Try
+    End Sub
+
+    ' Jobs 33 to 40, 43 and 44: the information and access reports, opened as the menu opens them and
+    ' searched by a column, show the houses, shops, car place, people and cars put in the database,
+    ' with the doors each may pass and, per door, who may pass it; a page exports to Excel.
+    <Fact>
+    Public Sub Jobs33To40And43To44_InformationAndAccessReports_ShowTheRowsOfTheDatabase()
+        Dim HouseDid As String = Nothing, ShopDid As String = Nothing
+        AddHouse(Para.TypeOfDepartment.Owner, "报表花园", "5-501", 0, HouseDid)
+        AddHouse(Para.TypeOfDepartment.Company, "报表广场", "B-02", 0, ShopDid)
+        Dim TerDid As String = DBStore.AddTerminalDepartment(New CommonDepartment With {.Department = "报表楼"})
+        DBStore.AddTerminal(New DBData.Terminal With {.TerminalID = 74, .TerminalName = "报表门岗", .Department = TerDid})
+        Dim UserDoor As New Door With {.DoorName = "报表人行门", .TerminalID = 74, .DoorIndex = 1, .DoorType = Para.TypeOfDoor.UserWay}
+        Dim CarDoor As New Door With {.DoorName = "报表车道", .TerminalID = 74, .DoorIndex = 2, .DoorType = Para.TypeOfDoor.CarWay}
+        DBStore.AddDoor(UserDoor)
+        DBStore.AddDoor(CarDoor)
+        DBStore.AddOwner(New Owner With {.UserID = 3301, .UserName = "周一", .DepType = Para.TypeOfPerson.House, .Department = HouseDid, .CardState = 1,
+                                         .CardExpireFrom = Today, .CardExpireDate = Today, .DoorList = New List(Of Integer) From {UserDoor.DoorID}})
+        DBStore.AddOwner(New Owner With {.UserID = 3302, .UserName = "吴二", .DepType = Para.TypeOfPerson.HouseCar, .Department = HouseDid, .CarNo = "粤B33333",
+                                         .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today, .DoorList = New List(Of Integer) From {CarDoor.DoorID}})
+        DBStore.AddOwner(New Owner With {.UserID = 3303, .UserName = "郑三", .DepType = Para.TypeOfPerson.Company, .Department = ShopDid, .CardState = 1,
+                                         .CardExpireFrom = Today, .CardExpireDate = Today})
+        DBStore.AddCarPlace(New CarPlace With {.PlaceNo = "C-33", .CarNo = "粤B33333", .CarUserName = "吴二"})
+
+        Dim FileName As String = IO.Path.Combine(IO.Path.GetTempPath(), "FeeAndReportTests-701.xlsx")
+        Using Rep As Form = Report(New frmReportBasic_House(0), 701, "HNo", "5-501")
+            Assert.Equal({"报表花园\5-501"}, Cells(Rep, "Department"))
+            Pool.Export.ExportDGV(Find(Of DataGridView)(Rep, "DataGridView1"), FileName)
+        End Using
+        Using Book As New NPOI.XSSF.UserModel.XSSFWorkbook(FileName)
+            Dim Sheet As NPOI.SS.UserModel.ISheet = Book.GetSheetAt(0)
+            Assert.Equal({"房号", "物业地址"}, {Sheet.GetRow(0).GetCell(0).StringCellValue, Sheet.GetRow(0).GetCell(1).StringCellValue})
+            Assert.Equal({"5-501", "报表花园\5-501"}, {Sheet.GetRow(1).GetCell(0).StringCellValue, Sheet.GetRow(1).GetCell(1).StringCellValue})
+        End Using
+        IO.File.Delete(FileName)
+        Using Rep As Form = Report(New frmReportBasic_House(1), 702, "HNo", "B-02")
+            Assert.Equal({"报表广场\B-02"}, Cells(Rep, "Department"))
+        End Using
+        Using Rep As Form = Report(New frmReportBasic_CarPlace, 703, "PlaceNo", "C-33")
+            Assert.Equal({"粤B33333"}, Cells(Rep, "CarNo"))
+        End Using
+        For Each Owners In {New With {.Dep = 0, .Tag = 704, .Name = "周一", .Column = "Department", .Value = "报表花园\5-501"},
+                            New With {.Dep = 1, .Tag = 705, .Name = "吴二", .Column = "CarNo", .Value = "粤B33333"},
+                            New With {.Dep = 2, .Tag = 706, .Name = "郑三", .Column = "Department", .Value = "报表广场\B-02"},
+                            New With {.Dep = 3, .Tag = 707, .Name = "吴二", .Column = "CarNo", .Value = "粤B33333"},
+                            New With {.Dep = 4, .Tag = 709, .Name = "周一", .Column = "Department", .Value = "报表花园\5-501"}}
+            Using Rep As Form = Report(New frmReportBasic_Owner(Owners.Dep), Owners.Tag, "UserName", Owners.Name)
+                Assert.Equal({Owners.Value}, Cells(Rep, Owners.Column))
+                If Owners.Dep >= 3 Then
+                    Find(Of DataGridView)(Rep, "DataGridView1").Rows(0).Selected = True
+                    Assert.Equal({If(Owners.Dep = 3, "报表车道", "报表人行门")}, Cells(Rep, "DoorName", "dgvDetail"))
+                End If
+            End Using
+        Next
+        For Each Way In {New With {.Type = Para.TypeOfDoor.UserWay, .Tag = 711, .Door = UserDoor, .Name = "周一"},
+                         New With {.Type = Para.TypeOfDoor.CarWay, .Tag = 712, .Door = CarDoor, .Name = "吴二"}}
+            Using Rep As Form = Report(New frmReportDoor_Access(Way.Type), Way.Tag)
+                Dim Tree As TreeView = Find(Of TreeView)(Rep, "TreeView1")
+                Tree.SelectedNode = Tree.Nodes.Find(CStr(Way.Door.DoorID), True).Single(Function(n) n.Text = Way.Door.DoorName)
+                Assert.Equal({Way.Name}, Cells(Rep, "UserName", "dgvUser"))
+            End Using
+        Next
+        DBStore.DeleteDoor(UserDoor.DoorID)
+        DBStore.DeleteDoor(CarDoor.DoorID)
+        DBStore.DeleteTerminal(74)
+    End Sub
+
+    ' Jobs 41, 42, 49, 50 and 51: the car and person door logs, the SMS and mail logs and the
+    ' operation log show their newest rows first.
+    <Fact>
+    Public Sub Jobs41To42And49To51_LogReports_ShowTheNewestRows()
+        DBStore.AddOwner(New Owner With {.UserID = 4101, .UserName = "冯四", .DepType = Para.TypeOfPerson.House, .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
+        DBStore.AddOwner(New Owner With {.UserID = 4201, .UserName = "陈五", .DepType = Para.TypeOfPerson.HouseCar, .CarNo = "粤B42424", .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
+        Pool.DBCommon.ExecuteNonQuery("insert into DoorLog(DateTime,TerminalID,DoorNo,LogIndex,UserID,CardNo,EventAlarmCode,DepType) values(getdate(),75,1,1,4101,'','Authorized User',0) " &
+                                      "insert into DoorLog(DateTime,TerminalID,DoorNo,LogIndex,UserID,CardNo,EventAlarmCode,DepType) values(getdate(),75,2,2,4201,'','Authorized User',1)")
+        DBStore.WriteSMSLog(New SMSLog With {.Phone = "13900004901", .Message = "物业费欠费通知", .IsSuccess = True, .LogType = SMSLog.TypeOfLog.SMS})
+        DBStore.WriteSMSLog(New SMSLog With {.Phone = "owner50@example.com", .Message = "物业费欠费通知", .IsSuccess = True, .LogType = SMSLog.TypeOfLog.Email})
+        Pool.Func.WriteLog("日志报表", "冯四")
+        For Each Log In {New With {.Frm = CType(New frmReportCar_Log(0), Form), .Tag = 708, .Column = "UserName", .Value = "陈五"},
+                         New With {.Frm = CType(New frmReportCar_Log(1), Form), .Tag = 710, .Column = "UserName", .Value = "冯四"},
+                         New With {.Frm = CType(New frm_SMSLog(SMSLog.TypeOfLog.SMS), Form), .Tag = 717, .Column = "Phone", .Value = "13900004901"},
+                         New With {.Frm = CType(New frm_SMSLog(SMSLog.TypeOfLog.Email), Form), .Tag = 718, .Column = "Phone", .Value = "owner50@example.com"},
+                         New With {.Frm = CType(New frm_SystemLog, Form), .Tag = 719, .Column = "Detail", .Value = "冯四"}}
+            Using Rep As Form = Report(Log.Frm, Log.Tag)
+                Assert.Equal(Log.Value, Cells(Rep, Log.Column)(0))
+            End Using
+        Next
+    End Sub
+
+    ' Job 48: 收费汇总表 over today counts the fees paid now, kind by kind and in total; over
+    ' yesterday it has none.
+    <Fact>
+    Public Sub Job48_FeeSum_CountsTheFeesOfTheDateRange()
+        Using Rep As Form = Report(New frmReportFee_Sum, 716)
+            Dim Sum = Function() Cells(Rep, "ModuleName", "dgvSum").Zip(Cells(Rep, "Amount", "dgvSum"), Function(k, v) New With {k, v}).ToDictionary(Function(x) x.k, Function(x) Val(x.v))
+            Find(Of DateTimePicker)(Rep, "dtpFrom").Value = Today
+            Find(Of DateTimePicker)(Rep, "dtpTo").Value = Today
+            Click(Rep, "btnFind")
+            Dim Before = Sum()
+            DBStore.AddOwnerFee(New DetailFeeOwner With {.HouseID = 4801, .Amount = 100, .BeginDate = Today, .ExpireDate = Today.AddMonths(1)})
+            DBStore.AddStaticCarFee(New DetailFeeOwner With {.HouseID = 4802, .Amount = 50, .BeginDate = Today, .ExpireDate = Today.AddMonths(1)})
+            DBStore.AddTempCarFee(New DetailFeeTempCar With {.CardNo = "48001", .Amount = 7, .InTime = Now, .OutTime = Now})
+            Click(Rep, "btnFind")
+            Dim After = Sum()
+            Assert.Equal({100.0, 50.0, 7.0, 157.0}, {"物业缴费", "停车缴费", "临时车辆缴费", "合计"}.Select(Function(k) After(k) - Before(k)))
+            Find(Of DateTimePicker)(Rep, "dtpFrom").Value = Today.AddDays(-1)
+            Find(Of DateTimePicker)(Rep, "dtpTo").Value = Today.AddDays(-1)
+            Click(Rep, "btnFind")
+            Assert.Equal(0.0, Sum()("合计"))
+        End Using
+    End Sub
+
+    ' Job 65: 关于 shows the program's title, version and copyright.
+    <Fact>
+    Public Sub Job65_AboutShowsTitleAndVersion()
+        Using Frm As New frm_About
+            Frm.Show()
+            Assert.Equal({"物业管理系统", "版本 2.05", "Copyright © 2026"}, {"ApplicationTitle", "Version", "Copyright"}.Select(Function(n) Frm.Controls(n).Text))
+            Click(Frm, "btnOK")
+            Assert.True(Frm.IsDisposed)
+        End Using
     End Sub
 End Class
