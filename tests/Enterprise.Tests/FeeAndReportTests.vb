@@ -266,6 +266,7 @@ Public Class FeeAndReportTests
             Assert.False(Pool.MifareCenter.ReadTempCarOut(Car, Msg))
             Assert.Equal("此卡已缴费", Msg)
         End Using
+        IO.File.Delete(Cards)
         Using Rep As Form = Report(New frmReportFee_TempCar, 715)
             Assert.Equal({"18001", "5.00", "缴费成功"}, {"CardNo", "Amount", "FeeStateString"}.Select(Function(c) Cells(Rep, c)(0)))
         End Using
