@@ -68,7 +68,7 @@ Public Class ControlTests
             Doors.Add(New Door With {.DoorName = "门" & i, .TerminalID = 71, .DoorIndex = i, .DoorType = Para.TypeOfDoor.UserWay})
             DBStore.AddDoor(Doors.Last)
         Next
-        Dim Person As New Owner With {.UserID = 7101, .UserName = "张三", .CardNo = "", .PersonalPassword = "", .DepType = Para.TypeOfPerson.House, .CardState = 1,
+        Dim Person As New Owner With {.UserID = 7101, .UserName = "张三", .DepType = Para.TypeOfPerson.House, .CardState = 1,
                                       .CardExpireFrom = Today, .CardExpireDate = Today, .DoorList = New List(Of Integer) From {Doors(0).DoorID}}
         DBStore.AddOwner(Person)
         Using Frm As New frmSetAccession(Person)

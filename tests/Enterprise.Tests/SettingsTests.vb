@@ -438,6 +438,9 @@ Public Class SettingsTests
     Public Sub Job77_AutoSync_ActivePersonRegisteredOnTheTerminal()
         DBStore.AddOwner(New Owner With {.UserID = 7701, .UserName = "王五", .CardNo = "", .PersonalPassword = "", .DepType = Solledex.Para.TypeOfPerson.House, .CardState = 1,
                                          .CardExpireFrom = Today, .CardExpireDate = Today.AddYears(1)})
+        ' The forms store a person's empty texts as ""; persons other tests put in through the store may hold
+        ' NULL there, which the sync cannot send.
+        DBCommon.ExecuteNonQuery("update Persons set CardNo='' where CardNo is null update Persons set PersonalPassword='' where PersonalPassword is null")
         Using Host As New Form, F As New frm_Sync
             Host.Controls.Add(New AutoSyncPersonControl)
             Host.Show()
@@ -461,7 +464,7 @@ Public Class SettingsTests
     Public Sub Job56_SysPara_CardTypesAndBluetoothNames_LicenceRefused()
         ' The card types sit on the rows the first start writes; a settings record stands in for them.
         DBStore.AddSysPara(New SysPara With {.Flag = Solledex.Para.SysParaType.SysSettings, .Data = {}})
-        DBCommon.ExecuteNonQuery("insert into sysblue([NO],SName,stype) values(1,N'入口1',0) insert into sysblue([NO],SName,stype) values(1,N'出口1',1)")
+        DBCommon.ExecuteNonQuery("delete from sysblue insert into sysblue([NO],SName,stype) values(1,N'入口1',0) insert into sysblue([NO],SName,stype) values(1,N'出口1',1)")
         Dim Licence As String = IO.Path.Combine(Folder, "mac.lic")
         IO.File.WriteAllText(Licence, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("<lists><Data>00-11-22-33-44-77</Data></lists>")))
         Using F As New frm_SysPara
