@@ -1,5 +1,3 @@
-Imports Pool
-
 ''' <summary>
 ''' Settings dialog for mail alerts, the twin of frm_SMS. Settings are kept as one XML record under
 ''' the EmailNotify system parameter, in the layout Pool.MailCenter reads (root Email: the SMTP

@@ -1,5 +1,3 @@
-Imports Pool
-
 ''' <summary>
 ''' Settings of the automatic upload of persons to the terminals (AutoSyncPersonControl), kept in
 ''' the settings file under AutoSyncPerson: every few minutes, or at the listed times of day.
