@@ -108,8 +108,9 @@ Public Class AsyncExecuteControl
         Try
             If exec.TerminalID <> _TerminalID Then Exit Sub
             ' Replies to other commands from the same terminal are ignored, and only the command
-            ' currently in flight counts.
-            If exec.CommandType <> _CmdList(_CurrentIndex).CommandType Then Exit Sub
+            ' currently in flight counts; after the last one (e.g. the reply to the download's
+            ' confirmation) there is none.
+            If _CurrentIndex >= _CmdList.Count OrElse exec.CommandType <> _CmdList(_CurrentIndex).CommandType Then Exit Sub
             If Not exec.IsCompleted Then
                 '错误直接显示
                 DoFinished("Error:" & exec.ErrorMessage)
@@ -215,9 +216,9 @@ Public Class AsyncExecuteControl
     End Sub
     Public Sub InvokeNoteString(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            ' WinForms hands a single BeginInvoke argument to an EventHandler as sender, so the
-            ' text arrives as sender.
-            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeNoteString), sender.ToString)
+            ' The text arrives as sender. Both arguments are passed: Mono, unlike .NET, does not
+            ' complete a single argument with EventArgs.Empty and drops the call.
+            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeNoteString), sender.ToString, EventArgs.Empty)
         Else
             SetNoteString(sender.ToString)
         End If
@@ -237,7 +238,7 @@ Public Class AsyncExecuteControl
     Public Sub InvokeProgressValue(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
             ' The value crosses threads as text, and CInt converts it back.
-            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeProgressValue), sender.ToString)
+            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeProgressValue), sender.ToString, EventArgs.Empty)
         Else
             SetProgress(CInt(sender))
         End If
@@ -283,7 +284,7 @@ Public Class AsyncExecuteControl
 
     Public Sub SetProgressMaxValue(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            Me.BeginInvoke(New System.EventHandler(AddressOf SetProgressMaxValue), sender)
+            Me.BeginInvoke(New System.EventHandler(AddressOf SetProgressMaxValue), sender, EventArgs.Empty)
         Else
             ' Non-numeric text leaves the maximum unchanged.
             Dim intValue As String = sender.ToString()

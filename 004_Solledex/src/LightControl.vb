@@ -19,10 +19,12 @@ Public Class LightControl
     End Enum
 
     ''' <summary>
-    ''' Sleep: the door's terminal is disconnected, the icon is greyed.
+    ''' Sleep: the door's terminal is disconnected or its reader does not answer, the icon is greyed.
+    ''' OnLine: the door answers, the icon is lit.
     ''' </summary>
     Public Enum AliveStatus
         Sleep
+        OnLine
     End Enum
 
     Public DoorID As Integer
@@ -69,6 +71,8 @@ Public Class LightControl
         Select Case s
             Case AliveStatus.Sleep
                 pic_Image.Image = ToolStripRenderer.CreateDisabledImage(GetImage(t))
+            Case AliveStatus.OnLine
+                pic_Image.Image = GetImage(t)
         End Select
     End Sub
 

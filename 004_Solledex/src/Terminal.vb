@@ -9,6 +9,8 @@ Public Class Terminal
 
 
     Private Shared _TerminalTable As DataTable
+    ' What each terminal reported when it connected last (TerminalInfoControl shows it).
+    Private Shared ReadOnly Reports As New Dictionary(Of Integer, TaldaLia.Entity.TerminalEntity)
     Private Shared strOffLine As String = "离线"
     Private Shared strOnLine As String = "在线"
 
@@ -210,6 +212,9 @@ Public Class Terminal
         ' Set before the table is touched so that both the row and the event handlers see the
         ' online status.
         Ter.Status = strOnLine
+        SyncLock Reports
+            Reports(Ter.TerminalID) = Ter
+        End SyncLock
 
         SyncLock (_TerminalTable)
             If IsExistInTerminalTable(Ter) = False Then
@@ -292,7 +297,7 @@ Public Class Terminal
     ''' opens door 1, 252 door 2, 253 door 3, 254 door 4. Any exception stops the remaining groups
     ''' without a log entry.
     ''' </summary>
-    Private Shared Sub SyncGroup(ByVal obj As Object)
+    Friend Shared Sub SyncGroup(ByVal obj As Object)
         Try
             Dim Ter As TaldaLia.Entity.TerminalEntity = obj
             For i As Integer = 251 To 254
@@ -498,6 +503,16 @@ Public Class Terminal
             Next
         End SyncLock
         Return -1
+    End Function
+
+    ''' <summary>
+    ''' Nothing for a terminal that has not connected since the start.
+    ''' </summary>
+    Public Shared Function GetTerminalEntity(ByVal TID As Integer) As TaldaLia.Entity.TerminalEntity
+        SyncLock Reports
+            If Reports.ContainsKey(TID) Then Return Reports(TID)
+        End SyncLock
+        Return Nothing
     End Function
 
     Public Shared Function GetTerminalName(ByVal TID As Integer) As String

@@ -45,7 +45,7 @@ Public Class frm_Monitor_Image
 
         ToolTip1.ToolTipTitle = Me.Text
 
-        If Para.GetCapturedImageMonitorType() = Para.CapturedImageMonitorType.CapturedImage Then
+        If MonitorType() = Para.CapturedImageMonitorType.CapturedImage Then
             ' This is added after Ini, whose DoBind would otherwise remove it.
             AddHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf DisposePopTimer
             ' The first tip shows after 1 s, then every 20 s until the first IPEG capture event
@@ -100,7 +100,7 @@ Public Class frm_Monitor_Image
         RemoveHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf Add
         RemoveHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf DisposePopTimer
         RemoveHandler WelsarexEventCenter.OnRealtimeTransaction, AddressOf AddRealtime
-        If Para.GetCapturedImageMonitorType() = Para.CapturedImageMonitorType.CapturedImage Then
+        If MonitorType() = Para.CapturedImageMonitorType.CapturedImage Then
             AddHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf Add
         Else
             AddHandler WelsarexEventCenter.OnRealtimeTransaction, AddressOf AddRealtime
@@ -261,9 +261,9 @@ Public Class frm_Monitor_Image
         ' BeginInvoke throws before the window handle exists, so early events are dropped.
         If Not Me.IsHandleCreated Then Exit Sub
 
-        ' For an EventHandler, Control.BeginInvoke passes the first array element as sender and
-        ' EventArgs.Empty as e. The entity arrives as sender.
-        Me.BeginInvoke(New EventHandler(AddressOf AddIPCameraCapturedInJPEG), New Object() {En.CallbackEntity})
+        ' The entity arrives as sender. Both arguments are passed: Mono, unlike .NET, does not
+        ' complete a single argument with EventArgs.Empty and drops the call.
+        Me.BeginInvoke(New EventHandler(AddressOf AddIPCameraCapturedInJPEG), New Object() {En.CallbackEntity, EventArgs.Empty})
     End Sub
 
     Public Sub AddRealtime(Ea As TaldaLia.Service.ExecuteArgz)
@@ -288,7 +288,7 @@ Public Class frm_Monitor_Image
                 cap.UserName = rtl.UserName
                 cap.Department = rtl.Department
                 cap.EmployeeID = rtl.EmployeeID
-                Me.BeginInvoke(New EventHandler(AddressOf AddIPCameraCapturedInJPEG), New Object() {cap})
+                Me.BeginInvoke(New EventHandler(AddressOf AddIPCameraCapturedInJPEG), New Object() {cap, EventArgs.Empty})
             Next
 
         End If
@@ -400,7 +400,23 @@ Public Class frm_Monitor_Image
         End If
     End Sub
 
+    ''' <summary>
+    ''' Text shows the terminals' door logs, CapturedImage the camera captures, as the settings
+    ''' choose; frm_Monitor_Text always shows the door logs.
+    ''' </summary>
+    Protected Overridable Function MonitorType() As Para.CapturedImageMonitorType
+        Return Para.GetCapturedImageMonitorType()
+    End Function
+
+    ''' <summary>
+    ''' Another monitor of the same kind in a window of its own.
+    ''' </summary>
     Private Sub btn_NewWindow_Click(sender As Object, e As EventArgs) Handles btn_NewWindow.Click
+        Try
+            CType(Activator.CreateInstance(Me.GetType()), Form).Show()
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
+        End Try
     End Sub
 
     Private Sub chk_ShowAtTop_CheckedChanged(sender As Object, e As EventArgs) Handles chk_ShowAtTop.CheckedChanged

@@ -356,19 +356,55 @@ Skip:
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
+    ''' <summary>
+    ''' Reads the MonitorMap settings that frm_Monitor_Map_Setting writes. The icon size is the
+    ''' index of its list (16, 24, 36, 48 pixels; 24 when not set) and applies to the doors iniMap
+    ''' places next; the animation settings are read by LightControl itself.
+    ''' </summary>
+    Public Sub ApplyConfig()
+        Dim Sizes() As Integer = {16, 24, 36, 48}
+        Dim SizeMode As String = GetNodeValue("MonitorMap/DoorIconSizeMode")
+        Dim Side As Integer = If(IsNumeric(SizeMode) AndAlso Val(SizeMode) >= 0 AndAlso Val(SizeMode) <= 3, Sizes(CInt(SizeMode)), 24)
+        DoorIconSize = New Size(Side, Side)
+        blnShowInOutDetail = GetNodeValue("MonitorMap/ShowInOutDetail") = "1"
+        lstActivatedEvent = GetNodeChildrenValues("MonitorMap/ActivatedEvent").ConvertAll(Function(v) CInt(v))
+        lstAlarmEvent = GetNodeChildrenValues("MonitorMap/AlarmEvent").ConvertAll(Function(v) CInt(v))
+    End Sub
     Public Sub ApplyCurrentPageDoorStatus()
+        For Each ctr As Control In Pic_MainMap.Controls
+            If TypeOf ctr Is LightControl Then ApplyDoorStatus(CType(ctr, LightControl).TerminalID, EventArgs.Empty)
+        Next
     End Sub
     Public Sub handleApplyDoorStatus(ByVal TerminalID As Integer)
         Try
             If IsHandleCreated Then
-                Me.BeginInvoke(New EventHandler(AddressOf ApplyDoorStatus), New Object() {TerminalID})
+                Me.BeginInvoke(New EventHandler(AddressOf ApplyDoorStatus), New Object() {TerminalID, EventArgs.Empty})
             End If
 
         Catch ex As Exception
             WriteLog("Monitor_Map.HandleApplyDoorStatus", ex.Message)
         End Try
     End Sub
+    ''' <summary>
+    ''' sender is the terminal ID, as handleApplyDoorStatus passes it through BeginInvoke. Each of its
+    ''' doors on this map is lit while TaldaLia's last report has the door on line, greyed otherwise.
+    ''' </summary>
     Public Sub ApplyDoorStatus(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            Dim StatusList As List(Of DoorStatusEntity) = Service.CurrentService.GetDoorStatusList(CInt(sender))
+            For Each ctr As Control In Pic_MainMap.Controls
+                If Not (TypeOf ctr Is LightControl) Then Continue For
+                Dim spCtr As LightControl = ctr
+                If spCtr.TerminalID <> CInt(sender) Then Continue For
+                If StatusList.Exists(Function(s) s.DoorNo = spCtr.DoorIndex AndAlso s.Alive = DoorStatusEntity.AliveStatus.OnLine) Then
+                    spCtr.SetImage(LightControl.BF50AliveType.Classic, LightControl.AliveStatus.OnLine)
+                Else
+                    spCtr.SetImage(LightControl.BF50AliveType.Modern, LightControl.AliveStatus.Sleep)
+                End If
+            Next
+        Catch ex As Exception
+            WriteLog("Monitor_Map.ApplyDoorStatus", ex.Message)
+        End Try
     End Sub
     ''' <summary>
     ''' Positions are always recomputed from OriginalX and OriginalY, not from the current position,

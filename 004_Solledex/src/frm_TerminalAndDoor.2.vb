@@ -320,7 +320,7 @@ Partial Public Class frm_TerminalAndDoor
                 ' Replies come through a service event, and controls may only be touched on the UI
                 ' thread, so display is marshalled with BeginInvoke. The next request is sent
                 ' straight away and does not wait for the display.
-                BeginInvoke(New EventHandler(AddressOf DisplayTerminalPara), New Object() {Ea})
+                BeginInvoke(New EventHandler(AddressOf DisplayTerminalPara), New Object() {Ea, EventArgs.Empty})
                 ReadTerminal()
             Case Define.CommandType.GetDoorSetting
                 ' A door read is a single reply, so the handler is detached on the first one.

@@ -30,6 +30,8 @@ Public Class Device
     Private NextLogIndex As Integer = 1
     Private ClockOffset As TimeSpan
     Private ReadOnly Security() As Byte = {2, 2, 2, 2, 2, 2, 2, 2}
+    ' Card readers: 1 answering, 8 not responding; a pushed BF50 Off (0x1E) or On (0x1D) log sets it.
+    Private ReadOnly Readers() As Byte = {1, 1, 1, 1, 1, 1, 1, 1}
     Private Defense, FireDetection As Byte
 
     Public Sub New(ByVal MacText As String, ByVal TerminalID As Integer, ByVal Model As Byte, ByVal Passcode As String)
@@ -79,7 +81,7 @@ Public Class Device
             For D As Integer = 0 To 7
                 P(28 + D) = If(D < DoorCount, 2, 0)
                 P(36 + D) = If(D < DoorCount, Security(D), 3)
-                P(44 + D) = If(D < DoorCount, 1, 0)
+                P(44 + D) = If(D < DoorCount, Readers(D), 0)
             Next
         End SyncLock
         Try
@@ -189,7 +191,7 @@ Public Class Device
             Case &H36
                 Reply.AddRange(Enumerable.Range(0, 8).Select(Function(D) CByte(If(D < DoorCount, 2, 0))))
             Case &H3B, &H4B
-                Reply.AddRange(Enumerable.Range(0, 8).Select(Function(D) CByte(If(D < DoorCount, 1, 0))))
+                Reply.AddRange(Enumerable.Range(0, 8).Select(Function(D) CByte(If(D < DoorCount, Readers(D), 0))))
             Case &H3C ' 0 fire detection (0 enables), 1 defense (1 on), 2 alarm off
                 If P(0) = 0 Then FireDetection = 1 - P(1)
                 If P(0) = 1 Then Defense = P(1)
@@ -247,6 +249,7 @@ Public Class Device
         Dim P As New List(Of Byte)
         SyncLock State
             If Cmd = &H51 Then P.AddRange({0, 1})
+            If EventCode = &H1D OrElse EventCode = &H1E Then Readers(Door - 1) = If(EventCode = &H1D, 1, 8)
             P.AddRange(AddLog(Door, EventCode, UserID, CardNo))
         End SyncLock
         If Cmd = &H52 Then

@@ -1,0 +1,190 @@
+Imports Pool
+Imports Solledex
+
+''' <summary>
+''' Behind the trial gate, wired as MainForm_Load wires the program (WelsarexEventCenter.ini), with
+''' stubs/Terminal connected as terminal 1 (model 0: doors 1 and 2).
+''' </summary>
+Public Class MonitorFixture
+    Implements IDisposable
+
+    Public ReadOnly T As TerminalFixture
+
+    Public Sub New()
+        Gate.LogOn()
+        WelsarexEventCenter.ini()
+        T = New TerminalFixture
+        TerminalFixture.WaitFor(Function() Not String.IsNullOrEmpty(Terminal.GetChannelID(1)))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        T.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' Answers the modal windows a click opens, from a timer that runs in their own message loop.
+''' Message boxes are closed, a batch's progress window once every terminal has answered; their
+''' texts go to Messages. Other windows go to Act until it closes them; after 30 s every modal
+''' window is closed, so a test that waits in vain fails instead of hanging.
+''' </summary>
+Public Class Dialogs
+    Implements IDisposable
+
+    Private ReadOnly Tm As New Timer With {.Interval = 100}
+    Private ReadOnly Until As Date = Now.AddSeconds(30)
+    Public ReadOnly Messages As New List(Of String)
+
+    Public Sub New(Optional ByVal Act As Action(Of Form) = Nothing)
+        AddHandler Tm.Tick, Sub()
+                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                    If Not (F.Modal AndAlso F.Visible) Then Continue For
+                                    ' Mono's message box keeps its text in this field.
+                                    Dim Text As Reflection.FieldInfo = F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                    If Text IsNot Nothing Then
+                                        Messages.Add(CStr(Text.GetValue(F)))
+                                        F.Close()
+                                    ElseIf TypeOf F Is frm_AsyncExecuteCommand Then
+                                        If MonitorTests.Find(Of Button)(F, "btn_Cancel").Text <> "执行完成" AndAlso Now < Until Then Continue For
+                                        Messages.AddRange(F.Controls.Find("lbl_Note", True).Select(Function(L) L.Text))
+                                        F.Close()
+                                    ElseIf Now > Until Then
+                                        F.Close()
+                                    ElseIf Act IsNot Nothing Then
+                                        Act(F)
+                                    End If
+                                Next
+                            End Sub
+        Tm.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Tm.Dispose()
+    End Sub
+End Class
+
+<Collection("SqlServer")>
+Public Class MonitorTests
+    Implements IClassFixture(Of MonitorFixture)
+
+    Private ReadOnly F As MonitorFixture
+
+    Public Sub New(ByVal Fixture As MonitorFixture)
+        F = Fixture
+    End Sub
+
+    Public Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
+        Return CType(Parent.Controls.Find(Name, True)(0), T)
+    End Function
+
+    ''' <summary>
+    ''' Waits for what arrives on other threads and is shown through BeginInvoke.
+    ''' </summary>
+    Private Shared Function WaitUntil(ByVal Condition As Func(Of Boolean)) As Boolean
+        Dim Until As Date = Now.AddSeconds(15)
+        Do Until Condition() OrElse Now > Until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Return Condition()
+    End Function
+
+    ''' <summary>
+    ''' The ID of door DoorIndex of terminal 1, added when the database has none.
+    ''' </summary>
+    Private Shared Function DoorOf(ByVal DoorIndex As Integer) As Integer
+        Dim ID As Object = DBCommon.ExecuteScalar("select DoorID from Door where TerminalID=1 and DoorIndex=" & DoorIndex)
+        If ID IsNot Nothing AndAlso Not IsDBNull(ID) Then Return CInt(ID)
+        Dim D As New DBData.Door With {.TerminalID = 1, .DoorIndex = DoorIndex, .DoorName = "门" & DoorIndex}
+        Module1.DBStore.AddDoor(D)
+        Return D.DoorID
+    End Function
+
+    Private Shared Function DoorLogCount(ByVal Condition As String) As Integer
+        Return CInt(DBCommon.ExecuteScalar("select count(*) from DoorLog where TerminalID=1 and " & Condition))
+    End Function
+
+    ' Jobs 26, 79, 80, 42: the listener takes the log, the event centre saves it and the text monitor and the
+    ' person log report show it.
+    <Fact>
+    Public Sub RealtimeLog_IsSaved_AndShownInTheTextMonitorAndThePersonLog()
+        Func.WriteConfigChildrenValue(New Dictionary(Of String, String) From {{"a", "6"}}, "MonitorImage/ActivatedEvent")
+        Dim Monitor As New frm_Monitor_Text
+        Using Main As Form = Gate.AddForm(Monitor)
+            F.T.Tell("log 1 2 6 4321 87654321")
+            Assert.True(WaitUntil(Function() Monitor.Controls.Find("txt_DateTime", True).Any(Function(C) C.Text.Contains("卡号:87654321"))))
+        End Using
+        Assert.True(WaitUntil(Function() DoorLogCount("CardNo='87654321' and EventID=6 and DoorNo=2") = 1))
+        Dim Report As New frmReportCar_Log(1)
+        Using Main As Form = Gate.AddForm(Report)
+            Find(Of Button)(Report, "btnFind").PerformClick()
+            Dim Grid As DataGridView = Find(Of DataGridView)(Report, "DataGridView1")
+            Assert.Contains(Grid.Rows.Cast(Of DataGridViewRow), Function(R) CStr(R.Cells("CardNo").Value) = "87654321")
+        End Using
+    End Sub
+
+    ' Jobs 27, 71: the control centre opens a door of the selected terminal, then downloads the log the terminal
+    ' made of it into DoorLog.
+    <Fact>
+    Public Sub ControlCenter_OpensDoor_AndDownloadsTheTerminalsLogs()
+        Dim Center As New frm_ControlCenter
+        Using Main As Form = Gate.AddForm(Center), D As New Dialogs()
+            Dim Grid As DataGridView = Find(Of DataGridView)(Center, "dgv1")
+            Assert.True(WaitUntil(Function() Grid.Rows.Cast(Of DataGridViewRow).Any(Function(R) CStr(R.Cells("TerminalIDColumn").Value) = "1")))
+            Grid.ClearSelection()
+            Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("TerminalIDColumn").Value) = "1").Selected = True
+            Assert.Contains(Find(Of ListView)(Center, "ListView1").Items.Cast(Of ListViewItem), Function(I) I.SubItems(1).Text = TerminalFixture.Mac)
+            Dim Before As Integer = DoorLogCount("EventID=47")
+            CType(Find(Of ToolStrip)(Center, "ToolStrip1").Items("btn_OpenDoor"), ToolStripDropDownButton).DropDownItems("mnu_Door1").PerformClick()
+            Find(Of ToolStrip)(Center, "ToolStrip1").Items("btn_DownloadLog").PerformClick()
+            Assert.Equal(2, D.Messages.Count)
+            Assert.StartsWith("执行成功", D.Messages(0))
+            Assert.StartsWith("执行成功.Amount:", D.Messages(1))
+            Assert.True(WaitUntil(Function() DoorLogCount("EventID=47 and DoorNo=1") > Before))
+        End Using
+    End Sub
+
+    ' Jobs 24, 23: the gate monitor opens the person entrance its setting names, and the terminal answers.
+    <Fact>
+    Public Sub GateMonitor_OpensTheEntranceDoor()
+        Func.WriteConfig("Monitor/Door/InDoorID", DoorOf(1))
+        Dim Monitor As New frm_Monitor_Door
+        Using Main As Form = Gate.AddForm(Monitor), D As New Dialogs()
+            Find(Of Button)(Monitor, "btnInDoor").PerformClick()
+            Assert.StartsWith("执行成功", Assert.Single(D.Messages))
+        End Using
+    End Sub
+
+    ' Jobs 25, 72: a map added with door 1 on it; the door's light goes grey when the terminal reports its
+    ' reader off, and lights again when it is back.
+    <Fact>
+    Public Sub MapAdded_WithADoorWhoseLightFollowsTheTerminal()
+        Dim DoorID As Integer = DoorOf(1)
+        Dim Map As New frm_Monitor_Map
+        Using Main As Form = Gate.AddForm(Map)
+            Using D As New Dialogs(Sub(Dlg)
+                                       Find(Of TextBox)(Dlg, "txt_Name").Text = "一号楼"
+                                       Find(Of PictureBox)(Dlg, "pic_Image").Image = New Bitmap(200, 100)
+                                       Dim Doors As CheckedListBox = Find(Of CheckedListBox)(Dlg, "lst_Door")
+                                       For i As Integer = 0 To Doors.Items.Count - 1
+                                           If CInt(CType(Doors.Items(i), DataRowView)("DoorID")) = DoorID Then Doors.SetItemChecked(i, True)
+                                       Next
+                                       Find(Of Button)(Dlg, "btn_OK").PerformClick()
+                                   End Sub)
+                CType(Find(Of ToolStrip)(Map, "ToolStrip1").Items("btn_Add_Tool"), ToolStripButton).PerformClick()
+            End Using
+            Dim Tree As TreeView = Find(Of TreeView)(Map, "Tree_MapName")
+            Tree.SelectedNode = Tree.Nodes.Cast(Of TreeNode).Last(Function(N) N.Text = "一号楼")
+            Dim Light As LightControl = Find(Of PictureBox)(Map, "Pic_MainMap").Controls.OfType(Of LightControl).Single()
+            Dim IsLit As Func(Of Boolean) = Function() CType(Find(Of PictureBox)(Light, "pic_Image").Image, Bitmap).GetPixel(0, 0).ToArgb() = Color.White.ToArgb()
+            Assert.Equal(DoorID, Light.DoorID)
+            Assert.True(IsLit())
+            F.T.Tell("log 1 1 30 0 0")
+            Assert.True(WaitUntil(Function() Not IsLit()))
+            Threading.Thread.Sleep(2000) ' the keep-alives that follow say the same
+            Assert.False(IsLit())
+            F.T.Tell("log 1 1 29 0 0")
+            Assert.True(WaitUntil(IsLit))
+        End Using
+    End Sub
+End Class
