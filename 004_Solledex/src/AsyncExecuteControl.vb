@@ -209,7 +209,7 @@ Public Class AsyncExecuteControl
     ''' </summary>
     Public Sub InvokeFinished(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeFinished), Nothing)
+            Me.BeginInvoke(New System.EventHandler(AddressOf InvokeFinished), Nothing, EventArgs.Empty)
         Else
             AsyncExecuteHelp.Raise_ExecuteFinished(_TerminalID)
         End If
@@ -274,7 +274,7 @@ Public Class AsyncExecuteControl
     End Sub
     Public Sub SetImageVisible(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            Me.BeginInvoke(New System.EventHandler(AddressOf SetImageVisible), Nothing)
+            Me.BeginInvoke(New System.EventHandler(AddressOf SetImageVisible), Nothing, EventArgs.Empty)
         Else
             pic_Image.Visible = True
             pro_Status.Visible = False

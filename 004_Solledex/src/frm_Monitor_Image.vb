@@ -64,7 +64,7 @@ Public Class frm_Monitor_Image
         ' This overload runs on a thread-pool thread. It marshals to the UI thread before touching
         ' the ToolTip.
         If Me.IsHandleCreated Then
-            Me.BeginInvoke(New EventHandler(AddressOf PopTipCamera), Nothing)
+            Me.BeginInvoke(New EventHandler(AddressOf PopTipCamera), Nothing, EventArgs.Empty)
         End If
     End Sub
 

@@ -366,8 +366,16 @@ Partial Public Class frm_TerminalAndDoor
                 txt_WebManagementPort.Text = ent.WebManagementPort
         End Select
     End Sub
+    ''' <summary>
+    ''' Runs on the thread of the last reply. As with a door, the terminal can only be written back
+    ''' after its parameters have been read.
+    ''' </summary>
     Private Sub SetTerminalButtonEnable()
-
+        If InvokeRequired Then
+            BeginInvoke(New Para.EmptyHandler(AddressOf SetTerminalButtonEnable))
+        Else
+            btnUpdateTerminal.Enabled = CanTerminal
+        End If
     End Sub
 
 #End Region

@@ -60,17 +60,18 @@ Partial Public Class frm_TerminalAndDoor
         cbo_AntiPassBack.Items.Add("禁用")
         cbo_AntiPassBack.Items.Add("启用")
 
-        ' Entries are appended in this order and never cleared here.
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.DoorSensorMode) '读取门磁类型
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.AccessLogRecord) '读取门禁事件记录
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.MultipleBadgeTimeZoneIndex) '读取多卡开门的时间段
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.CardAndAdminPasswordTimeZoneIndex) '读取卡加管理员密码开门的时间段
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.LockReleaseTimeZoneIndex) '读取开锁时间段
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.AntiPassBackLevel) '读取反潜回级别
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.CardOrCommonPasswordTimeZoneIndex) '读取卡或普通密码开门的时间段
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.CardAndPersonalPasswordTimeZoneIndex) '读取卡加个人密码开门的时间段
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.CardOnlyTimeZoneIndex) '读取只有卡开门的时间段
-        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.MultipleBadgeAndPersonalPasswordTimeZoneIndex) '读取多卡加个人密码的时间段
+        ' Entries are appended in this order and never cleared here: the terminal parameters
+        ' DisplayTerminalPara shows, of which btnUpdateTerminal writes three back.
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.SEMACIPAddress) '读取IP地址
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.DORTAVOSubnetMask) '读取子网掩码
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.DORTAVOGateway) '读取网关
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.SEMACDNSServer) '读取DNS服务器
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.SoftwareIPAddress) '读取软件IP地址
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.ListenPortNumber) '读取监听端口
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.AntiPassBack) '读取反潜回
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.AntiDuress) '读取防胁迫
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.NextSEMACIP) '读取下一台控制器IP
+        cmdList.Add(TaldaLia.Request.ConfigureSystemParameterRequest.ParameterType.WebManagementPort) '读取网页管理端口
 
         System.Windows.Forms.Application.DoEvents()
 

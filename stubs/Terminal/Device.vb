@@ -57,7 +57,10 @@ Public Class Device
         End Get
     End Property
 
+    Private Host As String, Port, KeepAliveSeconds As Integer
+
     Public Sub Start(ByVal Host As String, ByVal Port As Integer, ByVal KeepAliveSeconds As Integer)
+        Me.Host = Host : Me.Port = Port : Me.KeepAliveSeconds = KeepAliveSeconds
         Net = New TcpClient(Host, Port).GetStream()
         SendKeepAlive(Nothing)
         KeepAliveTimer = New Threading.Timer(AddressOf SendKeepAlive, Nothing, KeepAliveSeconds * 1000, KeepAliveSeconds * 1000)
@@ -110,6 +113,13 @@ Public Class Device
         End Try
         KeepAliveTimer.Dispose()
         Console.WriteLine("closed " & TerminalID)
+        ' As a real terminal restarts (e.g. after its parameters were saved), it connects again a
+        ' second later, with what it keeps in memory.
+        Threading.Thread.Sleep(1000)
+        Try
+            Start(Host, Port, KeepAliveSeconds)
+        Catch ex As Exception ' the listener is gone
+        End Try
     End Sub
 
     Private Sub Answer(ByVal F() As Byte)

@@ -9,7 +9,8 @@
 '   capture <terminal ID> <door> <event code> <user ID> <card no> <jpeg>   camera image (0x52)
 '   quit (or the end of input)
 ' Standard output: "ack <terminal ID> <log index>" for each acknowledged real-time log, "closed
-' <terminal ID>" when the server closes a terminal's connection.
+' <terminal ID>" when the server closes a terminal's connection; that terminal connects again a
+' second later.
 Module Program
 
     Sub Main(ByVal args As String())

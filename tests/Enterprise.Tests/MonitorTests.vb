@@ -24,7 +24,7 @@ End Class
 
 ''' <summary>
 ''' Answers the modal windows a click opens, from a timer that runs in their own message loop.
-''' Message boxes are closed, a batch's progress window once every terminal has answered; their
+''' Message boxes are answered Yes, a batch's progress window closed once every terminal has answered; their
 ''' texts go to Messages. Other windows go to Act until it closes them; after 30 s every modal
 ''' window is closed, so a test that waits in vain fails instead of hanging.
 ''' </summary>
@@ -43,7 +43,7 @@ Public Class Dialogs
                                     Dim Text As Reflection.FieldInfo = F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                     If Text IsNot Nothing Then
                                         Messages.Add(CStr(Text.GetValue(F)))
-                                        F.Close()
+                                        F.DialogResult = DialogResult.Yes
                                     ElseIf TypeOf F Is frm_AsyncExecuteCommand Then
                                         If MonitorTests.Find(Of Button)(F, "btn_Cancel").Text <> "执行完成" AndAlso Now < Until Then Continue For
                                         Messages.AddRange(F.Controls.Find("lbl_Note", True).Select(Function(L) L.Text))
@@ -187,4 +187,66 @@ Public Class MonitorTests
             Assert.True(WaitUntil(IsLit))
         End Using
     End Sub
+
+    ' Job 52: a terminal and a door added under a new zone; the terminal's parameters pushed (it restarts and
+    ' reads them back) and then the door's settings.
+    <Fact>
+    Public Sub TerminalAndDoor_Added_AndTheirParametersPushed()
+        DBCommon.ExecuteNonQuery("delete from Door where TerminalID=1 and DoorIndex=2")
+        Dim Setup As New frm_TerminalAndDoor
+        Dim Input As String = Nothing
+        Using Main As Form = Gate.AddForm(Setup), D As New Dialogs(Sub(Dlg)
+                                                                        Find(Of TextBox)(Dlg, "txtValue").Text = Input
+                                                                        Find(Of Button)(Dlg, "btnOK").PerformClick()
+                                                                    End Sub)
+            Dim Tree As TreeView = Find(Of TreeView)(Setup, "TreeView1")
+            Dim Pick As Func(Of String, TreeNode) = Function(Text) Tree.Nodes.Cast(Of TreeNode).SelectMany(Function(N) Flatten(N)).First(Function(N) N.Text = Text)
+            Input = "一区"
+            Tree.ContextMenuStrip.Items("mnuAdd").PerformClick()
+            Tree.SelectedNode = Pick("一区")
+            Input = "1"
+            Find(Of Button)(Setup, "btnAddTerminal").PerformClick()
+            Tree.SelectedNode = Pick("1")
+            Input = "2"
+            Find(Of Button)(Setup, "btnAddDoor").PerformClick()
+            Find(Of ComboBox)(Setup, "cbo_AntiDuress").SelectedIndex = 1
+            Find(Of TextBox)(Setup, "txt_AntiDuress_Password").Text = "123"
+            Find(Of ComboBox)(Setup, "cbo_AntiPassBack").SelectedIndex = 1
+            Find(Of TextBox)(Setup, "txt_AntiPassBack_Time").Text = "30"
+            Find(Of TextBox)(Setup, "txt_NextDortavoIP").Text = "192.168.1.20"
+            Dim Channel As String = Terminal.GetChannelID(1)
+            Find(Of Button)(Setup, "btnUpdateTerminal").PerformClick()
+            Assert.StartsWith("执行成功", Assert.Single(D.Messages))
+            Assert.True(WaitUntil(Function() Terminal.GetChannelID(1) <> Channel AndAlso Terminal.GetChannelID(1) <> ""))
+            Tree.SelectedNode = Pick("一区")
+            Tree.SelectedNode = Pick("1")
+            Assert.True(WaitUntil(Function() Find(Of TextBox)(Setup, "txt_NextDortavoIP").Text = "192.168.1.20"))
+            Assert.Equal("123", Find(Of TextBox)(Setup, "txt_AntiDuress_Password").Text)
+            Assert.Equal(DoorOf(2).ToString, Pick("2").Name)
+            ' The new door has no settings yet: they read as 0, which the lock release time refuses.
+            Tree.SelectedNode = Pick("2")
+            Assert.True(WaitUntil(Function() Find(Of ComboBox)(Setup, "cbo_CardOnlyTimeZoneIndex").SelectedIndex = 0))
+            Find(Of NumericUpDown)(Setup, "nup_LockReleaseTime").Value = 5
+            Find(Of NumericUpDown)(Setup, "nup_DoorOpenDelayTime").Value = 10
+            Find(Of ComboBox)(Setup, "cbo_AccessLogRecord").SelectedIndex = 1
+            Find(Of ComboBox)(Setup, "cbo_DoorSensorMode").SelectedIndex = 1
+            Find(Of ComboBox)(Setup, "cbo_CardOnlyTimeZoneIndex").SelectedIndex = 1
+            Find(Of Button)(Setup, "btnUpdateDoor").PerformClick()
+            Assert.StartsWith("执行成功", D.Messages.Last)
+            Tree.SelectedNode = Pick("1")
+            Tree.SelectedNode = Pick("2")
+            Assert.True(WaitUntil(Function() Find(Of NumericUpDown)(Setup, "nup_LockReleaseTime").Value = 5))
+            Assert.Equal(1, Find(Of ComboBox)(Setup, "cbo_CardOnlyTimeZoneIndex").SelectedIndex)
+            ' Deleting the door, then the zone with its terminal, leaves the terminal tree as it was.
+            Find(Of Button)(Setup, "btnDeleteDoor").PerformClick()
+            Tree.SelectedNode = Pick("一区")
+            Tree.ContextMenuStrip.Items("mnuDelete").PerformClick()
+            Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from Door where TerminalID=1 and DoorIndex=2")))
+            Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from Terminal where TerminalID=1")))
+        End Using
+    End Sub
+
+    Private Shared Function Flatten(ByVal Node As TreeNode) As IEnumerable(Of TreeNode)
+        Return {Node}.Concat(Node.Nodes.Cast(Of TreeNode).SelectMany(Function(N) Flatten(N)))
+    End Function
 End Class
