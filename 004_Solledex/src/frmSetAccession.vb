@@ -1,6 +1,7 @@
 Public Class frmSetAccession
     Private En As DBData.Owner = Nothing
     Private CtrUser As DoorTreeControl = Nothing
+    Private CtrCar As DoorTreeControl = Nothing
 
 
     Public Sub New(ByVal Entity As DBData.Owner)
@@ -24,6 +25,13 @@ Public Class frmSetAccession
             .LoadData()
             .SetValue(UserDoorList)
         End With
+        CtrCar = New DoorTreeControl(Para.TypeOfDoor.CarWay)
+        With CtrCar
+            .Dock = DockStyle.Fill
+            pnlCar.Controls.Add(CtrCar)
+            .LoadData()
+            .SetValue(UserDoorList)
+        End With
     End Sub
 
     Private Sub btnUserWay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUserWay.Click
@@ -40,7 +48,8 @@ Public Class frmSetAccession
 
     Private Sub btnCarWay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCarWay.Click
         Try
-
+            CtrCar.UploadPersonToTerminal(En)
+            Me.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text)
         End Try

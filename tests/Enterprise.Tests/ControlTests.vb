@@ -73,7 +73,7 @@ Public Class ControlTests
         DBStore.AddOwner(Person)
         Using Frm As New frmSetAccession(Person)
             Frm.Show()
-            Dim Entrance As TreeNode = Find(Of TreeView)(Frm, "TreeView1").Nodes(0).Nodes(0).Nodes(0)
+            Dim Entrance As TreeNode = Find(Of TreeView)(Find(Of Panel)(Frm, "pnlUser"), "TreeView1").Nodes(0).Nodes(0).Nodes(0)
             Assert.Equal("一号楼大门", Entrance.Text)
             Assert.Equal({True, False}, Entrance.Nodes.Cast(Of TreeNode).Select(Function(n) n.Checked))
 

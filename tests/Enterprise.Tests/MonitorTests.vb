@@ -25,8 +25,9 @@ End Class
 ''' <summary>
 ''' Answers the modal windows a click opens, from a timer that runs in their own message loop.
 ''' Message boxes are answered Yes, a batch's progress window closed once every terminal has answered; their
-''' texts go to Messages. Other windows go to Act until it closes them; after 30 s every modal
-''' window is closed, so a test that waits in vain fails instead of hanging.
+''' texts go to Messages. Other windows go to Act until it closes them; only the innermost one is
+''' answered. After 30 s every modal window is closed, so a test that waits in vain fails instead
+''' of hanging.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
@@ -34,26 +35,37 @@ Public Class Dialogs
     Private ReadOnly Tm As New Timer With {.Interval = 100}
     Private ReadOnly Until As Date = Now.AddSeconds(30)
     Public ReadOnly Messages As New List(Of String)
+    Private Acting As Boolean
 
     Public Sub New(Optional ByVal Act As Action(Of Form) = Nothing)
         AddHandler Tm.Tick, Sub()
-                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If Not (F.Modal AndAlso F.Visible) Then Continue For
+                                Dim F As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(W) W.Modal AndAlso W.Visible)
+                                If F IsNot Nothing Then
                                     ' Mono's message box keeps its text in this field.
                                     Dim Text As Reflection.FieldInfo = F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                     If Text IsNot Nothing Then
                                         Messages.Add(CStr(Text.GetValue(F)))
                                         F.DialogResult = DialogResult.Yes
                                     ElseIf TypeOf F Is frm_AsyncExecuteCommand Then
-                                        If MonitorTests.Find(Of Button)(F, "btn_Cancel").Text <> "执行完成" AndAlso Now < Until Then Continue For
-                                        Messages.AddRange(F.Controls.Find("lbl_Note", True).Select(Function(L) L.Text))
-                                        F.Close()
+                                        If MonitorTests.Find(Of Button)(F, "btn_Cancel").Text = "执行完成" OrElse Now > Until Then
+                                            Messages.AddRange(F.Controls.Find("lbl_Note", True).Select(Function(L) L.Text))
+                                            F.Close()
+                                        End If
                                     ElseIf Now > Until Then
                                         F.Close()
-                                    ElseIf Act IsNot Nothing Then
-                                        Act(F)
+                                    ElseIf Act IsNot Nothing AndAlso Not Acting Then
+                                        ' Posted: Mono's timer does not tick while its handler runs, and Act may
+                                        ' open a window of its own.
+                                        Acting = True
+                                        F.BeginInvoke(New Action(Sub()
+                                                                     Try
+                                                                         Act(F)
+                                                                     Finally
+                                                                         Acting = False
+                                                                     End Try
+                                                                 End Sub))
                                     End If
-                                Next
+                                End If
                             End Sub
         Tm.Start()
     End Sub
@@ -244,6 +256,97 @@ Public Class MonitorTests
             Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from Door where TerminalID=1 and DoorIndex=2")))
             Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from Terminal where TerminalID=1")))
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Runs Body with terminal 1 in a zone of the terminal tree, where the door trees find it; the zone
+    ''' and the terminal's row go again after.
+    ''' </summary>
+    Private Shared Sub WithTerminalInZone(ByVal Body As Action)
+        Dim Zone As New DBData.CommonDepartment With {.Department = "二区"}
+        Zone.Did = Module1.DBStore.AddTerminalDepartment(Zone)
+        Module1.DBStore.AddTerminal(New DBData.Terminal With {.TerminalID = 1, .TerminalName = "二区大门", .Department = Zone.Did})
+        Try
+            Body()
+        Finally
+            Module1.DBStore.DeleteTerminalDepartment(Zone)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The name of a user as terminal 1 keeps it.
+    ''' </summary>
+    Private Shared Function NameOnTerminal(ByVal UserID As UInteger) As String
+        Dim Ea As New TaldaLia.Service.ExecuteArgz(Terminal.GetChannelID(1), New TaldaLia.Request.GetUserDataRequest(1, UserID))
+        Dim Reply As TaldaLia.Service.ExecuteArgz = New TaldaLia.Service.Actor(Ea).SendAndReceive()
+        Return If(Reply.IsCompleted, CType(Reply.CallbackEntity, TaldaLia.Entity.GetUserDataEntity).UserName, "")
+    End Function
+
+    ' Jobs 29, 30: a visitor signed in with a temporary card and signed out. The card's door rights are refused:
+    ' only a card of the licence's card list (which Law.ini loads behind the trial gate) may have them.
+    <Fact>
+    Public Sub Visitor_SignedInWithATemporaryCard_AndSignedOut()
+        Dim House As String = Module1.DBStore.AddOwnerDepartment(New DBData.CommonDepartment With {.Department = "三栋"})
+        Module1.DBStore.AddOwner(New DBData.Owner With {.UserID = 7301, .UserName = "李四", .DepType = Solledex.Para.TypeOfPerson.House, .Department = House,
+                                                        .PersonalPhone = "13800000000", .CarNo = "", .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
+        Dim Visit As New frm_Visitor_Add
+        Using Main As Form = Gate.AddForm(Visit), D As New Dialogs(
+            Sub(Dlg)
+                Find(Of ComboBox)(Dlg, "cmbBox").SelectedValue = "UserName"
+                Find(Of TextBox)(Dlg, "txtValue").Text = "李四"
+                Find(Of Button)(Dlg, "btnFind").PerformClick()
+                Find(Of DataGridView)(Dlg, "DataGridView1").Rows(0).Selected = True
+                Find(Of Button)(Dlg, "btnOK").PerformClick()
+            End Sub)
+            Find(Of TextBox)(Visit, "txtUserName_V").Text = "王五"
+            Find(Of TextBox)(Visit, "txtCardNo_V").Text = "99000001"
+            Find(Of Button)(Visit, "btnFindOwner").PerformClick()
+            Assert.Equal("李四", Find(Of TextBox)(Visit, "txtUserName_O").Text)
+            Find(Of Button)(Visit, "btnAccessVisitor").PerformClick()
+            Find(Of Button)(Visit, "btnOK").PerformClick()
+            Assert.Equal("卡号未导入系统！卡号:99000001", D.Messages(0))
+            Assert.StartsWith("添加成功", D.Messages(1))
+        End Using
+        Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from VisitorCardNoStatus where CardNo='99000001'")))
+        Assert.Equal(1, CInt(DBCommon.ExecuteScalar("select count(*) from Visitor where CardNo='99000001' and OutDate is null")))
+
+        Dim Finder As New frm_Visitor_Find
+        Using D As New Dialogs(Sub(Dlg)
+                                   Find(Of DataGridView)(Dlg, "DataGridView1").Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("CardNo").Value) = "99000001").Selected = True
+                                   Find(Of Button)(Dlg, "btnOK").PerformClick()
+                               End Sub)
+            Assert.Equal(DialogResult.OK, Finder.ShowDialog())
+        End Using
+        Dim Leave As New frm_Visitor_Add With {.IsAdd = False}
+        Leave.SetValue(Finder.SelectedRow)
+        Using D As New Dialogs(Sub(Dlg) Find(Of Button)(Dlg, "btnOK").PerformClick())
+            Leave.ShowDialog()
+            Assert.Equal({"操作成功"}, D.Messages)
+        End Using
+        Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from Visitor where CardNo='99000001' and OutDate is null")))
+    End Sub
+
+    ' Job 68: a car's right to a car way is stored and sent to the terminal (the upload a visitor's card takes).
+    <Fact>
+    Public Sub SetAccession_UploadsACarsCarWay()
+        DBCommon.ExecuteNonQuery("delete from Door where TerminalID=1 and DoorIndex=2")
+        Dim CarGate As New DBData.Door With {.TerminalID = 1, .DoorIndex = 2, .DoorName = "车道", .DoorType = Solledex.Para.TypeOfDoor.CarWay}
+        Module1.DBStore.AddDoor(CarGate)
+        Dim Car As New DBData.Owner With {.UserID = 7401, .UserName = "粤A12345", .CardNo = "", .DepType = Solledex.Para.TypeOfPerson.HouseCar,
+                                          .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today}
+        Module1.DBStore.AddOwner(Car)
+        WithTerminalInZone(
+            Sub()
+                Using Frm As New frmSetAccession(Car), D As New Dialogs()
+                    Frm.Show()
+                    Flatten(Find(Of TreeView)(Find(Of Panel)(Frm, "pnlCar"), "TreeView1").Nodes(0)).First(Function(N) N.Text = "车道").Checked = True
+                    Find(Of Button)(Frm, "btnCarWay").PerformClick()
+                    Assert.StartsWith("执行成功", Assert.Single(D.Messages))
+                    Assert.True(Frm.IsDisposed)
+                End Using
+            End Sub)
+        Assert.Equal({CarGate.DoorID}, Module1.DBStore.GetAccessibleDoorListByUserID(7401))
+        Assert.Equal("粤A12345", NameOnTerminal(7401))
     End Sub
 
     Private Shared Function Flatten(ByVal Node As TreeNode) As IEnumerable(Of TreeNode)
