@@ -198,7 +198,8 @@ Partial Friend Class MSSQLDB
     End Sub
 
     ''' <summary>
-    ''' The advertising tree has no table of its own: its nodes are DepartmentHouse rows with Flag 3.
+    ''' The advertising tree has no table of its own: its nodes are DepartmentHouse rows with Flag 3;
+    ''' frm_DevicesWB keeps the slots under them in Guanggao and their placements in GuanggaoWB.
     ''' </summary>
     Public Function AddGuanggaoDepartment(ByVal En As CommonDepartment) As String Implements Solledex.iDBStore.AddGuanggaoDepartment
         Dim cmt As String = AddHouseDepartment(En, 3)
@@ -206,7 +207,9 @@ Partial Friend Class MSSQLDB
         Return cmt
     End Function
     Public Sub DeleteGuanggaoDepartment(ByVal En As CommonDepartment) Implements Solledex.iDBStore.DeleteGuanggaoDepartment
-        ExecuteWithParameters("delete from DepartmentHouse where Flag=3 and Department like @Dep + '%'", False, "@Dep", En.Department)
+        ExecuteWithParameters("delete from GuanggaoWB where GuanggaoID IN(select ID from Guanggao where Department IN(select Did from DepartmentHouse where Flag=3 and Department like @Dep + '%')) " & _
+            "delete from Guanggao where Department IN(select Did from DepartmentHouse where Flag=3 and Department like @Dep + '%') " & _
+            "delete from DepartmentHouse where Flag=3 and Department like @Dep + '%'", False, "@Dep", En.Department)
         WriteLog("删除广告位", En.Department)
     End Sub
     Public Function LoadGuanggaoDepartment() As DataTable Implements Solledex.iDBStore.LoadGuanggaoDepartment

@@ -56,7 +56,7 @@ Public Class frm_PersonLift_BatchModify
     End Sub
 
     Private Sub btnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cancel.Click
-
+        ' Nothing to do: the button's DialogResult (Cancel) closes the dialog without saving.
     End Sub
 
     Public Sub SetValue(ByVal B() As Byte)

@@ -102,6 +102,10 @@ Partial Public Class DBFactory
         {"DevicesWB", "CREATE TABLE [DevicesWB]([ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY, [DeviceID] int, [DeviceDate] datetime, [DeviceAddr] nvarchar(255), " &
             "[DeviceBaoyang] nvarchar(255), [DeviceResult] nvarchar(255), [DeviceBug] nvarchar(255), [DeviceProject] nvarchar(255), [DeviceFactory] nvarchar(100), " &
             "[DeviceText] nvarchar(255), [adddate] datetime, [Operator] nvarchar(50))"},
+        {"Guanggao", "CREATE TABLE [Guanggao]([ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY, [Department] nvarchar(50), [GuanggaoNO] nvarchar(50), [GuanggaoName] nvarchar(50), " &
+            "[GuanggaoPos] nvarchar(255), [GuanggaoSize] nvarchar(50), [GuanggaoMoney] decimal(18,2), [GuanggaoText] nvarchar(255), [adddate] datetime, [Operator] nvarchar(50))"},
+        {"GuanggaoWB", "CREATE TABLE [GuanggaoWB]([ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY, [GuanggaoID] int, [GuanggaoClient] nvarchar(100), [GuanggaoTel] nvarchar(50), " &
+            "[GuanggaoContent] nvarchar(255), [GuanggaoBegin] datetime, [GuanggaoEnd] datetime, [GuanggaoMoney] decimal(18,2), [GuanggaoText] nvarchar(255), [adddate] datetime, [Operator] nvarchar(50))"},
         {"tbInput", "CREATE TABLE [tbInput](" & String.Join(", ", Enumerable.Range(0, 26).Select(Function(i) "[" & ChrW(65 + i) & "] nvarchar(255)")) & ")"},
         {"VDetaiFeeCommon", "CREATE VIEW [VDetaiFeeCommon] AS " &
             "SELECT fcFee, adddate AS AddDate, CASE feeStyle WHEN '0' THEN 0 WHEN '1' THEN 1 END AS feeStyle FROM DetaiFeeCommon WHERE feeStyle IN ('0','1') " &

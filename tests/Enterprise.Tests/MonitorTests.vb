@@ -349,6 +349,130 @@ Public Class MonitorTests
         Assert.Equal("粤A12345", NameOnTerminal(7401))
     End Sub
 
+    ''' <summary>
+    ''' Adds a node under the root of a department tree through its menu, and selects it.
+    ''' </summary>
+    Private Shared Function AddTreeNode(ByVal Tree As TreeView, ByVal Text As String) As TreeNode
+        Using D As New Dialogs(Sub(Dlg)
+                                   Find(Of TextBox)(Dlg, "txtValue").Text = Text
+                                   Find(Of Button)(Dlg, "btnOK").PerformClick()
+                               End Sub)
+            Tree.SelectedNode = Tree.Nodes(0)
+            Tree.ContextMenuStrip.Items("mnuAdd").PerformClick()
+        End Using
+        Tree.SelectedNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(N) N.Text = Text)
+        Return Tree.SelectedNode
+    End Function
+
+    Private Shared Function GridHas(ByVal Grid As DataGridView, ByVal Column As String, ByVal Value As String) As Boolean
+        Return Grid.Rows.Cast(Of DataGridViewRow).Any(Function(R) Convert.ToString(R.Cells(Column).Value) = Value)
+    End Function
+
+    ' Jobs 19, 20: a device registered under a new node of the device tree, then a maintenance record of it.
+    <Fact>
+    Public Sub Devices_Registered_AndTheirMaintenanceRecorded()
+        Dim Register As New frm_Devices With {.Tag = 801}
+        Using Main As Form = Gate.AddForm(Register)
+            AddTreeNode(Find(Of TreeView)(Register, "TreeView1"), "水泵房")
+            Find(Of TextBox)(Register, "edtDeviceNO").Text = "SB-001"
+            Find(Of TextBox)(Register, "edtDeviceName").Text = "一号水泵"
+            Using D As New Dialogs()
+                Find(Of Button)(Register, "btnAdd").PerformClick()
+                Assert.Equal({"新增成功"}, D.Messages)
+            End Using
+            Assert.True(GridHas(Find(Of DataGridView)(Register, "dgvOwner"), "DeviceNO", "SB-001"))
+        End Using
+        Dim Records As New frm_Devices With {.Tag = 802}
+        Using Main As Form = Gate.AddForm(Records), D As New Dialogs(Sub(Dlg)
+                                                                         Find(Of TextBox)(Dlg, "edt_DeviceBaoyang").Text = "张工"
+                                                                         Find(Of Button)(Dlg, "btn_ok").PerformClick()
+                                                                     End Sub)
+            Dim Tree As TreeView = Find(Of TreeView)(Records, "TreeView1")
+            Tree.SelectedNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(N) N.Text = "水泵房")
+            Dim Devices As DataGridView = Find(Of DataGridView)(Records, "dgvOwner")
+            Devices.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("DeviceNO").Value) = "SB-001").Selected = True
+            Find(Of Button)(Records, "btn_WB").PerformClick()
+            Assert.Equal({"新增成功"}, D.Messages)
+            Assert.True(GridHas(Find(Of DataGridView)(Records, "dgvOwnerWB"), "DeviceBaoyang", "张工"))
+        End Using
+    End Sub
+
+    ' Jobs 21, 22: an advertising slot registered under a new node of its tree, then a placement on it.
+    <Fact>
+    Public Sub AdvertisingSlots_Registered_AndTheirPlacementsRecorded()
+        Dim Register As New frm_DevicesWB With {.Tag = 803}
+        Using Main As Form = Gate.AddForm(Register)
+            AddTreeNode(Find(Of TreeView)(Register, "TreeView1"), "东门")
+            Find(Of TextBox)(Register, "edtGuanggaoNO").Text = "GG-01"
+            Find(Of TextBox)(Register, "edtGuanggaoName").Text = "东门灯箱"
+            Find(Of TextBox)(Register, "edtGuanggaoMoney").Text = "1200"
+            Using D As New Dialogs()
+                Find(Of Button)(Register, "btnAdd").PerformClick()
+                Find(Of Button)(Register, "btnAdd").PerformClick()
+                Assert.Equal({"新增成功", "广告位编号已存在"}, D.Messages)
+            End Using
+            Assert.True(GridHas(Find(Of DataGridView)(Register, "dgvOwner"), "GuanggaoNO", "GG-01"))
+        End Using
+        Dim Placements As New frm_DevicesWB With {.Tag = 804}
+        Using Main As Form = Gate.AddForm(Placements), D As New Dialogs()
+            Dim Tree As TreeView = Find(Of TreeView)(Placements, "TreeView1")
+            Tree.SelectedNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(N) N.Text = "东门")
+            Find(Of DataGridView)(Placements, "dgvOwner").Rows(0).Selected = True
+            Find(Of TextBox)(Placements, "edtGuanggaoClient").Text = "某某超市"
+            Find(Of Button)(Placements, "btn_WB").PerformClick()
+            Assert.Equal({"新增成功"}, D.Messages)
+            Assert.True(GridHas(Find(Of DataGridView)(Placements, "dgvOwnerWB"), "GuanggaoClient", "某某超市"))
+        End Using
+    End Sub
+
+    ' Job 32: the floors of a person changed in the batch dialog are stored and shown as the person's floors.
+    <Fact>
+    Public Sub PersonLift_BatchModifiesThePersonsFloors()
+        Module1.DBStore.AddOwner(New DBData.Owner With {.UserID = 7501, .UserName = "赵六", .DepType = Solledex.Para.TypeOfPerson.House, .CardNo = "",
+                                                        .PersonalPassword = "", .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
+        Dim Lift As New frm_PersonLift
+        Using Main As Form = Gate.AddForm(Lift), D As New Dialogs(Sub(Dlg)
+                                                                       Dim Floors As CheckedListBox = Find(Of CheckedListBox)(Dlg, "CheckedListBox1")
+                                                                       Floors.SetItemChecked(1, True)
+                                                                       Floors.SetItemChecked(2, True)
+                                                                       Find(Of Button)(Dlg, "btn_OK").PerformClick()
+                                                                   End Sub)
+            Dim Grid As DataGridView = Find(Of DataGridView)(Lift, "DataGridView1")
+            Grid.ClearSelection()
+            Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("UserID").Value) = "7501").Selected = True
+            Find(Of ToolStrip)(Lift, "ToolStrip1").Items("btn_Modify").PerformClick()
+            Assert.Equal({1, 2}, Find(Of CheckedListBox)(Find(Of Panel)(Lift, "Panel1"), "CheckedListBox1").CheckedIndices.Cast(Of Integer))
+        End Using
+        Assert.Equal(CByte(1), Module1.DBStore.GetPersonFloorData(7501)(2))
+    End Sub
+
+    ' Job 73: the names of the Bluetooth entrances renamed in their grid are saved.
+    <Fact>
+    Public Sub OwnerCarBlue_SavesTheEntranceNames()
+        DBCommon.ExecuteNonQuery("delete from sysblue where stype=1 insert into sysblue([NO],SName,stype) values(1,'入口1',1) insert into sysblue([NO],SName,stype) values(2,'入口2',1)")
+        Using Frm As New frm_OwnerCarBlue With {.Stype = "1"}, D As New Dialogs()
+            Frm.Show()
+            Application.DoEvents()
+            Find(Of DataGridView)(Frm, "DataGridView1").Rows(1).Cells(1).Value = "东入口"
+            Find(Of Button)(Frm, "Button1").PerformClick()
+            Assert.Equal({"保存成功"}, D.Messages)
+        End Using
+        Assert.Equal("东入口", DBCommon.ExecuteScalar("select SName from sysblue where stype=1 and [NO]=2"))
+    End Sub
+
+    ' Job 78: the captured images older than the months CapturedImage/DeleteMonth keeps are deleted.
+    <Fact>
+    Public Sub DeleteCapturedImage_DeletesTheImagesPastTheirMonths()
+        Func.WriteConfig("CapturedImage/DeleteMonth", "2")
+        For Each Age As Integer In {3, 1}
+            DBCommon.ExecuteNonQuery("insert into DoorCaptured([DateTime],TerminalID,DoorNo,LogIndex,UserID) values('" & Tools.DateTimeToSQLString(Now.AddMonths(-Age), Tools.DateType.DateTime) & "',9,1," & Age & ",0)")
+        Next
+        Using Ctr As New DeleteCapturedImageControl
+            Assert.True(WaitUntil(Function() CInt(DBCommon.ExecuteScalar("select count(*) from DoorCaptured where TerminalID=9 and LogIndex=3")) = 0))
+        End Using
+        Assert.Equal(1, CInt(DBCommon.ExecuteScalar("select count(*) from DoorCaptured where TerminalID=9 and LogIndex=1")))
+    End Sub
+
     Private Shared Function Flatten(ByVal Node As TreeNode) As IEnumerable(Of TreeNode)
         Return {Node}.Concat(Node.Nodes.Cast(Of TreeNode).SelectMany(Function(N) Flatten(N)))
     End Function

@@ -58,7 +58,7 @@ Public Class SchemaTests
             Conn.Open()
             Cmd.CommandText = "select count(*) from sysobjects"
             Dim Objects As Integer = CInt(Cmd.ExecuteScalar)
-            Assert.Equal(56, Objects) ' 53 tables, the view, the two procedures
+            Assert.Equal(58, Objects) ' 55 tables, the view, the two procedures
             Cmd.CommandText = "drop table tbInput drop view VDetaiFeeCommon drop procedure calcInputExcelCar"
             Cmd.ExecuteNonQuery()
             DBFactory.UpdateDatabase(Cmd)
