@@ -10,14 +10,20 @@ Public Class frm_Monitor_Map_Add
     Public IsAdd As Boolean = True
     Public MapID As Integer = 0
 
+    Private Lights As List(Of LightControl)
+
     Public Sub New(ByVal lst As List(Of LightControl))
         InitializeComponent()
+        Lights = lst
+    End Sub
+
+    Private Sub frm_Monitor_Map_Add_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             lst_Door.DisplayMember = "DoorName"
             lst_Door.ValueMember = "DoorID"
             lst_Door.DataSource = DBStore.LoadDoor(String.Empty)
-            If IsNothing(lst) Then Exit Sub
-            For Each door As LightControl In lst
+            If IsNothing(Lights) Then Exit Sub
+            For Each door As LightControl In Lights
                 pic_Image.Controls.Add(door)
                 For i As Integer = 0 To lst_Door.Items.Count - 1
                     If lst_Door.Items(i)("DoorID") = door.DoorID Then lst_Door.SetItemChecked(i, True)

@@ -23,11 +23,11 @@ Public Class MonitorFixture
 End Class
 
 ''' <summary>
-''' Answers the modal windows a click opens, from a timer that runs in their own message loop.
-''' Message boxes are answered Yes, a batch's progress window closed once every terminal has answered; their
-''' texts go to Messages. Other windows go to Act until it closes them; only the innermost one is
-''' answered. After 30 s every modal window is closed, so a test that waits in vain fails instead
-''' of hanging.
+''' Answers the modal windows a click opens, from a timer that runs in their own message loop, the
+''' innermost first: message boxes are answered Yes, a batch's progress window is closed once every
+''' terminal has answered, and their texts go to Messages; other windows go to Act until it closes
+''' them. After 30 s every modal window is closed, so a test that waits in vain fails instead of
+''' hanging.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
@@ -116,8 +116,8 @@ Public Class MonitorTests
         Return CInt(DBCommon.ExecuteScalar("select count(*) from DoorLog where TerminalID=1 and " & Condition))
     End Function
 
-    ' Jobs 26, 79, 80, 42: the listener takes the log, the event centre saves it and the text monitor and the
-    ' person log report show it.
+    ' Jobs 26, 28, 79, 80, 42: the listener takes the log, the event centre saves it and the text monitor (which
+    ' opens another of itself in a window of its own) and the person log report show it.
     <Fact>
     Public Sub RealtimeLog_IsSaved_AndShownInTheTextMonitorAndThePersonLog()
         Func.WriteConfigChildrenValue(New Dictionary(Of String, String) From {{"a", "6"}}, "MonitorImage/ActivatedEvent")
@@ -125,6 +125,10 @@ Public Class MonitorTests
         Using Main As Form = Gate.AddForm(Monitor)
             F.T.Tell("log 1 2 6 4321 87654321")
             Assert.True(WaitUntil(Function() Monitor.Controls.Find("txt_DateTime", True).Any(Function(C) C.Text.Contains("卡号:87654321"))))
+            Find(Of ToolStrip)(Monitor, "ToolStrip1").Items("btn_NewWindow").PerformClick()
+            Using Another As Form = Application.OpenForms.OfType(Of frm_Monitor_Text).Single(Function(W) W IsNot Monitor)
+                Assert.True(Another.TopLevel)
+            End Using
         End Using
         Assert.True(WaitUntil(Function() DoorLogCount("CardNo='87654321' and EventID=6 and DoorNo=2") = 1))
         Dim Report As New frmReportCar_Log(1)
@@ -156,22 +160,34 @@ Public Class MonitorTests
         End Using
     End Sub
 
-    ' Jobs 24, 23: the gate monitor opens the person entrance its setting names, and the terminal answers.
+    ' Jobs 23, 24: the gate setting (门岗设置, a dialog of the menu) names the person entrance, which the open
+    ' gate monitor then opens; the terminal answers.
     <Fact>
-    Public Sub GateMonitor_OpensTheEntranceDoor()
-        Func.WriteConfig("Monitor/Door/InDoorID", DoorOf(1))
+    Public Sub GateMonitor_OpensTheEntranceDoorItsSettingNames()
+        Dim DoorID As Integer = DoorOf(1)
+        Func.WriteConfig("Monitor/Door/InDoorID", "")
         Dim Monitor As New frm_Monitor_Door
-        Using Main As Form = Gate.AddForm(Monitor), D As New Dialogs()
+        Using Main As Form = Gate.AddForm(Monitor), D As New Dialogs(Sub(Dlg)
+                                                                          Dim Doors As ComboBox = Find(Of ComboBox)(Dlg, "cmbInDoor")
+                                                                          Doors.SelectedItem = Doors.Items.Cast(Of String).First(Function(I) I.StartsWith("[" & DoorID & "]"))
+                                                                          Find(Of Button)(Dlg, "btnOK").PerformClick()
+                                                                      End Sub)
+            Assert.False(Find(Of Button)(Monitor, "btnInDoor").Enabled)
+            Using Setting As New frm_Monitor_Door_Setting
+                Setting.ShowDialog()
+            End Using
+            Assert.Equal(DoorID.ToString, Func.GetNodeValue("Monitor/Door/InDoorID"))
             Find(Of Button)(Monitor, "btnInDoor").PerformClick()
             Assert.StartsWith("执行成功", Assert.Single(D.Messages))
         End Using
     End Sub
 
     ' Jobs 25, 72: a map added with door 1 on it; the door's light goes grey when the terminal reports its
-    ' reader off, and lights again when it is back.
+    ' reader off, and lights again when it is back; the map renamed keeps its door.
     <Fact>
     Public Sub MapAdded_WithADoorWhoseLightFollowsTheTerminal()
         Dim DoorID As Integer = DoorOf(1)
+        Func.WriteConfig("MonitorMap/DoorIconSizeMode", "3")
         Dim Map As New frm_Monitor_Map
         Using Main As Form = Gate.AddForm(Map)
             Using D As New Dialogs(Sub(Dlg)
@@ -190,6 +206,7 @@ Public Class MonitorTests
             Dim Light As LightControl = Find(Of PictureBox)(Map, "Pic_MainMap").Controls.OfType(Of LightControl).Single()
             Dim IsLit As Func(Of Boolean) = Function() CType(Find(Of PictureBox)(Light, "pic_Image").Image, Bitmap).GetPixel(0, 0).ToArgb() = Color.White.ToArgb()
             Assert.Equal(DoorID, Light.DoorID)
+            Assert.Equal(New Size(48, 48), Find(Of PictureBox)(Light, "pic_Image").Size)
             Assert.True(IsLit())
             F.T.Tell("log 1 1 30 0 0")
             Assert.True(WaitUntil(Function() Not IsLit()))
@@ -197,7 +214,16 @@ Public Class MonitorTests
             Assert.False(IsLit())
             F.T.Tell("log 1 1 29 0 0")
             Assert.True(WaitUntil(IsLit))
+            Using D As New Dialogs(Sub(Dlg)
+                                       Assert.Equal(1, Find(Of CheckedListBox)(Dlg, "lst_Door").CheckedItems.Count)
+                                       Find(Of TextBox)(Dlg, "txt_Name").Text = "一号楼大堂"
+                                       Find(Of Button)(Dlg, "btn_OK").PerformClick()
+                                   End Sub)
+                CType(Find(Of ToolStrip)(Map, "ToolStrip1").Items("btn_Modify_Tool"), ToolStripButton).PerformClick()
+            End Using
+            Assert.Contains(Tree.Nodes.Cast(Of TreeNode), Function(N) N.Text = "一号楼大堂")
         End Using
+        Assert.Equal(DoorID, CInt(DBCommon.ExecuteScalar("select DoorID from MapPoint where MapID=(select MapID from MapPhoto where Name='一号楼大堂')")))
     End Sub
 
     ' Job 52: a terminal and a door added under a new zone; the terminal's parameters pushed (it restarts and
