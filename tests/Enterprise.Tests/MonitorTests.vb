@@ -135,7 +135,7 @@ Public Class MonitorTests
         Using Main As Form = Gate.AddForm(Report)
             Find(Of Button)(Report, "btnFind").PerformClick()
             Dim Grid As DataGridView = Find(Of DataGridView)(Report, "DataGridView1")
-            Assert.Contains(Grid.Rows.Cast(Of DataGridViewRow), Function(R) CStr(R.Cells("CardNo").Value) = "87654321")
+            Assert.Contains(Grid.Rows.Cast(Of DataGridViewRow), Function(R) Convert.ToString(R.Cells("CardNo").Value) = "87654321")
         End Using
     End Sub
 
@@ -308,8 +308,9 @@ Public Class MonitorTests
         Return If(Reply.IsCompleted, CType(Reply.CallbackEntity, TaldaLia.Entity.GetUserDataEntity).UserName, "")
     End Function
 
-    ' Jobs 29, 30: a visitor signed in with a temporary card and signed out. The card's door rights are refused:
-    ' only a card of the licence's card list (which Law.ini loads behind the trial gate) may have them.
+    ' Jobs 29, 30, 31: a visitor signed in with a temporary card, signed out, and found in the visitor log. The
+    ' card's door rights are refused: only a card of the licence's card list (which Law.ini loads behind the
+    ' trial gate) may have them.
     <Fact>
     Public Sub Visitor_SignedInWithATemporaryCard_AndSignedOut()
         Dim House As String = Module1.DBStore.AddOwnerDepartment(New DBData.CommonDepartment With {.Department = "三栋"})
@@ -338,7 +339,7 @@ Public Class MonitorTests
 
         Dim Finder As New frm_Visitor_Find
         Using D As New Dialogs(Sub(Dlg)
-                                   Find(Of DataGridView)(Dlg, "DataGridView1").Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("CardNo").Value) = "99000001").Selected = True
+                                   Find(Of DataGridView)(Dlg, "DataGridView1").Rows.Cast(Of DataGridViewRow).First(Function(R) Convert.ToString(R.Cells("CardNo").Value) = "99000001").Selected = True
                                    Find(Of Button)(Dlg, "btnOK").PerformClick()
                                End Sub)
             Assert.Equal(DialogResult.OK, Finder.ShowDialog())
@@ -350,6 +351,13 @@ Public Class MonitorTests
             Assert.Equal({"操作成功"}, D.Messages)
         End Using
         Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from Visitor where CardNo='99000001' and OutDate is null")))
+        Dim Log As New frm_Visitor_InOutLog
+        Using Main As Form = Gate.AddForm(Log)
+            Find(Of Button)(Log, "btnFind").PerformClick()
+            Dim Row As DataGridViewRow = Find(Of DataGridView)(Log, "DataGridView1").Rows.Cast(Of DataGridViewRow).Single(Function(R) Convert.ToString(R.Cells("CardNo").Value) = "99000001")
+            Assert.Equal("李四", Row.Cells("OwnerName").Value)
+            Assert.IsType(Of Date)(Row.Cells("OutDate").Value)
+        End Using
     End Sub
 
     ' Job 68: a car's right to a car way is stored and sent to the terminal (the upload a visitor's card takes).
