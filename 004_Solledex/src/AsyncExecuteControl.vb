@@ -216,8 +216,8 @@ Public Class AsyncExecuteControl
     End Sub
     Public Sub InvokeNoteString(ByVal sender As Object, ByVal e As EventArgs)
         If Me.InvokeRequired = True Then
-            ' The text arrives as sender. Both arguments are passed: Mono, unlike .NET, does not
-            ' complete a single argument with EventArgs.Empty and drops the call.
+            ' The text goes as the sender, with both arguments given: Mono's Windows Forms drops an
+            ' EventHandler call that carries a single argument or Nothing.
             Me.BeginInvoke(New System.EventHandler(AddressOf InvokeNoteString), sender.ToString, EventArgs.Empty)
         Else
             SetNoteString(sender.ToString)
