@@ -41,16 +41,18 @@ Public Class frm_ControlCenter
     End Function
 
     ''' <summary>
-    ''' Sends the requests Make gives for each selected terminal on line and shows their progress.
+    ''' Sends the request Make gives for each selected terminal on line and shows their progress.
     ''' </summary>
-    Private Sub Execute(ByVal Make As System.Func(Of Integer, IEnumerable(Of IRequest)))
+    Private Sub Execute(ByVal Make As System.Func(Of Integer, IRequest))
+        Dim Lst As New List(Of ExecuteArgz)
+        For Each T As KeyValuePair(Of Integer, String) In SelectedTerminals()
+            Lst.Add(New ExecuteArgz(T.Value, Make(T.Key)))
+        Next
+        Execute(Lst)
+    End Sub
+
+    Private Sub Execute(ByVal Lst As List(Of ExecuteArgz))
         Try
-            Dim Lst As New List(Of ExecuteArgz)
-            For Each T As KeyValuePair(Of Integer, String) In SelectedTerminals()
-                For Each Req As IRequest In Make(T.Key)
-                    Lst.Add(New ExecuteArgz(T.Value, Req))
-                Next
-            Next
             If Lst.Count = 0 Then
                 MessageBox.Show("请选择在线的终端机", Me.Text)
                 Exit Sub
@@ -69,7 +71,7 @@ Public Class frm_ControlCenter
     ''' AsyncExecuteControl saves the logs to DoorLog and tells the terminal they are kept.
     ''' </summary>
     Private Sub btn_DownloadLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_DownloadLog.Click
-        Execute(Function(Tid) New IRequest() {New CommonRequest(Tid, Define.CommandType.RetrievingAllNoneRetrievedLogsOnTheDORTAVO)})
+        Execute(Function(Tid) New CommonRequest(Tid, Define.CommandType.RetrievingAllNoneRetrievedLogsOnTheDORTAVO))
     End Sub
 
     Private Sub btn_SyncDateTime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_SyncDateTime.Click
@@ -95,55 +97,31 @@ Public Class frm_ControlCenter
 
     Private Sub mnu_Door_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_Door1.Click, mnu_Door2.Click, mnu_Door3.Click, mnu_Door4.Click
         Dim Door As Define.DoorNo = CInt(CType(sender, ToolStripItem).Tag)
-        Execute(Function(Tid) New IRequest() {New PulseOpenDoorRequest(Tid, Door)})
+        Execute(Function(Tid) New PulseOpenDoorRequest(Tid, Door))
         Pool.Func.WriteLog("手动开门", "门:" & Door & ",终端机编号:" & String.Join(",", SelectedTerminals.Keys))
     End Sub
 
     Private Sub btn_Reboot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Reboot.Click
         If MessageBox.Show("确定重启选中的终端机?", Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
-        Execute(Function(Tid) New IRequest() {New CommonRequest(Tid, Define.CommandType.RebootSystem)})
+        Execute(Function(Tid) New CommonRequest(Tid, Define.CommandType.RebootSystem))
     End Sub
 
     ''' <summary>
-    ''' Every person whose card is in use, with the groups of the doors they may pass, as
-    ''' AutoSyncPersonControl sends them.
+    ''' Every person whose card is in use, with the groups of the doors they may pass there, as
+    ''' frm_OwnerBatchUpload sends them.
     ''' </summary>
     Private Sub btn_UploadPerson_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_UploadPerson.Click
         Try
-            Dim Persons As DataTable = Pool.DBCommon.GetDatatable("select * from Persons where CardState=1")
+            Dim Terminals As Dictionary(Of Integer, String).KeyCollection = SelectedTerminals().Keys
             Dim myLink As New FuncInst
-            Execute(Function(Tid)
-                        Dim Lst As New List(Of IRequest)
-                        For Each Dr As DataRow In Persons.Rows
-                            Dim rq As New RegisterModifyUserDataRequest(Tid)
-                            With rq
-                                .UserID = Dr("UserID")
-                                .OverWrite = True
-                                .CardNo = Dr("CardNo").ToString
-                                ' An empty card number is sent as "0".
-                                If String.IsNullOrEmpty(.CardNo) Then .CardNo = "0"
-                                .EmployeeID = String.Empty
-                                .UserName = Dr("UserName").ToString
-                                .CheckExpire = Dr("CheckExpire")
-                                .ExpiredFrom = Dr("CardExpireFrom")
-                                .ExpiredTo = Dr("CardExpireDate")
-                                .EnabledStatus = True
-                                .UserType = Define.UserType.NormalUser
-                                If Terminal.GetModelType(Tid) = Para.ModelType.DortavoS3 Then
-                                    .Group01 = myLink.GetTerminalGroupID(Tid, Dr("LiftGroup"))
-                                Else
-                                    .Group01 = myLink.GetGroupIDByUserID(.UserID, Tid, 1)
-                                    .Group02 = myLink.GetGroupIDByUserID(.UserID, Tid, 2)
-                                    .Group03 = myLink.GetGroupIDByUserID(.UserID, Tid, 3)
-                                    .Group04 = myLink.GetGroupIDByUserID(.UserID, Tid, 4)
-                                End If
-                                .BypassTimeZoneLevel = Define.BypassTimeZoneLevel.Level1
-                                .PersonalPassword = Dr("PersonalPassword").ToString
-                            End With
-                            Lst.Add(rq)
-                        Next
-                        Return Lst
-                    End Function)
+            Dim Lst As New List(Of ExecuteArgz)
+            For Each r As DataRow In Pool.DBCommon.GetDatatable("select * from Persons where CardState=1").Rows
+                Dim o As New DBData.Owner With {.UserID = r("UserID"), .UserName = r("UserName").ToString, .CardNo = r("CardNo").ToString,
+                    .CheckExpire = r("CheckExpire"), .CardExpireFrom = r("CardExpireFrom"), .CardExpireDate = r("CardExpireDate"),
+                    .CardState = r("CardState"), .LiftGroup = r("LiftGroup"), .PersonalPassword = r("PersonalPassword").ToString}
+                Lst.AddRange(DoorTreeControl.UploadRequests(o, Terminals, myLink))
+            Next
+            Execute(Lst)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

@@ -77,12 +77,18 @@ End Class
 
 <Collection("SqlServer")>
 Public Class MonitorTests
-    Implements IClassFixture(Of MonitorFixture)
+    Implements IClassFixture(Of MonitorFixture), IDisposable
 
     Private ReadOnly F As MonitorFixture
+    ' The doors a test adds to terminal 1, which other tests' terminal 1 does not have; Dispose deletes them.
+    Private ReadOnly AddedDoors As New List(Of Integer)
 
     Public Sub New(ByVal Fixture As MonitorFixture)
         F = Fixture
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AddedDoors.ForEach(AddressOf Module1.DBStore.DeleteDoor)
     End Sub
 
     Public Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
@@ -104,11 +110,12 @@ Public Class MonitorTests
     ''' <summary>
     ''' The ID of door DoorIndex of terminal 1, added when the database has none.
     ''' </summary>
-    Private Shared Function DoorOf(ByVal DoorIndex As Integer) As Integer
+    Private Function DoorOf(ByVal DoorIndex As Integer) As Integer
         Dim ID As Object = DBCommon.ExecuteScalar("select DoorID from Door where TerminalID=1 and DoorIndex=" & DoorIndex)
         If ID IsNot Nothing AndAlso Not IsDBNull(ID) Then Return CInt(ID)
         Dim D As New DBData.Door With {.TerminalID = 1, .DoorIndex = DoorIndex, .DoorName = "门" & DoorIndex}
         Module1.DBStore.AddDoor(D)
+        AddedDoors.Add(D.DoorID)
         Return D.DoorID
     End Function
 
@@ -366,6 +373,7 @@ Public Class MonitorTests
         DBCommon.ExecuteNonQuery("delete from Door where TerminalID=1 and DoorIndex=2")
         Dim CarGate As New DBData.Door With {.TerminalID = 1, .DoorIndex = 2, .DoorName = "车道", .DoorType = Solledex.Para.TypeOfDoor.CarWay}
         Module1.DBStore.AddDoor(CarGate)
+        AddedDoors.Add(CarGate.DoorID)
         Dim Car As New DBData.Owner With {.UserID = 7401, .UserName = "粤A12345", .CardNo = "", .DepType = Solledex.Para.TypeOfPerson.HouseCar,
                                           .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today}
         Module1.DBStore.AddOwner(Car)
