@@ -500,6 +500,7 @@ Public Class MonitorTests
             Assert.Equal({"保存成功"}, D.Messages)
         End Using
         Assert.Equal("东入口", DBCommon.ExecuteScalar("select SName from sysblue where stype=1 and [NO]=2"))
+        DBCommon.ExecuteNonQuery("delete from sysblue where stype=1")
     End Sub
 
     ' Job 78: the captured images older than the months CapturedImage/DeleteMonth keeps are deleted.
