@@ -1,7 +1,7 @@
 Partial Friend Class MSSQLDB
     Implements iDBStore
 
-    Private Shared LatestUserID As UInteger
+    Private Shared LatestUserID As UInteger = 1
 
     Public Function LoadSMSLogPageExecutor(ByVal CurrentPage As Integer, ByVal PageSize As Integer, ByVal FindStr As String, ByRef TotalCount As Integer, ByVal Obj As Object, ByVal LogType As DBData.SMSLog.TypeOfLog) As System.Data.DataTable
         Dim Data As New DataSet, sqlTxt As String
@@ -162,7 +162,7 @@ Partial Friend Class MSSQLDB
         End If
     End Sub
     Public Sub PatchCompanyFindstr(ByRef Findstr As String, ByVal TblName As String)
-        If Para.LogonUser.IsHouseEnabled Then
+        If Para.LogonUser.IsCompanyEnabled Then
             If String.IsNullOrEmpty(TblName) Then
                 Findstr = Findstr & " AND Department IN(select Did From DepartmentHouse where Department Like N'" & Replace(Para.LogonUser.CompanyName, "'", "''") & "%')"
             Else
@@ -176,7 +176,7 @@ Partial Friend Class MSSQLDB
         If Para.LogonUser.IsHouseEnabled Then
             str = " AND (Persons.Department IN(select Did From DepartmentHouse where Department Like N'" & Replace(Para.LogonUser.HouseName, "'", "''") & "%')"
         End If
-        If Para.LogonUser.IsHouseEnabled Then
+        If Para.LogonUser.IsCompanyEnabled Then
             If Not String.IsNullOrEmpty(str) Then
                 str = str & " OR Persons.Department IN(select Did From DepartmentHouse where Department Like N'" & Replace(Para.LogonUser.CompanyName, "'", "''") & "%'))"
             Else
@@ -204,7 +204,7 @@ Partial Friend Class MSSQLDB
                 conn.Open()
                 For k As Integer = LatestUserID To Para.MaxUserID
                     cmd.CommandText = "select top 1 UserID from Persons where UserID=" & k.ToString
-                    If cmd.ExecuteScalar Is DBNull.Value Then
+                    If cmd.ExecuteScalar Is Nothing Then
                         conn.Close()
                         LatestUserID = CUInt(k)
                         Return k
@@ -246,7 +246,7 @@ Partial Friend Class MSSQLDB
             cmd.Parameters.Add(para)
 
             Select Case En.Flag
-                Case Solledex.Para.SysParaType.TempCardInfo
+                Case Solledex.Para.SysParaType.TempCardInfo, Solledex.Para.SysParaType.TrialInfo
                     cmd.CommandText = " if (select count(*) from sysPara where Flag=@Flag) > 0 " & _
                         "begin update sysPara set Data=@Data where Flag=@Flag end " & _
                         "else  begin insert into sysPara(Flag,Data) values(@Flag,@Data) end"

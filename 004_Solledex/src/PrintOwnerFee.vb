@@ -128,9 +128,9 @@ Friend Class PrintOwnerFee
             ' A fee style not listed below leaves this as Nothing, so only the label prints.
             Dim sFeeStyle As String = Nothing
             If En.FeeStyle = Para.TypeOfFeeStyle.Monthly Then
-                sFeeStyle = "自由缴费"
-            ElseIf En.FeeStyle = Para.TypeOfFeeStyle.DirectCash Then
                 sFeeStyle = "固定规则"
+            ElseIf En.FeeStyle = Para.TypeOfFeeStyle.DirectCash Then
+                sFeeStyle = "自由缴费"
             ElseIf En.FeeStyle = Para.TypeOfFeeStyle.Water Then
                 sFeeStyle = "水费"
             ElseIf En.FeeStyle = Para.TypeOfFeeStyle.Electricity Then

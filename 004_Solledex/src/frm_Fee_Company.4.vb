@@ -194,11 +194,11 @@ Partial Class frm_Fee_Company
         Dim _sql2 As String = String.Empty
         Dim ds As DataTable
         If rbtn_others.Checked Then
-            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & cbx_feeStyle.Text & "' order by AddDate DESC"
+            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & cbx_feeStyle.Text & "' and flag=0 order by AddDate DESC"
         ElseIf rbtn_water.Checked Then
-            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "0" & "' order by AddDate DESC"
+            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "0" & "' and flag=0 order by AddDate DESC"
         Else
-            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "1" & "' order by AddDate DESC"
+            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "1" & "' and flag=0 order by AddDate DESC"
         End If
         ds = DBCommon.GetDatatable(_sql2)
 

@@ -114,11 +114,11 @@ Partial Public Class frm_Fee_Owner
         Dim sql As String
         Dim sql_common As String = String.Empty
         If rbtn_others.Checked = True Then
-            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='" + cbx_feeStyle.Text + "' order by AddDate DESC"
+            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='" + cbx_feeStyle.Text + "' and flag=0 order by AddDate DESC"
         ElseIf rbtn_water.Checked = True Then
-            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='0' order by AddDate DESC"
+            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='0' and flag=0 order by AddDate DESC"
         Else
-            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='1' order by AddDate DESC"
+            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='1' and flag=0 order by AddDate DESC"
         End If
 
         Dim dt As DataTable = DBCommon.GetDatatable(sql_common)

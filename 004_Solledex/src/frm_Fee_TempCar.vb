@@ -170,7 +170,7 @@ Public Class frm_Fee_TempCar
             ' Integer.MinValue marks that no rate row matched.
             Dim Fee As Integer = Integer.MinValue
             Dim MaxEndTime As Integer = 0
-            Dim MinStartTime As Integer = 0
+            Dim MinStartTime As Integer = Integer.MaxValue
             Dim MaxFee As Decimal = 0
             Dim MinFee As Decimal = 0
             For Each r As DataRow In FeeTbl.Rows
@@ -183,8 +183,6 @@ Public Class frm_Fee_TempCar
                     Exit For
                 End If
 
-                ' MinStartTime starts at 0, so only a negative start replaces MinFee. Otherwise a
-                ' time in a gap or below every row is charged 0.
                 If MinStartTime > StartTime Then
                     MinStartTime = StartTime
                     MinFee = CDec(r("FValue"))
