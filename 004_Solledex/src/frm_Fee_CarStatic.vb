@@ -762,20 +762,19 @@ Public Class frm_Fee_CarStatic
             With FeeEn
                 Select Case .CountUnit
                     Case FeeRatioCar.UnitDefine.月
-                        ' `\` is integer division, so the monthly fee drops any fraction: 1000 for
-                        ' 3 months gives 333 a month. Buying exactly the package length charges
-                        ' the package price (1000). Any other count charges per month, so 2 months
-                        ' cost 666.
-                        Me.FeeEveryMonth = .FeeValue \ .CountNumber
+                        ' 1000 for 3 months gives 333.33 a month. Buying exactly the package length
+                        ' charges the package price (1000). Any other count charges per month, so
+                        ' 2 months cost 666.67.
+                        Me.FeeEveryMonth = .FeeValue / .CountNumber
                         If MonthCount = .CountNumber Then
                             FeeValue = .FeeValue
                         Else
                             FeeValue = FeeEveryMonth * MonthCount
                         End If
                     Case FeeRatioCar.UnitDefine.季度
-                        ' Quarterly rate: 1200 for 1 quarter gives 1200 \ 1 \ 3 = 400 a month, and
+                        ' Quarterly rate: 1200 for 1 quarter gives 1200 / 1 / 3 = 400 a month, and
                         ' 3 months charge 1200.
-                        Me.FeeEveryMonth = .FeeValue \ .CountNumber \ 3
+                        Me.FeeEveryMonth = .FeeValue / .CountNumber / 3
                         If MonthCount = .CountNumber * 3 Then
                             FeeValue = .FeeValue
                         Else
@@ -784,7 +783,7 @@ Public Class frm_Fee_CarStatic
                     Case FeeRatioCar.UnitDefine.年
                         ' Yearly rate: 3000 for 1 year gives 250 a month; 12 months charge 3000
                         ' and 6 months charge 1500.
-                        Me.FeeEveryMonth = .FeeValue \ .CountNumber \ 12
+                        Me.FeeEveryMonth = .FeeValue / .CountNumber / 12
                         If MonthCount = .CountNumber * 12 Then
                             FeeValue = .FeeValue
                         Else
@@ -800,8 +799,8 @@ Public Class frm_Fee_CarStatic
                 Select Case cmbDiscountUnit.SelectedIndex
                     Case 0
                         ' A month discount prices from the monthly fee and ignores the package
-                        ' price: 3 months of a 1000-per-3-months rate with 1 month off charges 333
-                        ' × 2 = 666.
+                        ' price: 3 months of a 1000-per-3-months rate with 1 month off charges 333.33
+                        ' × 2 = 666.67.
                         Dim newMonthCount As Integer = MonthCount - Discount
                         FeeValue = FeeEveryMonth * newMonthCount
                     Case 1
@@ -983,9 +982,9 @@ Public Class frm_Fee_CarStatic
     Private Sub btn_feeGongtanUn_Click(sender As Object, e As EventArgs) Handles btn_feeGongtanUn.Click
         Dim sql As String = String.Empty
         If Me.rbtn_water.Checked Then
-            sql = "select top 1 * from DetaiFeeCommonStaticCar where HouseID=" & Me.CarID & " and feeStyle=0 order by AddDate DESC"
+            sql = "select top 1 * from DetaiFeeCommonStaticCar where HouseID=" & Me.CarID & " and feeStyle=0 and flag=0 order by AddDate DESC"
         Else
-            sql = "select top 1 * from DetaiFeeCommonStaticCar where HouseID=" & Me.CarID & " and feeStyle=1 order by AddDate DESC"
+            sql = "select top 1 * from DetaiFeeCommonStaticCar where HouseID=" & Me.CarID & " and feeStyle=1 and flag=0 order by AddDate DESC"
         End If
         Dim tbl As DataTable = Pool.DBCommon.GetDatatable(sql)
         If tbl.Rows.Count <= 0 Then

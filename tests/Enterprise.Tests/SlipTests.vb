@@ -173,6 +173,49 @@ Public Class SlipTests
         Next
     End Sub
 
+    ' Items 17 and 20 on the fixed-car fee form, the car found through 查找: two months of a 1000-per-3-months
+    ' rate cost 666.67, not 666; two undos of a shared water fee reverse the two payments.
+    <Fact>
+    Public Sub CarStatic_MonthFeeKeepsItsCents_SecondUndoReversesTheEarlierPayment()
+        DBStore.AddFeeRatioCar(New FeeRatioCar With {.FeeID = 17, .FeeName = "季卡", .FeeValue = 1000D, .CarType = 1, .CountNumber = 3, .CountUnit = FeeRatioCar.UnitDefine.月})
+        DBStore.AddCarPlace(New CarPlace With {.PlaceNo = "静-17", .FeeRatio = 17, .CarNo = "粤B1717", .JFDate = Today, .CardExpireDate = Today})
+        DBStore.AddOwner(New Owner With {.UserID = 1717, .UserName = "王五", .DepType = Para.TypeOfPerson.CompanyCar, .CarNo = "粤B1717", .CarColor = "", .PersonalPhone = "",
+                                         .Email = "", .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
+        Dim ID As ULong = CULng(Pool.DBCommon.ExecuteScalar("select ID from Persons where UserID=1717"))
+        For Each Paid As String In {"100,'2025-01-01'", "50,'2025-07-01'"}
+            Pool.DBCommon.ExecuteNonQuery("insert into DetaiFeeCommonStaticCar(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" & ID & ",'2025-01-01','2025-12-31'," & Paid & ",0,0,'admin')")
+        Next
+        Try
+            Using Main As Form = Gate.AddForm(New frm_Fee_CarStatic)
+                Dim Tick As New Timer With {.Interval = 50}
+                AddHandler Tick.Tick, Sub()
+                                          Dim Finder As frmFindOwner = Application.OpenForms.OfType(Of frmFindOwner)().FirstOrDefault()
+                                          If Finder Is Nothing Then Return
+                                          Tick.Stop()
+                                          Find(Of ComboBox)(Finder, "cmbBox").SelectedValue = "CarNo"
+                                          Find(Of TextBox)(Finder, "txtValue").Text = "粤B1717"
+                                          Find(Of Button)(Finder, "btnFind").PerformClick()
+                                          Find(Of DataGridView)(Finder, "DataGridView1").Rows(0).Selected = True
+                                          Find(Of Button)(Finder, "btnOK").PerformClick()
+                                      End Sub
+                Tick.Start()
+                Find(Of Button)(Main, "btnFind").PerformClick()
+                Find(Of TextBox)(Main, "txtMonthCount").Text = "2"
+                Assert.Equal("666.67", Find(Of TextBox)(Main, "txtShouldFee").Text)
+
+                Find(Of TabControl)(Main, "TabControl1").SelectedTab = Find(Of TabPage)(Main, "TabPage2")
+                Find(Of RadioButton)(Main, "rbtn_water").Checked = True
+                For i As Integer = 1 To 2
+                    Answer(DialogResult.Yes, DialogResult.OK)
+                    Find(Of Button)(Main, "btn_feeGongtanUn").PerformClick()
+                Next
+            End Using
+            Assert.Equal({100D, 50D, -50D, -100D}, Pool.DBCommon.GetDatatable("select fcFee from DetaiFeeCommonStaticCar where HouseID=" & ID & " order by ID").Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))))
+        Finally
+            DBStore.DeleteFeeRatioCar(17)
+        End Try
+    End Sub
+
     ' Item 21: the trial record (TrialCheckControl.WriteDB, every half hour) stays one row, updated.
     <Fact>
     Public Sub TrialRecord_IsUpdatedInPlace()
