@@ -109,7 +109,7 @@ Public Class SlipTests
     Public Sub CompanyScope_KeepsAUserToItsCompany()
         For Each Area As String In {"甲座", "乙座"}
             Dim ID As ULong = AddHouse(Para.TypeOfDepartment.Company, Area)
-            DBStore.AddOwner(New Owner With {.UserID = If(Area = "甲座", 1301UI, 1302UI), .UserName = Area, .DepType = Para.TypeOfPerson.Company, .CardState = 1,
+            DBStore.AddOwner(New Owner With {.UserID = If(Area = "甲座", 15131UI, 15132UI), .UserName = Area, .DepType = Para.TypeOfPerson.Company, .CardState = 1,
                                              .Department = Pool.DBCommon.ExecuteScalar("select Department from House where ID=" & ID).ToString, .CardExpireFrom = Today, .CardExpireDate = Today})
         Next
         Para.LogonUser = New UserEntity With {.UserName = "admin", .IsCompanyEnabled = True, .CompanyName = "甲座"}
@@ -124,6 +124,7 @@ Public Class SlipTests
     ' Item 18: a stay shorter than the first time band costs that band's fee, not nothing.
     <Fact>
     Public Sub TempCarFee_ShorterThanTheFirstBand_CostsItsFee()
+        Pool.DBCommon.ExecuteNonQuery("delete from FeeTempCar") ' only these two bands
         DBStore.AddFeeRatioTempCar(New FeeRatioTempCar With {.FeeID = 1, .FeeName = "首段", .StartTime = 15, .EndTime = 60, .FeeValue = 5D})
         DBStore.AddFeeRatioTempCar(New FeeRatioTempCar With {.FeeID = 2, .FeeName = "次段", .StartTime = 61, .EndTime = 120, .FeeValue = 8D})
         Try
@@ -179,9 +180,9 @@ Public Class SlipTests
     Public Sub CarStatic_MonthFeeKeepsItsCents_SecondUndoReversesTheEarlierPayment()
         DBStore.AddFeeRatioCar(New FeeRatioCar With {.FeeID = 17, .FeeName = "季卡", .FeeValue = 1000D, .CarType = 1, .CountNumber = 3, .CountUnit = FeeRatioCar.UnitDefine.月})
         DBStore.AddCarPlace(New CarPlace With {.PlaceNo = "静-17", .FeeRatio = 17, .CarNo = "粤B1717", .JFDate = Today, .CardExpireDate = Today})
-        DBStore.AddOwner(New Owner With {.UserID = 1717, .UserName = "王五", .DepType = Para.TypeOfPerson.CompanyCar, .CarNo = "粤B1717", .CarColor = "", .PersonalPhone = "",
+        DBStore.AddOwner(New Owner With {.UserID = 15017, .UserName = "王五", .DepType = Para.TypeOfPerson.CompanyCar, .CarNo = "粤B1717", .CarColor = "", .PersonalPhone = "",
                                          .Email = "", .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
-        Dim ID As ULong = CULng(Pool.DBCommon.ExecuteScalar("select ID from Persons where UserID=1717"))
+        Dim ID As ULong = CULng(Pool.DBCommon.ExecuteScalar("select ID from Persons where UserID=15017"))
         For Each Paid As String In {"100,'2025-01-01'", "50,'2025-07-01'"}
             Pool.DBCommon.ExecuteNonQuery("insert into DetaiFeeCommonStaticCar(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" & ID & ",'2025-01-01','2025-12-31'," & Paid & ",0,0,'admin')")
         Next
