@@ -320,7 +320,7 @@ Partial Public Class frm_TerminalAndDoor
                 ' Replies come through a service event, and controls may only be touched on the UI
                 ' thread, so display is marshalled with BeginInvoke. The next request is sent
                 ' straight away and does not wait for the display.
-                BeginInvoke(New EventHandler(AddressOf DisplayTerminalPara), New Object() {Ea})
+                BeginInvoke(New EventHandler(AddressOf DisplayTerminalPara), New Object() {Ea, EventArgs.Empty})
                 ReadTerminal()
             Case Define.CommandType.GetDoorSetting
                 ' A door read is a single reply, so the handler is detached on the first one.
@@ -366,8 +366,16 @@ Partial Public Class frm_TerminalAndDoor
                 txt_WebManagementPort.Text = ent.WebManagementPort
         End Select
     End Sub
+    ''' <summary>
+    ''' Runs on the thread of the last reply. As with a door, the terminal can only be written back
+    ''' after its parameters have been read.
+    ''' </summary>
     Private Sub SetTerminalButtonEnable()
-
+        If InvokeRequired Then
+            BeginInvoke(New Para.EmptyHandler(AddressOf SetTerminalButtonEnable))
+        Else
+            btnUpdateTerminal.Enabled = CanTerminal
+        End If
     End Sub
 
 #End Region
