@@ -453,6 +453,8 @@ Public Class SettingsTests
                                                          Return Read.IsCompleted
                                                      End Function, 60))
                                    Assert.Equal("王五", CType(Read.CallbackEntity, TaldaLia.Entity.GetUserDataEntity).UserName)
+                                   ' The run's window closes once every upload is answered; the terminal stays until then.
+                                   Assert.True(Until(Function() Not AutoSyncPersonControl.IsRunning, 60))
                                End Sub)
         End Using
     End Sub
