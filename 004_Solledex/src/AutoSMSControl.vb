@@ -414,7 +414,7 @@ Partial Public Class AutoSMSControl
     Private Sub SendInvoke(ByVal sender As Object, ByVal e As System.EventArgs)
 
         If Me.InvokeRequired Then
-            Me.BeginInvoke(New EventHandler(AddressOf SendInvoke), sender)
+            Me.BeginInvoke(New EventHandler(AddressOf SendInvoke), sender, EventArgs.Empty)
         Else
             Dim FrmS As frmSendSMS = DirectCast(sender, frmSendSMS)
             FrmS.ShowDialog()

@@ -196,9 +196,9 @@ Public Class frmSendSMS
                 btnCancel_Click(Nothing, Nothing)
             End If
         Catch ex As Exception
-            ' Control.BeginInvoke hands the first argument of an EventHandler call in as sender,
-            ' so OnError receives the exception text as sender.
-            BeginInvoke(New EventHandler(AddressOf OnError), ex.Message)
+            ' OnError receives the exception text as sender; EventArgs goes with it, as Mono runs an
+            ' EventHandler only when both arguments are given.
+            BeginInvoke(New EventHandler(AddressOf OnError), ex.Message, EventArgs.Empty)
             If IsBackground Then
                 BeginInvoke(New EventHandler(AddressOf OnFinish))
                 btnCancel_Click(Nothing, Nothing)
