@@ -45,4 +45,23 @@ Public Class CustomTests
             Assert.Equal("选项", Clicked)
         End Using
     End Sub
+
+    ' The constructors with a bar image: every group's bar shows it, and the icons take the size
+    ' given (Small: 16 pixels) or the one set before; Clear takes every group away.
+    <Fact>
+    Public Sub NavigationPanel_BarImageConstructors_AndClear()
+        Dim Bar As New Bitmap(10, BarHeight)
+        Using Pc As New PanelParentControl(Bar, Define.IconSizeType.Small), Other As New PanelParentControl(Bar)
+            Pc.Add("访客管理")
+            Pc.Items(0).Add("访客登记", New Bitmap(48, 48), Sub(s, e) Return)
+            Other.Add("电梯管理")
+            Other.Items(0).Add("离线梯控", New Bitmap(48, 48), Sub(s, e) Return)
+            Assert.Same(Bar, Pc.Items(0).BarImage)
+            Assert.Same(Bar, Other.Items("电梯管理").BarImage)
+            Assert.Equal(New Size(16, 16), FindButton(Pc.Items(0), "访客登记").Image.Size)
+            Assert.Equal(New Size(16, 16), FindButton(Other.Items(0), "离线梯控").Image.Size)
+            Pc.Clear()
+            Assert.Equal(0, Pc.Count)
+        End Using
+    End Sub
 End Class
