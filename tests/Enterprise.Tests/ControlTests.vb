@@ -11,35 +11,18 @@ Public Class ControlTests
         Gate.LogOn()
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
-        Return CType(Parent.Controls.Find(Name, True)(0), T)
-    End Function
-
-    ' Types Value into the next InputBox the form opens and presses OK, as the user would.
-    Private Shared Sub Answer(ByVal Value As String)
-        Dim Tick As New Timer With {.Interval = 50}
-        AddHandler Tick.Tick, Sub()
-                                  Dim Box As Pool.InputBox = Application.OpenForms.OfType(Of Pool.InputBox)().FirstOrDefault()
-                                  If Box Is Nothing Then Return
-                                  Tick.Stop()
-                                  Box.txtValue.Text = Value
-                                  Box.btnOK.PerformClick()
-                              End Sub
-        Tick.Start()
-    End Sub
-
     <Fact>
     Public Sub DepartmentTree_LoadsTheStoresDepartments_AddsAChild_RenamesIt()
         DBStore.AddCarDepartment(New CommonDepartment With {.Department = "东区车库"})
         DBStore.AddCarDepartment(New CommonDepartment With {.Department = "东区车库\地下一层"})
-        Using Main As Form = Gate.AddForm(New frm_CarPlace)
+        Using Main As Form = Gate.AddForm(New frm_CarPlace), D As New Dialogs()
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
             Dim Area As TreeNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "东区车库")
             Dim Floor As TreeNode = Area.Nodes(0)
             Assert.Equal("地下一层", Floor.Text)
 
             Tree.SelectedNode = Floor
-            Answer("B-001")
+            D.Input("B-001")
             Find(Of Button)(Main, "btnAdd").PerformClick()
             Dim Place As TreeNode = Floor.Nodes.Cast(Of TreeNode).Single()
             Assert.Equal("B-001", Place.Text)
@@ -49,7 +32,7 @@ Public Class ControlTests
             Assert.Equal(1, DBStore.LoadCarPlacePage(1, 50, " AND CarPlace.Department=N'" & Place.Name & "'", 0, Nothing).Rows.Count)
 
             Tree.SelectedNode = Floor
-            Answer("负一层")
+            D.Input("负一层")
             Tree.ContextMenuStrip.Items("mnuRename").PerformClick()
             Assert.Equal("负一层", Floor.Text)
         End Using
@@ -112,10 +95,7 @@ Public Class ControlTests
 
     <Fact>
     Public Sub FeeHistory_ShowsTheFeesOfAHouse()
-        DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = "花园小区"})
-        Dim Did As String = DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = "花园小区\1-101", .DType = Para.DepartmentLevel.Level1})
-        DBStore.AddHouse(New House With {.HouseNo = "1-101", .Department = Did})
-        Dim HouseID As ULong = CULng(DBStore.LoadHousePage(1, 50, " AND House.Department=N'" & Did & "'", 0, Nothing).Rows(0)("ID"))
+        Dim HouseID As ULong = AddHouse(Para.TypeOfDepartment.Owner, "花园小区", "1-101")
         DBStore.AddOwnerFee(New DetailFeeOwner With {.HouseID = HouseID, .FeeStyle = Para.TypeOfFeeStyle.DirectCash, .Amount = 360, .RawAmount = 360,
                                                     .BeginDate = #1/1/2025#, .ExpireDate = #12/31/2025#, .DepType = Para.TypeOfDepartment.Owner})
         Using Main As Form = Gate.AddForm(New frm_Fee_Owner)

@@ -3,7 +3,7 @@ Imports Solledex.DBData
 
 ''' <summary>
 ''' The fee forms' pay and undo, the temporary-car fee, the batch upload to the terminal, the reports
-''' and the about box, driven as the user drives them (message boxes answered by Boxes). The receipts
+''' and the about box, driven as the user drives them (message boxes answered by Dialogs). The receipts
 ''' are not printed: Mono has no printer here ("No printers are installed.").
 ''' </summary>
 <Collection("SqlServer")>
@@ -13,79 +13,13 @@ Public Class FeeAndReportTests
         Gate.LogOn()
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
-        Return CType(Parent.Controls.Find(Name, True)(0), T)
-    End Function
-
-    Private Shared Sub Click(ByVal Parent As Control, ByVal Name As String)
-        Find(Of Button)(Parent, Name).PerformClick()
-    End Sub
-
-    ''' <summary>
-    ''' Answers the message boxes the form opens, in turn, with Replies (Cancel once they run out),
-    ''' as the user would press the buttons, and keeps their texts.
-    ''' </summary>
-    Private Class Boxes
-        Implements IDisposable
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly Tick As New Timer With {.Interval = 50}
-
-        Public Sub New(ByVal ParamArray Replies As DialogResult())
-            Dim Seen As New HashSet(Of Form)
-            AddHandler Tick.Tick, Sub()
-                                      Dim Box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso Not Seen.Contains(f))
-                                      If Box Is Nothing Then Return
-                                      Seen.Add(Box)
-                                      Texts.Add(CStr(Box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)))
-                                      Box.DialogResult = If(Texts.Count <= Replies.Length, Replies(Texts.Count - 1), DialogResult.Cancel)
-                                  End Sub
-            Tick.Start()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Tick.Dispose()
-        End Sub
-    End Class
-
     Private Shared ReadOnly Yes As DialogResult = DialogResult.Yes
     Private Shared ReadOnly No As DialogResult = DialogResult.No
     Private Shared ReadOnly OK As DialogResult = DialogResult.OK
 
-    ''' <summary>
-    ''' A house or shop under a new area of the tree, with its rate; returns the house's ID.
-    ''' </summary>
-    Private Shared Function AddHouse(ByVal T As Para.TypeOfDepartment, ByVal Area As String, ByVal No As String, ByVal FeeID As Integer, Optional ByRef Did As String = Nothing) As ULong
-        Dim Dep As New CommonDepartment With {.Department = Area}
-        Dim House As New CommonDepartment With {.Department = Area & "\" & No, .DType = Para.DepartmentLevel.Level1}
-        If T = Para.TypeOfDepartment.Owner Then
-            DBStore.AddOwnerDepartment(Dep)
-            Did = DBStore.AddOwnerDepartment(House)
-        Else
-            DBStore.AddCompanyDepartment(Dep)
-            Did = DBStore.AddCompanyDepartment(House)
-        End If
-        DBStore.AddHouse(New House With {.HouseNo = No, .Department = Did, .DepType = T, .HouseSize = 80, .FeeRatio = FeeID, .OwnerName = "王五"})
-        Dim Page As DataTable = If(T = Para.TypeOfDepartment.Owner, DBStore.LoadHousePage(1, 50, " AND House.Department=N'" & Did & "'", 0, Nothing), DBStore.LoadCompanyPage(1, 50, " AND House.Department=N'" & Did & "'", 0, Nothing))
-        Return CULng(Page.Rows(0)("ID"))
-    End Function
-
     Private Shared Sub SelectHouse(ByVal Main As Form, ByVal Area As String)
         Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
         Tree.SelectedNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = Area).Nodes(0)
-    End Sub
-
-    ''' <summary>
-    ''' Drives the first dialog of type T the form opens, once Ready, as the user would.
-    ''' </summary>
-    Private Shared Sub Drive(Of T As Form)(ByVal Ready As Func(Of T, Boolean), ByVal Act As Action(Of T))
-        Dim Tick As New Timer With {.Interval = 50}
-        AddHandler Tick.Tick, Sub()
-                                  Dim Dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso Ready(f))
-                                  If Dlg Is Nothing Then Return
-                                  Tick.Dispose()
-                                  Act(Dlg)
-                              End Sub
-        Tick.Start()
     End Sub
 
     ''' <summary>
@@ -121,9 +55,9 @@ Public Class FeeAndReportTests
             SelectHouse(Main, "翠湖苑")
             Dim Start As Date = Find(Of DateTimePicker)(Main, "dtpStartDate").Value.Date
             Find(Of TextBox)(Main, "txtMonthCount").Text = "3"
-            Using B As New Boxes(Yes, No)
+            Using B As New Dialogs(Yes, No)
                 Click(Main, "btnFee")
-                Assert.Equal("缴费成功，打印缴费凭条吗?", B.Texts.Last)
+                Assert.Equal("缴费成功，打印缴费凭条吗?", B.Messages.Last)
             End Using
             Dim Fee As DetailFeeOwner = DBStore.GetLatestOwnerFeeDetail(HouseID)
             Assert.Equal({360D, 3D, 151D, 1.5D, CDec(Para.TypeOfFeeStyle.Monthly)}, {Fee.Amount, Fee.RawAmount, Fee.FeeID, Fee.FeeValue, CDec(Fee.FeeStyle)})
@@ -134,9 +68,9 @@ Public Class FeeAndReportTests
                 Assert.Equal({"翠湖苑\2-202", "住宅1.5元", "360.00", "缴费成功"}, {"Department", "FName", "Amount", "FeeStateString"}.Select(Function(c) Cells(Rep, c)(0)))
             End Using
 
-            Using B As New Boxes(Yes, OK)
+            Using B As New Dialogs(Yes, OK)
                 Click(Main, "btnUnFee")
-                Assert.Equal("撤销成功", B.Texts.Last)
+                Assert.Equal("撤销成功", B.Messages.Last)
             End Using
             Assert.Null(DBStore.GetLatestOwnerFeeDetail(HouseID))
             Assert.Equal({"撤销缴费", "缴费成功"}, Cells(Main, "FeeStateString"))
@@ -154,9 +88,9 @@ Public Class FeeAndReportTests
             Find(Of RadioButton)(Main, "radFee2").Checked = True
             Find(Of TextBox)(Main, "txtFeeValue2").Text = "500"
             Find(Of DateTimePicker)(Main, "dtpExpireDate").Value = Start.AddMonths(6)
-            Using B As New Boxes(Yes, No)
+            Using B As New Dialogs(Yes, No)
                 Click(Main, "btnFee")
-                Assert.Equal(2, B.Texts.Count)
+                Assert.Equal(2, B.Messages.Count)
             End Using
             Dim Fee As DetailFeeOwner = DBStore.GetLatestOwnerFeeDetail(HouseID)
             Assert.Equal({500D, CDec(Para.TypeOfFeeStyle.DirectCash)}, {Fee.Amount, CDec(Fee.FeeStyle)})
@@ -167,13 +101,13 @@ Public Class FeeAndReportTests
             Find(Of TextBox)(Main, "edtFeeValue").Text = "30"
             Find(Of TextBox)(Main, "edtAmount").Text = "2.5"
             Assert.Equal("75.00", Find(Of TextBox)(Main, "edtAmountTotal").Text)
-            Using B As New Boxes(Yes, OK)
+            Using B As New Dialogs(Yes, OK)
                 Click(Main, "btn_feeWater")
-                Assert.Equal("缴费成功", B.Texts.Last)
+                Assert.Equal("缴费成功", B.Messages.Last)
             End Using
-            Using B As New Boxes(Yes, OK)
+            Using B As New Dialogs(Yes, OK)
                 Click(Main, "btn_feeWaterUn")
-                Assert.Equal("撤销成功", B.Texts.Last)
+                Assert.Equal("撤销成功", B.Messages.Last)
             End Using
             Assert.Equal({"撤销记录", "已撤销"}, Cells(Main, "状态", "dgv_waterlist"))
             Assert.Equal({"-75.00", "75.00"}, Cells(Main, "缴费总额", "dgv_waterlist"))
@@ -194,21 +128,23 @@ Public Class FeeAndReportTests
         Pool.DBCommon.ExecuteNonQuery("insert into sysPara(Flag,carCardType) values(0,0)")
         Try
             Using Main As Form = Gate.AddForm(New frm_Fee_CarStatic)
-                Drive(Of frmFindOwner)(Function(F) True, Sub(F)
-                                                             Find(Of ComboBox)(F, "cmbBox").SelectedValue = "CarNo"
-                                                             Find(Of TextBox)(F, "txtValue").Text = "粤B17171"
-                                                             Click(F, "btnFind")
-                                                             Find(Of DataGridView)(F, "DataGridView1").Rows(0).Selected = True
-                                                             Click(F, "btnOK")
-                                                         End Sub)
-                Click(Main, "btnFind")
+                Using D As New Dialogs()
+                    D.Answer(Of frmFindOwner)(Sub(F)
+                                                  Find(Of ComboBox)(F, "cmbBox").SelectedValue = "CarNo"
+                                                  Find(Of TextBox)(F, "txtValue").Text = "粤B17171"
+                                                  Click(F, "btnFind")
+                                                  Find(Of DataGridView)(F, "DataGridView1").Rows(0).Selected = True
+                                                  Click(F, "btnOK")
+                                              End Sub)
+                    Click(Main, "btnFind")
+                End Using
                 Assert.Equal({"赵六", "P-171"}, {Find(Of TextBox)(Main, "txtUserName").Text, Find(Of TextBox)(Main, "txtCarPlaceNo").Text})
                 Dim Start As Date = Find(Of DateTimePicker)(Main, "dtpStartDate").Value.Date
                 Find(Of TextBox)(Main, "txtMonthCount").Text = "6"
                 Assert.Equal("600", Find(Of TextBox)(Main, "txtFeeValue1").Text)
-                Using B As New Boxes(Yes, No)
+                Using B As New Dialogs(Yes, No)
                     Click(Main, "btnFee")
-                    Assert.Equal(2, B.Texts.Count)
+                    Assert.Equal(2, B.Messages.Count)
                 End Using
                 Dim Fee As DetailFeeOwner = DBStore.GetLatestStaticCarFeeDetail(CarID)
                 Assert.Equal({600D, 6D, 171D}, {Fee.Amount, Fee.RawAmount, Fee.FeeID})
@@ -217,9 +153,9 @@ Public Class FeeAndReportTests
                 Using Rep As Form = Report(New frmReportFee_Owner(1), 714)
                     Assert.Equal({"月租300", "600.00"}, {"FName", "Amount"}.Select(Function(c) Cells(Rep, c)(0)))
                 End Using
-                Using B As New Boxes(Yes, OK)
+                Using B As New Dialogs(Yes, OK)
                     Click(Main, "btnUnFee")
-                    Assert.Equal("撤销成功", B.Texts.Last)
+                    Assert.Equal("撤销成功", B.Messages.Last)
                 End Using
                 Assert.Null(DBStore.GetLatestStaticCarFeeDetail(CarID))
 
@@ -227,9 +163,9 @@ Public Class FeeAndReportTests
                 Find(Of RadioButton)(Main, "rbtn_water").Checked = True
                 Find(Of DateTimePicker)(Main, "edtfcoutdate").Value = Today.AddMonths(1)
                 Find(Of TextBox)(Main, "edtfcFee").Text = "120"
-                Using B As New Boxes(Yes, OK)
+                Using B As New Dialogs(Yes, OK)
                     Click(Main, "btn_feeGongtan")
-                    Assert.Equal("缴费成功", B.Texts.Last)
+                    Assert.Equal("缴费成功", B.Messages.Last)
                 End Using
                 Assert.Equal({"水费", "120.00"}, {Cells(Main, "类型", "dgv_commonlist")(0), Cells(Main, "缴费总额", "dgv_commonlist")(0)})
             End Using
@@ -257,9 +193,9 @@ Public Class FeeAndReportTests
                 Frm.ReadCard(Car.CardNo, Car.InTime)
                 Frm.Show()
                 Assert.Equal("5", Find(Of TextBox)(Frm, "txtFee").Text)
-                Using B As New Boxes(OK)
+                Using B As New Dialogs(OK)
                     Click(Frm, "btnFee")
-                    Assert.Equal({"缴费成功!"}, B.Texts)
+                    Assert.Equal({"缴费成功!"}, B.Messages)
                 End Using
                 Assert.Equal(DialogResult.OK, Frm.DialogResult)
             End Using
@@ -273,9 +209,9 @@ Public Class FeeAndReportTests
         Using Frm As New frm_Fee_TempCar
             Frm.Show()
             Frm.ReadCard("18001", Now)
-            Using B As New Boxes(Yes, OK)
+            Using B As New Dialogs(Yes, OK)
                 Click(Frm, "btnUnFee")
-                Assert.Equal("撤销成功!", B.Texts.Last)
+                Assert.Equal("撤销成功!", B.Messages.Last)
             End Using
         End Using
         Assert.Null(DBStore.GetLatestTempCarFeeDetail("18001"))
@@ -295,10 +231,8 @@ Public Class FeeAndReportTests
         DBStore.AddOwner(New Owner With {.UserID = 1301, .UserName = "孙八", .DepType = Para.TypeOfPerson.HouseCar, .CarNo = "粤B13131", .CardState = 1,
                                          .CardExpireFrom = Today, .CardExpireDate = Today.AddYears(1), .DoorList = New List(Of Integer) From {CarDoor.DoorID}})
         Try
-            Using T As New TerminalFixture
-                Dim Channel As String = T.Channel
-                ' As WelsarexEventCenter joins the listener's connections to the terminal list.
-                Solledex.Terminal.Add(T.Connected.First)
+            Using Online As New OnlineTerminal
+                Dim Channel As String = Online.T.Channel
                 For Each Upload In {New With {.Dep = 4, .Tag = 112, .Name = "钱七", .UserID = 1201UI, .Groups = {251, 0}},
                                     New With {.Dep = 3, .Tag = 113, .Name = "孙八", .UserID = 1301UI, .Groups = {0, 252}}}
                     Using Main As Form = Report(New frm_OwnerBatchUpload(Upload.Dep), Upload.Tag)
@@ -306,22 +240,16 @@ Public Class FeeAndReportTests
                         Click(Main, "btnFind")
                         Assert.Equal({Upload.Name}, Cells(Main, "UserName"))
                         Find(Of ToolStrip)(Main, "ToolStrip1").Items("btnSelectAll").PerformClick()
-                        Dim Note As String = Nothing
-                        Drive(Of frm_AsyncExecuteCommand)(Function(F) F.Text = "执行完成", Sub(F)
-                                                                                          Note = F.Controls.Find("lbl_Note", True)(0).Text
-                                                                                          Click(F, "btn_Cancel")
-                                                                                      End Sub)
-                        Using B As New Boxes()
+                        ' No message box: the batch's one note.
+                        Using B As New Dialogs()
                             Find(Of ToolStrip)(Main, "ToolStrip1").Items("btnUpload").PerformClick()
-                            Assert.Empty(B.Texts)
+                            Assert.StartsWith("执行成功", Assert.Single(B.Messages))
                         End Using
-                        Assert.StartsWith("执行成功", Note)
                     End Using
                     Dim Read As TaldaLia.Entity.GetUserDataEntity = New TaldaLia.Service.Actor(New TaldaLia.Service.ExecuteArgz(Channel, New TaldaLia.Request.GetUserDataRequest(1, Upload.UserID))).SendAndReceive().CallbackEntity
                     Assert.Equal(Upload.Name, Read.UserName)
                     Assert.Equal(Upload.Groups, {CInt(Read.Group01), CInt(Read.Group02)})
                 Next
-                Solledex.Terminal.SetOffLine(T.Connected.First)
             End Using
         Finally
             DBStore.DeleteDoor(UserDoor.DoorID)

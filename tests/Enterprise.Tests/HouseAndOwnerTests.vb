@@ -5,79 +5,23 @@ Imports NPOI.XSSF.UserModel
 ''' <summary>
 ''' The information forms (houses, shops, car places), the person and car dialogs, the finders and the
 ''' Excel import, driven as a user drives them. Their modal dialogs (InputBox, message boxes, the
-''' person and car dialogs, the finders, the file dialog) are answered by a timer that finds the open
-''' window and fills or presses it.
+''' person and car dialogs, the finders, the file dialog) are answered by Dialogs; every message box is
+''' one a test expects.
 ''' </summary>
 <Collection("SqlServer")>
 Public Class HouseAndOwnerTests
     Implements IDisposable
 
-    Private Shared ReadOnly Timers As New List(Of Timer)
-
-    ' A message box no step of the test answers within a second or two, or a dialog still open after
-    ' ten seconds (its save failed), is closed and kept here.
-    Private ReadOnly Unexpected As New List(Of String)
+    Private ReadOnly D As New Dialogs()
 
     Public Sub New(ByVal Server As SqlServerFixture)
         Gate.LogOn()
-        Dim Age As New Dictionary(Of Form, Integer)
-        Dim Guard As New Timer With {.Interval = 1000}
-        Timers.Add(Guard)
-        AddHandler Guard.Tick, Sub()
-                                   For Each F As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.Modal).ToList
-                                       Age(F) = If(Age.ContainsKey(F), Age(F), 0) + 1
-                                       If Age(F) < If(F.GetType.Name = "MessageBoxForm", 2, 10) Then Continue For
-                                       Unexpected.Add(F.GetType.Name & " " & F.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(F))
-                                       F.DialogResult = DialogResult.Cancel
-                                   Next
-                               End Sub
-        Guard.Start()
     End Sub
 
-    ' A dialog a test waited for in vain must not be answered in the next test; nothing unlooked-for
-    ' may have shown.
+    ' A dialog a test waited for in vain must not be answered in the next test.
     Public Sub Dispose() Implements IDisposable.Dispose
-        Timers.ForEach(Sub(t) t.Stop())
-        Timers.Clear()
-        Assert.Empty(Unexpected)
-    End Sub
-
-    Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
-        Return CType(Parent.Controls.Find(Name, True)(0), T)
-    End Function
-
-    Private Shared Sub Click(ByVal Parent As Control, ByVal Name As String)
-        Find(Of Button)(Parent, Name).PerformClick()
-    End Sub
-
-    ' Runs Act on the next window of the type named TypeName; after 10 seconds the timer gives up.
-    Private Shared Sub Answer(ByVal TypeName As String, ByVal Act As Action(Of Form))
-        Dim Until As Date = Now.AddSeconds(10)
-        Dim Tick As New Timer With {.Interval = 50}
-        Timers.Add(Tick)
-        AddHandler Tick.Tick, Sub()
-                                  If Now > Until Then Tick.Stop()
-                                  Dim F As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso x.GetType.Name = TypeName)
-                                  If F Is Nothing Then Return
-                                  Tick.Stop()
-                                  Act(F)
-                              End Sub
-        Tick.Start()
-    End Sub
-
-    ' Answers the next message box with Yes (OK for a box with one button), Times times in a row.
-    Private Shared Sub Confirm(Optional ByVal Times As Integer = 1)
-        Answer("MessageBoxForm", Sub(F)
-                                     If Times > 1 Then Confirm(Times - 1)
-                                     F.DialogResult = DialogResult.Yes
-                                 End Sub)
-    End Sub
-
-    Private Shared Sub AnswerInput(ByVal Value As String)
-        Answer("InputBox", Sub(F)
-                               CType(F, Pool.InputBox).txtValue.Text = Value
-                               CType(F, Pool.InputBox).btnOK.PerformClick()
-                           End Sub)
+        D.Dispose()
+        Assert.Empty(D.Unanswered)
     End Sub
 
     ' Fills the car dialog and saves the car.
@@ -94,14 +38,6 @@ Public Class HouseAndOwnerTests
         Return Parent.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = Text)
     End Function
 
-    ' A house under a new department, as the house tree adds them.
-    Private Shared Function AddHouse(ByVal Dep As String, ByVal HouseNo As String) As String
-        DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = Dep})
-        Dim Did As String = DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = Dep & "\" & HouseNo, .DType = Para.DepartmentLevel.Level1})
-        DBStore.AddHouse(New House With {.HouseNo = HouseNo, .Department = Did, .OwnerName = "孙八"})
-        Return Did
-    End Function
-
     <Fact>
     Public Sub Job9_HouseAddedUnderANode_WithOwnerAndCar_ShownInItsGrids()
         DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = "九号院"})
@@ -111,7 +47,7 @@ Public Class HouseAndOwnerTests
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
             Dim Yard As TreeNode = Node(Tree.Nodes(0), "九号院")
             Tree.SelectedNode = Yard
-            AnswerInput("9-101")
+            D.Input("9-101")
             Click(Main, "btnAddHouse")
             Dim House As TreeNode = Node(Yard, "9-101")
             Tree.SelectedNode = House
@@ -120,16 +56,15 @@ Public Class HouseAndOwnerTests
             Find(Of TextBox)(Main, "txtHouseFamilyPhone").Text = "025-1234"
             Find(Of ComboBox)(Main, "cmbHouseFeeRatio").SelectedValue = 901
             Find(Of ComboBox)(Main, "cmbHouseIsRent").SelectedIndex = 1
-            Confirm()
             Click(Main, "btnSaveHouse")
 
-            Answer("frm_OwnerAdd", Sub(F)
+            D.Answer(Of frm_OwnerAdd)(Sub(F)
                                        Find(Of TextBox)(F, "txtUserID").Text = "9101"
                                        Find(Of TextBox)(F, "txtUserName").Text = "王五"
                                        Click(F, "btnOK")
                                    End Sub)
             Click(Main, "btnAddUser")
-            Answer("frm_OwnerCarAdd", Sub(F) SaveCar(F, "9102", "苏A9102", 902))
+            D.Answer(Of frm_OwnerCarAdd)(Sub(F) SaveCar(F, "9102", "苏A9102", 902))
             Click(Main, "btnAddCar")
             Assert.Equal("王五", Find(Of DataGridView)(Main, "dgvOwner").Rows.Cast(Of DataGridViewRow).Single().Cells("UserName").Value)
             Dim Car As DataGridViewRow = Find(Of DataGridView)(Main, "dgvCar").Rows.Cast(Of DataGridViewRow).Single()
@@ -143,6 +78,7 @@ Public Class HouseAndOwnerTests
             Assert.Equal(1, Find(Of ComboBox)(Main, "cmbHouseIsRent").SelectedIndex)
             Assert.Equal(901, CInt(Find(Of ComboBox)(Main, "cmbHouseFeeRatio").SelectedValue))
         End Using
+        Assert.Equal({"保存成功"}, D.Messages)
     End Sub
 
     <Fact>
@@ -153,27 +89,26 @@ Public Class HouseAndOwnerTests
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
             Dim Mall As TreeNode = Node(Tree.Nodes(0), "十号商场")
             Tree.SelectedNode = Mall
-            AnswerInput("10-01")
+            D.Input("10-01")
             Click(Main, "btnAddHouse")
             Tree.SelectedNode = Node(Mall, "10-01")
             Find(Of TextBox)(Main, "txtHouseSIze").Text = "120"
             Find(Of TextBox)(Main, "txtHouseFullname").Text = "十号商场便利店"
             Find(Of ComboBox)(Main, "cmbHouseFeeRatio").SelectedValue = 1001
-            Confirm()
             Click(Main, "btnSaveHouse")
 
-            Answer("frm_OwnerCarAdd", Sub(F) SaveCar(F, "9201", "苏A9201", 0))
+            D.Answer(Of frm_OwnerCarAdd)(Sub(F) SaveCar(F, "9201", "苏A9201", 0))
             Click(Main, "btnAddCar")
             Dim Cars As DataGridView = Find(Of DataGridView)(Main, "dgvCar")
             Assert.Equal("苏A9201", Cars.Rows.Cast(Of DataGridViewRow).Single().Cells("CarNo").Value)
             Cars.Rows(0).Selected = True
-            Confirm()
             Find(Of TabPage)(Main, "TabCar").ContextMenuStrip.Items("btnDeleteCar").PerformClick()
             Assert.Equal(0, Cars.RowCount)
         End Using
         Dim Shop As DataRow = DBStore.LoadCompanyPage(1, 50, " AND HNo=N'10-01'", 0, Nothing).Rows(0)
         Assert.Equal({"十号商场便利店", "120", "1001"}, {Shop("FullName"), Shop("HSize").ToString, Shop("HFeeRatio").ToString})
         Assert.False(DBStore.IsOwnerCarNoInUsing("苏A9201"))
+        Assert.Equal({"保存成功", "是否删除选定的车辆?"}, D.Messages)
     End Sub
 
     <Fact>
@@ -188,12 +123,12 @@ Public Class HouseAndOwnerTests
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
             Dim Garage As TreeNode = Node(Tree.Nodes(0), "十一号车库")
             Tree.SelectedNode = Garage
-            AnswerInput("P-11")
+            D.Input("P-11")
             Click(Main, "btnAdd")
             Tree.SelectedNode = Node(Garage, "P-11")
             Find(Of TextBox)(Main, "txtHouseSIze").Text = "12"
             Find(Of ComboBox)(Main, "cmbHouseFeeRatio").SelectedValue = 1101
-            Answer("frmFindOwner", Sub(F)
+            D.Answer(Of frmFindOwner)(Sub(F)
                                        Find(Of ComboBox)(F, "cmbBox").SelectedValue = "CarNo"
                                        Find(Of TextBox)(F, "txtValue").Text = "苏A93"
                                        Click(F, "btnFind")
@@ -202,25 +137,25 @@ Public Class HouseAndOwnerTests
                                    End Sub)
             Click(Main, "btnFindCar")
             Assert.Equal("苏A9301", Find(Of TextBox)(Main, "txtCarNo").Text)
-            Confirm()
             Click(Main, "btnSaveHouse")
             Assert.Equal("车主9301", Find(Of TextBox)(Main, "txtCarUserName").Text)
         End Using
         Dim Place As DataRow = DBStore.LoadCarPlacePage(1, 50, " AND PlaceNo=N'P-11'", 0, Nothing).Rows(0)
         Assert.Equal({"苏A9301", "12", "1101"}, {Place("CarNo"), Place("HSize").ToString, Place("HFeeRatio").ToString})
         Assert.Equal("P-11", DBStore.LoadAllCar(" AND CarNo=N'苏A9301'").Rows(0)("CarPlaceNo"))
+        Assert.Equal({"保存成功"}, D.Messages)
     End Sub
 
     <Fact>
     Public Sub Job66_LostCardReplaced_ThroughThePersonDialog()
-        Dim Did As String = AddHouse("六六号院", "66-101")
+        AddHouse(Para.TypeOfDepartment.Owner, "六六号院", "66-101")
         ' The card numbers Law.ini would load from the licence (Law is Friend).
         GetType(frm_OwnerAdd).Assembly.GetType("Solledex.Law").GetMethod("AddCardNo").Invoke(Nothing, {New String() {"660001", "660002"}})
         Using Main As Form = Gate.AddForm(New frm_HouseAndOwner)
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
             Tree.SelectedNode = Node(Node(Tree.Nodes(0), "六六号院"), "66-101")
             ' A person whose card is lost, with the validity of the card.
-            Answer("frm_OwnerAdd", Sub(F)
+            D.Answer(Of frm_OwnerAdd)(Sub(F)
                                        Find(Of TextBox)(F, "txtUserID").Text = "9401"
                                        Find(Of TextBox)(F, "txtUserName").Text = "吴十"
                                        Find(Of TextBox)(F, "txtCardNo").Text = "660001"
@@ -233,12 +168,12 @@ Public Class HouseAndOwnerTests
             Click(Main, "btnAddUser")
             Find(Of DataGridView)(Main, "dgvOwner").Rows(0).Selected = True
             ' 补卡: the new number is typed into frmInputCardNo, sent (no terminal is online) and saved.
-            Answer("frm_OwnerAdd", Sub(F)
+            D.Answer(Of frm_OwnerAdd)(Sub(F)
                                        Find(Of TextBox)(F, "txtPersonalPhone").Text = "13900009401"
-                                       Answer("frmInputCardNo", Sub(D)
-                                                                    Find(Of TextBox)(D, "txtCardNo").Text = "660002"
-                                                                    Click(D, "btnOK")
-                                                                End Sub)
+                                       D.Answer(Of frmInputCardNo)(Sub(Dlg)
+                                                                      Find(Of TextBox)(Dlg, "txtCardNo").Text = "660002"
+                                                                      Click(Dlg, "btnOK")
+                                                                  End Sub)
                                        Click(F, "btnChangeCardNo")
                                    End Sub)
             Find(Of TabPage)(Main, "TabOwner").ContextMenuStrip.Items("btnModifyUser").PerformClick()
@@ -247,11 +182,12 @@ Public Class HouseAndOwnerTests
         Dim Person As Owner = DBStore.GetOneOwnerEntityByCardNo("660002")
         Assert.Equal({"吴十", "13900009401", "1"}, {Person.UserName, Person.PersonalPhone, Person.CardState.ToString})
         Assert.Equal({#3/1/2025#, #2/28/2026#}, {Person.CardExpireFrom, Person.CardExpireDate})
+        Assert.Empty(D.Messages)
     End Sub
 
     <Fact>
     Public Sub Job67_CarEdited_WithItsBluetoothEntranceAndExit()
-        Dim Did As String = AddHouse("六七号院", "67-101")
+        AddHouse(Para.TypeOfDepartment.Owner, "六七号院", "67-101")
         For Each Row As String In {"1,N'东门入口',0", "1,N'东门出口',1", "2,N'西门出口',1"}
             Pool.DBCommon.ExecuteNonQuery("insert into sysblue(NO,SName,stype) values(" & Row & ")")
         Next
@@ -260,7 +196,7 @@ Public Class HouseAndOwnerTests
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
             Tree.SelectedNode = Node(Node(Tree.Nodes(0), "六七号院"), "67-101")
             Dim Menu As ContextMenuStrip = Find(Of TabPage)(Main, "TabCar").ContextMenuStrip
-            Answer("frm_OwnerCarAdd", Sub(F)
+            D.Answer(Of frm_OwnerCarAdd)(Sub(F)
                                           Find(Of TextBox)(F, "txtUserID").Text = "9501"
                                           Find(Of TextBox)(F, "txtCarNo").Text = "苏A9501"
                                           Find(Of ComboBox)(F, "cmbCarColor").Text = "白"
@@ -271,7 +207,7 @@ Public Class HouseAndOwnerTests
             Click(Main, "btnAddCar")
             ' Opened again, the dialog shows the car and the doors it saved; the colour is changed.
             Find(Of DataGridView)(Main, "dgvCar").Rows(0).Selected = True
-            Answer("frm_OwnerCarAdd", Sub(F)
+            D.Answer(Of frm_OwnerCarAdd)(Sub(F)
                                           Seen.Add(Find(Of TextBox)(F, "txtCarNo").Text)
                                           For Each Name As String In {"lstBlueIn", "lstBlueOut"}
                                               Seen.Add(String.Join(",", Find(Of CheckedListBox)(F, Name).CheckedItems.Cast(Of String)))
@@ -284,15 +220,17 @@ Public Class HouseAndOwnerTests
         End Using
         Assert.Equal({"苏A9501", "东门入口", "西门出口"}, Seen)
         Assert.Equal("2", Pool.DBCommon.ExecuteScalar("select DoorID from PersonDoorAccessionBlueOut where UserID=9501").ToString)
+        Assert.Empty(D.Messages)
     End Sub
 
     <Fact>
     Public Sub Job69_Finders_PickAHouse_AndFilterPersons()
-        Dim Did As String = AddHouse("六九号院", "69-101")
+        Dim Did As String = Nothing
+        AddHouse(Para.TypeOfDepartment.Owner, "六九号院", "69-101", 0, Did)
         DBStore.AddOwner(New Owner With {.UserID = 9601, .UserName = "冯二", .Department = Did, .DepType = Para.TypeOfPerson.House, .CardState = 1,
                                          .CardExpireFrom = Today, .CardExpireDate = Today})
         Using Main As Form = Gate.AddForm(New frm_Fee_Owner)
-            Answer("frmFindHouse", Sub(F)
+            D.Answer(Of frmFindHouse)(Sub(F)
                                        Find(Of ComboBox)(F, "cmbBox").SelectedValue = "HNo"
                                        Find(Of TextBox)(F, "txtValue").Text = "69-1"
                                        Click(F, "btnFind")
@@ -300,7 +238,7 @@ Public Class HouseAndOwnerTests
                                        Click(F, "btnOK")
                                    End Sub)
             Click(Main, "btnFind")
-            Assert.Equal({"69-101", "孙八"}, {Find(Of TextBox)(Main, "txtHouseNo").Text, Find(Of TextBox)(Main, "txtHouseUsername").Text})
+            Assert.Equal({"69-101", "王五"}, {Find(Of TextBox)(Main, "txtHouseNo").Text, Find(Of TextBox)(Main, "txtHouseUsername").Text})
         End Using
         Using Main As Form = Gate.AddForm(New frm_PersonLift)
             Find(Of ToolStrip)(Main, "ToolStrip1").Items("btn_Find").PerformClick()
@@ -312,6 +250,7 @@ Public Class HouseAndOwnerTests
             Dim Rows = Find(Of DataGridView)(Main, "DataGridView1").Rows.Cast(Of DataGridViewRow)
             Assert.Equal("9601", Rows.Single().Cells("UserID").Value.ToString)
         End Using
+        Assert.Empty(D.Messages)
     End Sub
 
     <Fact>
@@ -329,14 +268,16 @@ Public Class HouseAndOwnerTests
         Using S As New IO.FileStream(File, IO.FileMode.Create)
             Book.Write(S)
         End Using
+        ' Mono's file dialog opens in the folder it showed last (kept in ~/.mono/mwf_config), or on the
+        ' desktop when that folder is gone; here the folder of the sheet.
+        GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", IO.Path.GetTempPath()})
         Using Main As Form = Gate.AddForm(New frm_HouseAndOwner)
-            Answer("frm_InputExcel", Sub(F)
-                                         Answer("DialogForm", Sub(D)
-                                                                  D.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = File
-                                                                  D.Controls.OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick()
-                                                              End Sub)
+            D.Answer(Of frm_InputExcel)(Sub(F)
+                                         D.Answer(Of Form)(Sub(Dlg)
+                                                               Dlg.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = File
+                                                               Dlg.Controls.OfType(Of Button).Single(Function(b) b.Text = "Open").PerformClick()
+                                                           End Sub, Function(Dlg) Dlg.GetType.Name = "DialogForm")
                                          Click(F, "btnSelFilePath")
-                                         Confirm(2)
                                          Click(F, "btn_input")
                                      End Sub)
             Click(Main, "btn_inputZZ")
@@ -347,5 +288,6 @@ Public Class HouseAndOwnerTests
             Assert.Equal({"陈三", "96"}, {Find(Of TextBox)(Main, "txtHouseUsername").Text, Find(Of TextBox)(Main, "txtHouseSIze").Text})
         End Using
         IO.File.Delete(File)
+        Assert.Equal({"确定导入 [住宅] 信息吗？", "导入完成"}, D.Messages)
     End Sub
 End Class

@@ -8,10 +8,6 @@ Imports TaldaLia.Entity
 <Collection("SqlServer")>
 Public Class MonitorControlTests
 
-    Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
-        Return CType(Parent.Controls.Find(Name, True)(0), T)
-    End Function
-
     Private Shared Sub Tick(ByVal List As CheckedListBox, ByVal Prefix As String)
         For i As Integer = 0 To List.Items.Count - 1
             If CStr(List.Items(i)).StartsWith(Prefix) Then List.SetItemChecked(i, True)

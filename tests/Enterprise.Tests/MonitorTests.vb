@@ -2,110 +2,24 @@ Imports Pool
 Imports Solledex
 
 ''' <summary>
-''' Behind the trial gate, wired as MainForm_Load wires the program (WelsarexEventCenter.ini), with
-''' stubs/Terminal connected as terminal 1 (model 0: doors 1 and 2).
+''' The monitors, the control centre, the terminal set-up, visitors, devices and lifts, behind the trial
+''' gate with stubs/Terminal online as terminal 1 (OnlineTerminal), their dialogs answered by Dialogs.
 ''' </summary>
-Public Class MonitorFixture
-    Implements IDisposable
-
-    Public ReadOnly T As TerminalFixture
-
-    Public Sub New()
-        Gate.LogOn()
-        WelsarexEventCenter.ini()
-        T = New TerminalFixture
-        TerminalFixture.WaitFor(Function() Not String.IsNullOrEmpty(Terminal.GetChannelID(1)))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        T.Dispose()
-    End Sub
-End Class
-
-''' <summary>
-''' Answers the modal windows a click opens, from a timer that runs in their own message loop, the
-''' innermost first: message boxes are answered Yes, a batch's progress window is closed once every
-''' terminal has answered, and their texts go to Messages; other windows go to Act until it closes
-''' them. After 30 s every modal window is closed, so a test that waits in vain fails instead of
-''' hanging.
-''' </summary>
-Public Class Dialogs
-    Implements IDisposable
-
-    Private ReadOnly Tm As New Timer With {.Interval = 100}
-    Private ReadOnly Until As Date = Now.AddSeconds(30)
-    Public ReadOnly Messages As New List(Of String)
-    Private Acting As Boolean
-
-    Public Sub New(Optional ByVal Act As Action(Of Form) = Nothing)
-        AddHandler Tm.Tick, Sub()
-                                Dim F As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(W) W.Modal AndAlso W.Visible)
-                                If F IsNot Nothing Then
-                                    ' Mono's message box keeps its text in this field.
-                                    Dim Text As Reflection.FieldInfo = F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                    If Text IsNot Nothing Then
-                                        Messages.Add(CStr(Text.GetValue(F)))
-                                        F.DialogResult = DialogResult.Yes
-                                    ElseIf TypeOf F Is frm_AsyncExecuteCommand Then
-                                        If MonitorTests.Find(Of Button)(F, "btn_Cancel").Text = "执行完成" OrElse Now > Until Then
-                                            Messages.AddRange(F.Controls.Find("lbl_Note", True).Select(Function(L) L.Text))
-                                            F.Close()
-                                        End If
-                                    ElseIf Now > Until Then
-                                        F.Close()
-                                    ElseIf Act IsNot Nothing AndAlso Not Acting Then
-                                        ' Posted: Mono's timer does not tick while its handler runs, and Act may
-                                        ' open a window of its own.
-                                        Acting = True
-                                        F.BeginInvoke(New Action(Sub()
-                                                                     Try
-                                                                         Act(F)
-                                                                     Finally
-                                                                         Acting = False
-                                                                     End Try
-                                                                 End Sub))
-                                    End If
-                                End If
-                            End Sub
-        Tm.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Tm.Dispose()
-    End Sub
-End Class
-
 <Collection("SqlServer")>
 Public Class MonitorTests
-    Implements IClassFixture(Of MonitorFixture), IDisposable
+    Implements IClassFixture(Of OnlineTerminal), IDisposable
 
-    Private ReadOnly F As MonitorFixture
+    Private ReadOnly F As OnlineTerminal
     ' The doors a test adds to terminal 1, which other tests' terminal 1 does not have; Dispose deletes them.
     Private ReadOnly AddedDoors As New List(Of Integer)
 
-    Public Sub New(ByVal Fixture As MonitorFixture)
+    Public Sub New(ByVal Fixture As OnlineTerminal)
         F = Fixture
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         AddedDoors.ForEach(AddressOf Module1.DBStore.DeleteDoor)
     End Sub
-
-    Public Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
-        Return CType(Parent.Controls.Find(Name, True)(0), T)
-    End Function
-
-    ''' <summary>
-    ''' Waits for what arrives on other threads and is shown through BeginInvoke.
-    ''' </summary>
-    Private Shared Function WaitUntil(ByVal Condition As Func(Of Boolean)) As Boolean
-        Dim Until As Date = Now.AddSeconds(15)
-        Do Until Condition() OrElse Now > Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(50)
-        Loop
-        Return Condition()
-    End Function
 
     ''' <summary>
     ''' The ID of door DoorIndex of terminal 1, added when the database has none.
@@ -174,11 +88,12 @@ Public Class MonitorTests
         Dim DoorID As Integer = DoorOf(1)
         Func.WriteConfig("Monitor/Door/InDoorID", "")
         Dim Monitor As New frm_Monitor_Door
-        Using Main As Form = Gate.AddForm(Monitor), D As New Dialogs(Sub(Dlg)
-                                                                          Dim Doors As ComboBox = Find(Of ComboBox)(Dlg, "cmbInDoor")
-                                                                          Doors.SelectedItem = Doors.Items.Cast(Of String).First(Function(I) I.StartsWith("[" & DoorID & "]"))
-                                                                          Find(Of Button)(Dlg, "btnOK").PerformClick()
-                                                                      End Sub)
+        Using Main As Form = Gate.AddForm(Monitor), D As New Dialogs()
+            D.Answer(Of frm_Monitor_Door_Setting)(Sub(Dlg)
+                                                      Dim Doors As ComboBox = Find(Of ComboBox)(Dlg, "cmbInDoor")
+                                                      Doors.SelectedItem = Doors.Items.Cast(Of String).First(Function(I) I.StartsWith("[" & DoorID & "]"))
+                                                      Click(Dlg, "btnOK")
+                                                  End Sub)
             Assert.False(Find(Of Button)(Monitor, "btnInDoor").Enabled)
             Using Setting As New frm_Monitor_Door_Setting
                 Setting.ShowDialog()
@@ -197,15 +112,16 @@ Public Class MonitorTests
         Func.WriteConfig("MonitorMap/DoorIconSizeMode", "3")
         Dim Map As New frm_Monitor_Map
         Using Main As Form = Gate.AddForm(Map)
-            Using D As New Dialogs(Sub(Dlg)
-                                       Find(Of TextBox)(Dlg, "txt_Name").Text = "一号楼"
-                                       Find(Of PictureBox)(Dlg, "pic_Image").Image = New Bitmap(200, 100)
-                                       Dim Doors As CheckedListBox = Find(Of CheckedListBox)(Dlg, "lst_Door")
-                                       For i As Integer = 0 To Doors.Items.Count - 1
-                                           If CInt(CType(Doors.Items(i), DataRowView)("DoorID")) = DoorID Then Doors.SetItemChecked(i, True)
-                                       Next
-                                       Find(Of Button)(Dlg, "btn_OK").PerformClick()
-                                   End Sub)
+            Using D As New Dialogs()
+                D.Answer(Of frm_Monitor_Map_Add)(Sub(Dlg)
+                                                     Find(Of TextBox)(Dlg, "txt_Name").Text = "一号楼"
+                                                     Find(Of PictureBox)(Dlg, "pic_Image").Image = New Bitmap(200, 100)
+                                                     Dim Doors As CheckedListBox = Find(Of CheckedListBox)(Dlg, "lst_Door")
+                                                     For i As Integer = 0 To Doors.Items.Count - 1
+                                                         If CInt(CType(Doors.Items(i), DataRowView)("DoorID")) = DoorID Then Doors.SetItemChecked(i, True)
+                                                     Next
+                                                     Click(Dlg, "btn_OK")
+                                                 End Sub)
                 CType(Find(Of ToolStrip)(Map, "ToolStrip1").Items("btn_Add_Tool"), ToolStripButton).PerformClick()
             End Using
             Dim Tree As TreeView = Find(Of TreeView)(Map, "Tree_MapName")
@@ -221,13 +137,16 @@ Public Class MonitorTests
             Assert.False(IsLit())
             F.T.Tell("log 1 1 29 0 0")
             Assert.True(WaitUntil(IsLit))
-            Using D As New Dialogs(Sub(Dlg)
-                                       Assert.Equal(1, Find(Of CheckedListBox)(Dlg, "lst_Door").CheckedItems.Count)
-                                       Find(Of TextBox)(Dlg, "txt_Name").Text = "一号楼大堂"
-                                       Find(Of Button)(Dlg, "btn_OK").PerformClick()
-                                   End Sub)
+            Dim Checked As Integer
+            Using D As New Dialogs()
+                D.Answer(Of frm_Monitor_Map_Add)(Sub(Dlg)
+                                                     Checked = Find(Of CheckedListBox)(Dlg, "lst_Door").CheckedItems.Count
+                                                     Find(Of TextBox)(Dlg, "txt_Name").Text = "一号楼大堂"
+                                                     Click(Dlg, "btn_OK")
+                                                 End Sub)
                 CType(Find(Of ToolStrip)(Map, "ToolStrip1").Items("btn_Modify_Tool"), ToolStripButton).PerformClick()
             End Using
+            Assert.Equal(1, Checked)
             Assert.Contains(Tree.Nodes.Cast(Of TreeNode), Function(N) N.Text = "一号楼大堂")
         End Using
         Assert.Equal(DoorID, CInt(DBCommon.ExecuteScalar("select DoorID from MapPoint where MapID=(select MapID from MapPhoto where Name='一号楼大堂')")))
@@ -239,20 +158,16 @@ Public Class MonitorTests
     Public Sub TerminalAndDoor_Added_AndTheirParametersPushed()
         DBCommon.ExecuteNonQuery("delete from Door where TerminalID=1 and DoorIndex=2")
         Dim Setup As New frm_TerminalAndDoor
-        Dim Input As String = Nothing
-        Using Main As Form = Gate.AddForm(Setup), D As New Dialogs(Sub(Dlg)
-                                                                        Find(Of TextBox)(Dlg, "txtValue").Text = Input
-                                                                        Find(Of Button)(Dlg, "btnOK").PerformClick()
-                                                                    End Sub)
+        Using Main As Form = Gate.AddForm(Setup), D As New Dialogs()
             Dim Tree As TreeView = Find(Of TreeView)(Setup, "TreeView1")
             Dim Pick As Func(Of String, TreeNode) = Function(Text) Tree.Nodes.Cast(Of TreeNode).SelectMany(Function(N) Flatten(N)).First(Function(N) N.Text = Text)
-            Input = "一区"
+            D.Input("一区")
             Tree.ContextMenuStrip.Items("mnuAdd").PerformClick()
             Tree.SelectedNode = Pick("一区")
-            Input = "1"
+            D.Input("1")
             Find(Of Button)(Setup, "btnAddTerminal").PerformClick()
             Tree.SelectedNode = Pick("1")
-            Input = "2"
+            D.Input("2")
             Find(Of Button)(Setup, "btnAddDoor").PerformClick()
             Find(Of ComboBox)(Setup, "cbo_AntiDuress").SelectedIndex = 1
             Find(Of TextBox)(Setup, "txt_AntiDuress_Password").Text = "123"
@@ -324,14 +239,14 @@ Public Class MonitorTests
         Module1.DBStore.AddOwner(New DBData.Owner With {.UserID = 7301, .UserName = "李四", .DepType = Solledex.Para.TypeOfPerson.House, .Department = House,
                                                         .PersonalPhone = "13800000000", .CarNo = "", .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
         Dim Visit As New frm_Visitor_Add
-        Using Main As Form = Gate.AddForm(Visit), D As New Dialogs(
-            Sub(Dlg)
-                Find(Of ComboBox)(Dlg, "cmbBox").SelectedValue = "UserName"
-                Find(Of TextBox)(Dlg, "txtValue").Text = "李四"
-                Find(Of Button)(Dlg, "btnFind").PerformClick()
-                Find(Of DataGridView)(Dlg, "DataGridView1").Rows(0).Selected = True
-                Find(Of Button)(Dlg, "btnOK").PerformClick()
-            End Sub)
+        Using Main As Form = Gate.AddForm(Visit), D As New Dialogs()
+            D.Answer(Of frmFindOwner)(Sub(Dlg)
+                                          Find(Of ComboBox)(Dlg, "cmbBox").SelectedValue = "UserName"
+                                          Find(Of TextBox)(Dlg, "txtValue").Text = "李四"
+                                          Click(Dlg, "btnFind")
+                                          Find(Of DataGridView)(Dlg, "DataGridView1").Rows(0).Selected = True
+                                          Click(Dlg, "btnOK")
+                                      End Sub)
             Find(Of TextBox)(Visit, "txtUserName_V").Text = "王五"
             Find(Of TextBox)(Visit, "txtCardNo_V").Text = "99000001"
             Find(Of Button)(Visit, "btnFindOwner").PerformClick()
@@ -345,15 +260,17 @@ Public Class MonitorTests
         Assert.Equal(1, CInt(DBCommon.ExecuteScalar("select count(*) from Visitor where CardNo='99000001' and OutDate is null")))
 
         Dim Finder As New frm_Visitor_Find
-        Using D As New Dialogs(Sub(Dlg)
-                                   Find(Of DataGridView)(Dlg, "DataGridView1").Rows.Cast(Of DataGridViewRow).First(Function(R) Convert.ToString(R.Cells("CardNo").Value) = "99000001").Selected = True
-                                   Find(Of Button)(Dlg, "btnOK").PerformClick()
-                               End Sub)
+        Using D As New Dialogs()
+            D.Answer(Of frm_Visitor_Find)(Sub(Dlg)
+                                              Find(Of DataGridView)(Dlg, "DataGridView1").Rows.Cast(Of DataGridViewRow).First(Function(R) Convert.ToString(R.Cells("CardNo").Value) = "99000001").Selected = True
+                                              Click(Dlg, "btnOK")
+                                          End Sub)
             Assert.Equal(DialogResult.OK, Finder.ShowDialog())
         End Using
         Dim Leave As New frm_Visitor_Add With {.IsAdd = False}
         Leave.SetValue(Finder.SelectedRow)
-        Using D As New Dialogs(Sub(Dlg) Find(Of Button)(Dlg, "btnOK").PerformClick())
+        Using D As New Dialogs()
+            D.Answer(Of frm_Visitor_Add)(Sub(Dlg) Click(Dlg, "btnOK"))
             Leave.ShowDialog()
             Assert.Equal({"操作成功"}, D.Messages)
         End Using
@@ -395,10 +312,8 @@ Public Class MonitorTests
     ''' Adds a node under the root of a department tree through its menu, and selects it.
     ''' </summary>
     Private Shared Function AddTreeNode(ByVal Tree As TreeView, ByVal Text As String) As TreeNode
-        Using D As New Dialogs(Sub(Dlg)
-                                   Find(Of TextBox)(Dlg, "txtValue").Text = Text
-                                   Find(Of Button)(Dlg, "btnOK").PerformClick()
-                               End Sub)
+        Using D As New Dialogs()
+            D.Input(Text)
             Tree.SelectedNode = Tree.Nodes(0)
             Tree.ContextMenuStrip.Items("mnuAdd").PerformClick()
         End Using
@@ -425,10 +340,11 @@ Public Class MonitorTests
             Assert.True(GridHas(Find(Of DataGridView)(Register, "dgvOwner"), "DeviceNO", "SB-001"))
         End Using
         Dim Records As New frm_Devices With {.Tag = 802}
-        Using Main As Form = Gate.AddForm(Records), D As New Dialogs(Sub(Dlg)
-                                                                         Find(Of TextBox)(Dlg, "edt_DeviceBaoyang").Text = "张工"
-                                                                         Find(Of Button)(Dlg, "btn_ok").PerformClick()
-                                                                     End Sub)
+        Using Main As Form = Gate.AddForm(Records), D As New Dialogs()
+            D.Answer(Of frm_DevicesAdd)(Sub(Dlg)
+                                            Find(Of TextBox)(Dlg, "edt_DeviceBaoyang").Text = "张工"
+                                            Click(Dlg, "btn_ok")
+                                        End Sub)
             Dim Tree As TreeView = Find(Of TreeView)(Records, "TreeView1")
             Tree.SelectedNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(N) N.Text = "水泵房")
             Dim Devices As DataGridView = Find(Of DataGridView)(Records, "dgvOwner")
@@ -473,12 +389,13 @@ Public Class MonitorTests
         Module1.DBStore.AddOwner(New DBData.Owner With {.UserID = 7501, .UserName = "赵六", .DepType = Solledex.Para.TypeOfPerson.House, .CardNo = "",
                                                         .PersonalPassword = "", .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
         Dim Lift As New frm_PersonLift
-        Using Main As Form = Gate.AddForm(Lift), D As New Dialogs(Sub(Dlg)
-                                                                       Dim Floors As CheckedListBox = Find(Of CheckedListBox)(Dlg, "CheckedListBox1")
-                                                                       Floors.SetItemChecked(1, True)
-                                                                       Floors.SetItemChecked(2, True)
-                                                                       Find(Of Button)(Dlg, "btn_OK").PerformClick()
-                                                                   End Sub)
+        Using Main As Form = Gate.AddForm(Lift), D As New Dialogs()
+            D.Answer(Of frm_PersonLift_BatchModify)(Sub(Dlg)
+                                                        Dim Floors As CheckedListBox = Find(Of CheckedListBox)(Dlg, "CheckedListBox1")
+                                                        Floors.SetItemChecked(1, True)
+                                                        Floors.SetItemChecked(2, True)
+                                                        Click(Dlg, "btn_OK")
+                                                    End Sub)
             Dim Grid As DataGridView = Find(Of DataGridView)(Lift, "DataGridView1")
             Grid.ClearSelection()
             Grid.Rows.Cast(Of DataGridViewRow).First(Function(R) CStr(R.Cells("UserID").Value) = "7501").Selected = True

@@ -87,7 +87,7 @@ Public Class PoolDatabaseTests
             Assert.InRange(CDate(Tbl.Rows(0)("LogDate")), Now.AddMinutes(-1), Now.AddMinutes(1))
             Assert.Equal("测试", Tbl.Rows(0)("Operation"))
         End Using
-        SqlServerFixture.PointProgramAt("127.0.0.1," & SchemaTests.ClosedPort())
+        SqlServerFixture.PointProgramAt("127.0.0.1," & StandIn.FreePort)
         Try
             Func.WriteLog("测试", Detail)
         Finally
@@ -139,7 +139,7 @@ Public Class EventCenterTests
         Try
             T.Channel()
             T.Tell("log 1 1 6 1002 87654321")
-            Assert.True(TerminalFixture.WaitFor(Function() Logs.Count > 0))
+            Assert.True(WaitUntil(Function() Logs.Count > 0))
             Threading.Thread.Sleep(300)
             Dim Log As TaldaLia.Entity.DoorLogEntity = Assert.Single(Logs)
             Assert.Equal(1002UI, Log.UserID)

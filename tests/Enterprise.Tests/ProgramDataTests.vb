@@ -4,9 +4,9 @@ Imports Solledex.DBData
 Imports Pool.Encrypt
 
 ''' <summary>
-''' Jobs 3, 4, 6, 14, 57, 58 and 81 (specs/solledex.md §1; job 2 is SchemaTests' database check) on
-''' the program's database: the start up to the trial gate, then, behind it, the logon, users and
-''' roles, fee ratios and the cloud server, through the forms and store methods the program calls.
+''' Jobs 3, 4, 6 and 81 (specs/solledex.md §1; job 2 is SchemaTests' database check) on the program's
+''' database: the start up to the trial gate, then, behind it, the logon and the cloud server, through
+''' the forms and store methods the program calls.
 ''' </summary>
 <Collection("SqlServer")>
 Public Class ProgramDataTests
@@ -65,80 +65,6 @@ Public Class ProgramDataTests
         End Try
     End Sub
 
-    ' Jobs 57 and 58 (frm_Users_Add, frm_Roles_Add): a role with its rights and scope and a user of it
-    ' added, edited and deleted; the role's users are left without a role, not made administrators.
-    <Fact>
-    Public Sub UsersAndRoles_AddedEditedDeleted()
-        Dim Role As New RoleEntity With {.RoleID = 5, .RoleName = "收费员", .IsHouseEnabled = True, .HouseID = 2}
-        Role.AccessionList.Add(New RoleEntity.RoleAccession With {.ModuleID = 302, .Accession = 3})
-        DBStore.AddRole(Role)
-        DBStore.AddUser(New UserEntity With {.UserName = "li", .NickName = "李四", .Password = EncryptString("1"), .RoleID = 5})
-        Assert.True(DBStore.IsExistRoleID(5))
-        Assert.Equal("收费员", DBStore.LoadUsers.Select("UserName='li'")(0)("RoleName"))
-
-        Role.RoleName = "出纳"
-        Role.AccessionList(0).Accession = 1
-        Role.IsHouseEnabled = False
-        Role.IsTerminalEnabled = True
-        Role.TerminalList.Add(1)
-        DBStore.UpdateRole(Role)
-        DBStore.UpdateUser(New UserEntity With {.UserName = "li", .NickName = "小李", .Password = EncryptString("2"), .RoleID = 5})
-        Dim Stored As RoleEntity = DBStore.Get_RoleEntityByID(5)
-        Assert.Equal({False, True}, {Stored.IsHouseEnabled, Stored.IsTerminalEnabled})
-        Assert.Equal({1}, Stored.TerminalList)
-        Assert.Equal(1, CInt(DBStore.LoadRolesAccessionByRoleID(5).Rows(0)("Accession")))
-        Assert.Equal("出纳", DBStore.LoadUserByUserName("li").Note)
-        Assert.True(DBStore.IsUserNamePasswordMatch("li", EncryptString("2")))
-
-        DBStore.DeleteRole(New List(Of Integer) From {5})
-        Assert.Equal(0, DBStore.LoadRoles(" AND RoleID=5").Rows.Count + DBStore.LoadRolesAccessionByRoleID(5).Rows.Count)
-        Assert.Equal(UserEntity.LogonUserType.Normal, DBStore.LoadUserByUserName("li").UserType)
-        DBStore.DeleteUser(New List(Of String) From {"li"})
-        Assert.False(DBStore.IsExistUserName("li"))
-    End Sub
-
-    ' Job 14 (frm_Ratio): each kind of rate added, updated and deleted as the form does; a fixed-car rate
-    ' found by its number and through the car place that uses it.
-    <Fact>
-    Public Sub FeeRatios_EachKindAddedUpdatedDeleted()
-        DBStore.AddFeeRatioHouse(New FeeRatio With {.FeeID = 1, .FeeName = "住宅", .FeeValue = 1.5D})
-        DBStore.AddFeeRatioCompany(New FeeRatio With {.FeeID = 1, .FeeName = "商铺", .FeeValue = 3D})
-        DBStore.AddFeeRatioTempCar(New FeeRatioTempCar With {.FeeID = 1, .FeeName = "首小时", .EndTime = 60, .FeeValue = 5D})
-        DBStore.AddFeeRatioCar(New FeeRatioCar With {.FeeID = 1, .FeeName = "月卡", .FeeValue = 600D, .CarType = 1, .CountNumber = 3, .CountUnit = FeeRatioCar.UnitDefine.季度})
-        Assert.True(DBStore.IsExistFeeRatioHouse(1) And DBStore.IsExistFeeRatioCompany(1) And DBStore.IsExistFeeRatioTempCar(1) And DBStore.IsExistFeeRatioCar(1))
-
-        DBStore.UpdateFeeRatioHouse(New FeeRatio With {.FeeID = 1, .FeeName = "住宅", .FeeValue = 1.8D, .Note = "住宅 1.8元/㎡"})
-        DBStore.UpdateFeeRatioCompany(New FeeRatio With {.FeeID = 1, .FeeName = "商铺", .FeeValue = 3.5D})
-        DBStore.UpdateFeeRatioTempCar(New FeeRatioTempCar With {.FeeID = 1, .FeeName = "首小时", .StartTime = 15, .EndTime = 60, .FeeValue = 4D})
-        DBStore.UpdateFeeRatioCar(New FeeRatioCar With {.FeeID = 1, .FeeName = "月卡", .FeeValue = 500D, .CarType = 2, .CountNumber = 1, .CountUnit = FeeRatioCar.UnitDefine.年})
-        Dim House As DataRow = DBStore.LoadFeeRatioHouse.Rows(0), Company As DataRow = DBStore.LoadFeeRatioCompany.Rows(0)
-        Dim TempCar As DataRow = DBStore.LoadFeeRatioTempCar.Rows(0), Car As DataRow = DBStore.LoadFeeRatioCar.Rows(0)
-        Assert.Equal({1.8D, 3.5D, 4D, 500D}, {CDec(House("FValue")), CDec(Company("FValue")), CDec(TempCar("FValue")), CDec(Car("FValue"))})
-        Assert.Equal({"住宅 1.8元/㎡", "15", "大型车", "1年"}, {House("Note"), TempCar("FStartTime").ToString, Car("FCarTypeString"), Car("FCountString")})
-
-        DBStore.AddCarPlace(New CarPlace With {.PlaceNo = "费率-01", .FeeRatio = 1, .JFDate = Today, .CardExpireDate = Today})
-        Assert.Equal(500D, DBStore.GetFeeRatioCarByCarPlaceNo("费率-01").FeeValue)
-        Assert.Equal(FeeRatioCar.UnitDefine.年, DBStore.GetFeeRatioCarByCarFid("1").CountUnit)
-
-        DBStore.DeleteFeeRatioHouse(1)
-        DBStore.DeleteFeeRatioCompany(1)
-        DBStore.DeleteFeeRatioTempCar(1)
-        DBStore.DeleteFeeRatioCar(1)
-        Assert.False(DBStore.IsExistFeeRatioHouse(1) Or DBStore.IsExistFeeRatioCompany(1) Or DBStore.IsExistFeeRatioTempCar(1) Or DBStore.IsExistFeeRatioCar(1))
-        Assert.Null(DBStore.GetFeeRatioCarByCarPlaceNo("费率-01"))
-    End Sub
-
-    ''' <summary>stubs/CloudClient as the user "mobile", its output lines queued.</summary>
-    Private Shared Function CloudClient(ByVal Port As Integer, ByVal Password As String, ByVal Output As Concurrent.ConcurrentQueue(Of String)) As Process
-        Dim Dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c))
-        Dim Dll As String = IO.Path.Combine(Dir.Parent.Parent.Parent.Parent.Parent.FullName, "stubs", "CloudClient", "bin", Dir.Parent.Name, "net10.0", "CloudClient.dll")
-        Dim P As Process = Process.Start(New ProcessStartInfo("dotnet", """" & Dll & """ mobile " & Password & " 127.0.0.1 " & Port) With
-            {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
-        AddHandler P.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then Output.Enqueue(e.Data)
-        P.BeginOutputReadLine()
-        Return P
-    End Function
-
     ' Job 81 (MainForm.StartTerminalListen, CloudHelper): stubs/CloudClient logs in with a user's password
     ' (a wrong one is refused), lists the terminals, opens a door on stubs/Terminal and gets its
     ' real-time log pushed, with the door's name from the database.
@@ -150,34 +76,31 @@ Public Class ProgramDataTests
         Dim Door As New Door With {.TerminalID = 1, .DoorIndex = 2, .DoorName = "东门"}
         DBStore.AddDoor(Door)
         Dim Port As Integer = StandIn.FreePort
-        Dim Output As New Concurrent.ConcurrentQueue(Of String)
-        Dim Has As Func(Of String, String, Boolean) = Function(Start, Part) TerminalFixture.WaitFor(Function() Output.Any(Function(L) L.StartsWith(Start) AndAlso L.Contains(Part)))
-        WelsarexEventCenter.ini()
+        ' stubs/CloudClient as the user "mobile".
+        Dim Client As Func(Of String, StandIn) = Function(Password) New StandIn("CloudClient", 0, "mobile", Password, "127.0.0.1", Port.ToString)
+        Dim Has As Func(Of StandIn, String, String, Boolean) = Function(C, Start, Part) WaitUntil(Function() C.Output.Any(Function(L) L.StartsWith(Start) AndAlso L.Contains(Part)))
         CloudServer.Current.Close()
         CloudServer.Current.Initialize(New CloudHelper)
         CloudServer.Current.Open("127.0.0.1", CUShort(Port))
         Try
-            Using T As New TerminalFixture
-                Assert.True(TerminalFixture.WaitFor(Function() Solledex.Terminal.GetChannelID(1) <> String.Empty))
-                Using Wrong As Process = CloudClient(Port, "124", Output)
-                    Assert.True(Wrong.WaitForExit(15000))
-                    Assert.Equal(1, Wrong.ExitCode)
+            Using Online As New OnlineTerminal
+                Using Wrong As StandIn = Client("124")
+                    Assert.True(Wrong.Proc.WaitForExit(15000))
+                    Assert.Equal(1, Wrong.Proc.ExitCode)
+                    Assert.True(Has(Wrong, "<= 01 result 2", ""))
                 End Using
-                Assert.True(Has("<= 01 result 2", ""))
-                Using Client As Process = CloudClient(Port, "123", Output)
-                    Client.StandardInput.WriteLine("40")
-                    Assert.True(Has("<= 40 result 0", "<terminalname>东门岗</terminalname>"))
-                    Client.StandardInput.WriteLine("42 doorid=" & Door.DoorID)
-                    Assert.True(Has("<= 42 result 0", ""))
-                    T.Tell("log 1 2 6 0 12345678")
-                    Assert.True(Has("<= 20 result 0", "<doorname>东门</doorname>"))
-                    Client.StandardInput.Close()
-                    Assert.True(Client.WaitForExit(15000))
+                Using Right As StandIn = Client("123")
+                    Right.Tell("40")
+                    Assert.True(Has(Right, "<= 40 result 0", "<terminalname>东门岗</terminalname>"))
+                    Right.Tell("42 doorid=" & Door.DoorID)
+                    Assert.True(Has(Right, "<= 42 result 0", ""))
+                    Online.T.Tell("log 1 2 6 0 12345678")
+                    Assert.True(Has(Right, "<= 20 result 0", "<doorname>东门</doorname>"))
+                    Right.Proc.StandardInput.Close()
+                    Assert.True(Right.Proc.WaitForExit(15000))
                 End Using
             End Using
         Finally
-            RemoveHandler TaldaLia.Service.CurrentService.OnConnected, AddressOf Solledex.Terminal.Add
-            RemoveHandler TaldaLia.Service.CurrentService.OnDisconnected, AddressOf Solledex.Terminal.SetOffLine
             CloudServer.Current.ShutDownAll()
             CloudServer.Current.Close()
             DBStore.DeleteDoor(Door.DoorID)

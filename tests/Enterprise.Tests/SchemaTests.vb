@@ -23,7 +23,7 @@ Public Class SchemaTests
             Conn.Open()
             Assert.Equal(SqlServerFixture.Database, Conn.Database)
         End Using
-        SqlServerFixture.PointProgramAt("127.0.0.1," & ClosedPort())
+        SqlServerFixture.PointProgramAt("127.0.0.1," & StandIn.FreePort)
         Try
             Using Conn As DbConnection = DBFactory.CreateConnection
                 Assert.ThrowsAny(Of DbException)(Sub() Conn.Open())
@@ -32,13 +32,6 @@ Public Class SchemaTests
             SqlServerFixture.PointProgramAt("127.0.0.1," & Server.Port)
         End Try
     End Sub
-
-    Public Shared Function ClosedPort() As Integer
-        Dim Free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        Free.Start()
-        ClosedPort = CType(Free.LocalEndpoint, Net.IPEndPoint).Port
-        Free.Stop()
-    End Function
 
     ' Job 59 (frm_DatabaseConnection.vb:281-302: create a database) and job 3 (DBHelp.ini at every start):
     ' UpdateDatabase on the new database and on the program's own brings back what is missing, twice alike.

@@ -3,16 +3,16 @@ Imports Solledex
 Imports Solledex.DBData
 
 ''' <summary>
-''' Jobs 53-56, 60, 61, 63, 64 and 74-77, 83 (specs/solledex.md §1): the settings dialogs, the help
+''' Jobs 53-56, 60, 61, 63, 64 and 74-77 (specs/solledex.md §1): the settings dialogs, the help
 ''' menu's registration jobs behind the closed trial gate, and the background jobs they feed, with the
-''' SMS modem, mail server and terminal stand-ins. Every message box the forms show is answered.
+''' SMS modem, mail server and terminal stand-ins. Every message box the forms show is answered (Boxes).
 ''' </summary>
 <Collection("SqlServer")>
 Public Class SettingsTests
     Implements IDisposable
 
     Private ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "SettingsTests-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly Boxes As New MessageBoxes
+    Private ReadOnly Boxes As New Dialogs()
 
     Public Sub New()
         Gate.LogOn()
@@ -27,14 +27,6 @@ Public Class SettingsTests
     End Sub
 
 #Region "Driving the forms"
-    Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
-        Return CType(Parent.Controls.Find(Name, True)(0), T)
-    End Function
-
-    Private Shared Sub Click(ByVal Parent As Control, ByVal Name As String)
-        Find(Of Button)(Parent, Name).PerformClick()
-    End Sub
-
     Private Shared Sub SetText(ByVal Parent As Control, ByVal Name As String, ByVal Text As String)
         Find(Of Control)(Parent, Name).Text = Text
     End Sub
@@ -47,57 +39,6 @@ Public Class SettingsTests
         CType(P.Parent, TabControl).SelectedTab = P
     End Sub
 
-    ''' <summary>
-    ''' Pumps the message loop until Condition holds (or Seconds pass).
-    ''' </summary>
-    Private Shared Function Until(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 20) As Boolean
-        Dim Limit As Date = Now.AddSeconds(Seconds)
-        Do Until Now > Limit
-            If Condition() Then Return True
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return False
-    End Function
-
-    ''' <summary>
-    ''' Runs Act on the next window of type T a form opens (a modal dialog the test cannot reach
-    ''' otherwise).
-    ''' </summary>
-    Private Shared Sub Answer(Of T As Form)(ByVal Act As Action(Of T))
-        Dim Tick As New Timer With {.Interval = 50}
-        AddHandler Tick.Tick, Sub()
-                                  Dim F As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
-                                  If F Is Nothing Then Return
-                                  Tick.Stop()
-                                  Act(F)
-                              End Sub
-        Tick.Start()
-    End Sub
-
-    ''' <summary>
-    ''' Closes every message box while it runs and keeps its text (Mono's MessageBoxForm holds it in
-    ''' msgbox_text).
-    ''' </summary>
-    Private Class MessageBoxes
-        Implements IDisposable
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly Tick As New Timer With {.Interval = 50}
-
-        Public Sub New()
-            AddHandler Tick.Tick, Sub()
-                                      For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.Visible).ToList
-                                          Texts.Add(CStr(Box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)))
-                                          Box.Close()
-                                      Next
-                                  End Sub
-            Tick.Start()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            Tick.Dispose()
-        End Sub
-    End Class
 #End Region
 
     ' Job 53 (frm_CapImageSetting): the size limit and the months are saved and the new limit is in force
@@ -118,7 +59,7 @@ Public Class SettingsTests
                 Assert.Equal("3", Find(Of TextBox)(F, "txtMonth").Text)
                 SetText(F, "txtMonth", "30")
                 Click(F, "btnOK")
-                Assert.True(Until(Function() Boxes.Texts.Contains("请输入1至24之间的整数!")))
+                Assert.True(WaitUntil(Function() Boxes.Messages.Contains("请输入1至24之间的整数!")))
             End Using
             Assert.Equal(3, frm_CapImageSetting.GetDeleteMonth)
         Finally
@@ -150,7 +91,7 @@ Public Class SettingsTests
                 Assert.True(Find(Of CheckBox)(F, "chkDtgl").Checked And Find(Of TextBox)(F, "txtListenIP").Enabled)
                 SetText(F, "txtListenPort", "70000")
                 Click(F, "btnOK")
-                Assert.True(Until(Function() Boxes.Texts.Contains("请输入1至65535之间的整数!")))
+                Assert.True(WaitUntil(Function() Boxes.Messages.Contains("请输入1至65535之间的整数!")))
             End Using
             Assert.Equal("2100", Func.GetNodeValue("Option/ListenPort"))
         Finally
@@ -200,19 +141,11 @@ Public Class SettingsTests
             Assert.Equal(Solledex.Para.GetDiskSerialNo, Find(Of TextBox)(F, "tbxHard").Text)
             SetText(F, "txtCode", Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("<lists><ApplyCode>" & Solledex.Para.GetDiskSerialNo & "</ApplyCode></lists>")))
             Click(F, "btnReg")
-            Assert.True(Until(Function() Boxes.Texts.Contains("无法识别的注册码")))
+            Assert.True(WaitUntil(Function() Boxes.Messages.Contains("无法识别的注册码")))
             Assert.True(F.Visible)
         End Using
         Assert.True(Law.IsInTrial)
         Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from sysPara")))
-    End Sub
-
-    ' Job 83 (MainForm.Timer_Reg, RefreshRegInfo) behind the gate: still in trial, and with no trial record
-    ' written the days left are none, so the hourly label reads 试用剩余天数:0天.
-    <Fact>
-    Public Sub Job83_RegTimer_TrialDaysLeft()
-        Assert.True(Law.IsInTrial)
-        Assert.Equal(0, Law.GetAvailableTrialDays)
     End Sub
 
     ' Job 74 (TrialCheckControl) behind the gate: with no elapsed time stored the check passes without
@@ -248,10 +181,10 @@ Public Class SettingsTests
             SetText(F, "txtAddress", "花园路1号")
             SetText(F, "txtCode", "0")
             Click(F, "btnSend")
-            Assert.True(Until(Function() Boxes.Texts.Contains("验证码错误")))
+            Assert.True(WaitUntil(Function() Boxes.Messages.Contains("验证码错误")))
             SetText(F, "txtCode", Find(Of Label)(F, "lblCode").Text)
             Click(F, "btnSend")
-            Assert.True(Until(Function() Boxes.Texts.Contains("发送成功")))
+            Assert.True(WaitUntil(Function() Boxes.Messages.Contains("发送成功")))
         End Using
         Dim Mail As String() = IO.File.ReadAllText(Assert.Single(IO.Directory.GetFiles(Folder, "*.eml"))).Split({vbCrLf & vbCrLf}, 2, StringSplitOptions.None)
         Assert.Matches("(?m)^To: register@example.com\r?$", Mail(0))
@@ -271,13 +204,13 @@ Public Class SettingsTests
     End Function
 
     Private Sub SaveSmsSetting(ByVal Setup As Action(Of frm_SMS))
-        Boxes.Texts.Clear()
+        Boxes.Messages.Clear()
         Using F As New frm_SMS
             F.Show()
             Setup(F)
-            Assert.Empty(Boxes.Texts)
+            Assert.Empty(Boxes.Messages)
             Click(F, "btnSave")
-            Assert.Equal({"保存成功"}, Boxes.Texts)
+            Assert.Equal({"保存成功"}, Boxes.Messages)
         End Using
     End Sub
 
@@ -285,7 +218,7 @@ Public Class SettingsTests
     ''' frm_Email saved with the mail server on 127.0.0.1:Port, then as Setup sets it.
     ''' </summary>
     Private Sub SaveMailSetting(ByVal Port As Integer, Optional ByVal Setup As Action(Of frm_Email) = Nothing)
-        Boxes.Texts.Clear()
+        Boxes.Messages.Clear()
         Using F As New frm_Email
             F.Show()
             SetText(F, "txtSmtpServer", "127.0.0.1")
@@ -293,9 +226,9 @@ Public Class SettingsTests
             SetText(F, "txtPassword", "secret")
             SetText(F, "txtFrom", "estate@example.com")
             If Setup IsNot Nothing Then Setup(F)
-            Assert.Empty(Boxes.Texts)
+            Assert.Empty(Boxes.Messages)
             Click(F, "btnSave")
-            Assert.Equal({"保存成功"}, Boxes.Texts)
+            Assert.Equal({"保存成功"}, Boxes.Messages)
         End Using
     End Sub
 
@@ -319,7 +252,7 @@ Public Class SettingsTests
             SetText(F, "txtPhoneNumberManaul", "13800000001")
             Click(F, "btnAddPhoneManual")
             Click(F, "btnSendSMS")
-            Assert.True(Until(AddressOf BatchSent))
+            Assert.True(WaitUntil(AddressOf BatchSent))
         End Using
         Assert.Equal("13800000001" & vbLf & "明日停水", IO.File.ReadAllText(Assert.Single(IO.Directory.GetFiles(Folder, "sms-*.txt"))))
         Assert.Equal(1, CInt(DBCommon.ExecuteScalar("select count(*) from SMSLog where LogType=0 and IsSuccess=1 and Phone='13800000001'")))
@@ -345,7 +278,7 @@ Public Class SettingsTests
             SetText(F, "txtAddressManual", "owner@example.com")
             Click(F, "btnAddAddressManual")
             Click(F, "btnSend")
-            Assert.True(Until(AddressOf BatchSent))
+            Assert.True(WaitUntil(AddressOf BatchSent))
         End Using
         Dim Mail As String() = Assert.Single(Mails)
         Assert.Matches("(?m)^To: owner@example.com\r?$", Mail(0))
@@ -374,7 +307,7 @@ Public Class SettingsTests
             Host.Controls.Add(New AutoSMSControl(SMSLog.TypeOfLog.Email))
             Host.Show()
             Try
-                Assert.True(Until(AddressOf BatchSent, 100))
+                Assert.True(WaitUntil(AddressOf BatchSent, 100))
             Finally
                 SaveMailSetting(Port) ' off: the control stops its timers
             End Try
@@ -382,24 +315,6 @@ Public Class SettingsTests
         Dim Mail As String() = Mails.Single(Function(m) m(0).Contains("To: owing@example.com"))
         Assert.Equal("物业费已到期", Text.Encoding.UTF8.GetString(Convert.FromBase64String(Mail(1))))
         Assert.Equal("自动欠费发送", DBCommon.ExecuteScalar("select SendReason from SMSLog where LogType=1 and IsSuccess=1 and DepType=0 and PersonID=" & HouseID))
-    End Sub
-
-    ''' <summary>
-    ''' Runs Act with terminal 1 of stubs/Terminal online in the program's terminal table, as after MainForm's
-    ''' WelsarexEventCenter.ini, and offline again afterwards.
-    ''' </summary>
-    Private Shared Sub WithTerminalOnline(ByVal Act As Action(Of TerminalFixture))
-        WelsarexEventCenter.ini()
-        Try
-            Using T As New TerminalFixture
-                Assert.True(TerminalFixture.WaitFor(Function() Solledex.Terminal.GetChannelID(1) <> String.Empty))
-                Act(T)
-            End Using
-            TerminalFixture.WaitFor(Function() Solledex.Terminal.GetChannelID(1) = String.Empty)
-        Finally
-            RemoveHandler TaldaLia.Service.CurrentService.OnConnected, AddressOf Solledex.Terminal.Add
-            RemoveHandler TaldaLia.Service.CurrentService.OnDisconnected, AddressOf Solledex.Terminal.SetOffLine
-        End Try
     End Sub
 
     ' Job 75 (AutoSMSControl(SMS)): a terminal's real-time log of an event chosen in frm_SMS sends the
@@ -421,10 +336,10 @@ Public Class SettingsTests
             Host.Controls.Add(New AutoSMSControl(SMSLog.TypeOfLog.SMS))
             Host.Show()
             Try
-                WithTerminalOnline(Sub(T)
-                                       T.Tell("log 1 2 6 1001 12345678")
-                                       Assert.True(Until(Function() IO.Directory.GetFiles(Folder, "sms-*.txt").Length > 0))
-                                   End Sub)
+                Using Online As New OnlineTerminal
+                    Online.T.Tell("log 1 2 6 1001 12345678")
+                    Assert.True(WaitUntil(Function() IO.Directory.GetFiles(Folder, "sms-*.txt").Length > 0))
+                End Using
             Finally
                 SaveSmsSetting(Sub(F) Find(Of CheckBox)(F, "chkIsSMSEnabled").Checked = False) ' off: the control lets go of the event
             End Try
@@ -444,18 +359,18 @@ Public Class SettingsTests
         Using Host As New Form, F As New frm_Sync
             Host.Controls.Add(New AutoSyncPersonControl)
             Host.Show()
-            WithTerminalOnline(Sub(T)
-                                   F.Show()
-                                   Click(F, "btnExecuteNow")
-                                   Dim Read As TaldaLia.Service.ExecuteArgz = Nothing
-                                   Assert.True(Until(Function()
-                                                         Read = New TaldaLia.Service.Actor(New TaldaLia.Service.ExecuteArgz(T.Channel, New TaldaLia.Request.GetUserDataRequest(1, 7701))).SendAndReceive()
-                                                         Return Read.IsCompleted
-                                                     End Function, 60))
-                                   Assert.Equal("王五", CType(Read.CallbackEntity, TaldaLia.Entity.GetUserDataEntity).UserName)
-                                   ' The run's window closes once every upload is answered; the terminal stays until then.
-                                   Assert.True(Until(Function() Not AutoSyncPersonControl.IsRunning, 60))
-                               End Sub)
+            Using Online As New OnlineTerminal
+                F.Show()
+                Click(F, "btnExecuteNow")
+                Dim Read As TaldaLia.Service.ExecuteArgz = Nothing
+                Assert.True(WaitUntil(Function()
+                                          Read = New TaldaLia.Service.Actor(New TaldaLia.Service.ExecuteArgz(Online.T.Channel, New TaldaLia.Request.GetUserDataRequest(1, 7701))).SendAndReceive()
+                                          Return Read.IsCompleted
+                                      End Function, 60))
+                Assert.Equal("王五", CType(Read.CallbackEntity, TaldaLia.Entity.GetUserDataEntity).UserName)
+                ' The run's window closes once every upload is answered; the terminal stays until then.
+                Assert.True(WaitUntil(Function() Not AutoSyncPersonControl.IsRunning, 60))
+            End Using
         End Using
     End Sub
 
@@ -473,7 +388,7 @@ Public Class SettingsTests
             F.Show()
             Find(Of ComboBox)(F, "cmbCarCardType").SelectedIndex = 1
             Click(F, "btnSaveCardType")
-            Answer(Of frm_OwnerCarBlue)(Sub(B)
+            Boxes.Answer(Of frm_OwnerCarBlue)(Sub(B)
                                            B.DataGridView1.Rows(0).Cells(1).Value = "东门入口"
                                            B.Button1.PerformClick()
                                        End Sub)
@@ -481,14 +396,14 @@ Public Class SettingsTests
             SetText(F, "txtFile", Licence)
             Click(F, "btnImportMac")
             Dim Count As String = Nothing
-            Answer(Of frm_SysPara_View)(Sub(V)
+            Boxes.Answer(Of frm_SysPara_View)(Sub(V)
                                            Count = V.lblCount.Text
                                            V.Close()
                                        End Sub)
             Click(F, "btnViewMac")
             Assert.Equal("数量:0", Count)
         End Using
-        Assert.Equal({"保存成功", "保存成功", "无法识别的授权文件"}, Boxes.Texts)
+        Assert.Equal({"保存成功", "保存成功", "无法识别的授权文件"}, Boxes.Messages)
         Using F As New frm_SysPara
             F.Show()
             Assert.Equal("蓝牙卡", Find(Of ComboBox)(F, "cmbCarCardType").Text)

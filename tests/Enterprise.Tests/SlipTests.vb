@@ -15,34 +15,6 @@ Public Class SlipTests
         Gate.LogOn()
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
-        Return CType(Parent.Controls.Find(Name, True)(0), T)
-    End Function
-
-    ' Answers the message boxes the form shows next, in order.
-    Private Shared Sub Answer(ByVal ParamArray Results As DialogResult())
-        Dim Queue As New Queue(Of DialogResult)(Results), Last As Form = Nothing
-        Dim Tick As New Timer With {.Interval = 50}
-        AddHandler Tick.Tick, Sub()
-                                  Dim Box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f IsNot Last)
-                                  If Box Is Nothing Then Return
-                                  Last = Box
-                                  Box.DialogResult = Queue.Dequeue()
-                                  If Queue.Count = 0 Then Tick.Stop()
-                              End Sub
-        Tick.Start()
-    End Sub
-
-    ' A house (or shop) of its own area, as the fee trees show it; returns its House.ID.
-    Private Shared Function AddHouse(ByVal Kind As Para.TypeOfDepartment, ByVal Area As String) As ULong
-        Dim Add As Func(Of CommonDepartment, String) = AddressOf DBStore.AddCompanyDepartment
-        If Kind = Para.TypeOfDepartment.Owner Then Add = AddressOf DBStore.AddOwnerDepartment
-        Add(New CommonDepartment With {.Department = Area})
-        Dim Did As String = Add(New CommonDepartment With {.Department = Area & "\1", .DType = Para.DepartmentLevel.Level1})
-        DBStore.AddHouse(New House With {.HouseNo = Area, .Department = Did, .DepType = Kind})
-        Return CULng(Pool.DBCommon.ExecuteScalar("select ID from House where Department=N'" & Did & "'"))
-    End Function
-
     ' Items 1 and 2: the role editor saves a right under the tag MainForm gives the same menu item
     ' (MainForm.vb), which is the id the permission check reads.
     <Fact>
@@ -108,7 +80,7 @@ Public Class SlipTests
     <Fact>
     Public Sub CompanyScope_KeepsAUserToItsCompany()
         For Each Area As String In {"甲座", "乙座"}
-            Dim ID As ULong = AddHouse(Para.TypeOfDepartment.Company, Area)
+            Dim ID As ULong = AddHouse(Para.TypeOfDepartment.Company, Area, Area)
             DBStore.AddOwner(New Owner With {.UserID = If(Area = "甲座", 15131UI, 15132UI), .UserName = Area, .DepType = Para.TypeOfPerson.Company, .CardState = 1,
                                              .Department = Pool.DBCommon.ExecuteScalar("select Department from House where ID=" & ID).ToString, .CardExpireFrom = Today, .CardExpireDate = Today})
         Next
@@ -157,16 +129,15 @@ Public Class SlipTests
     Public Sub CommonFee_SecondUndo_ReversesTheEarlierPayment()
         For Each Frm As Form In {New frm_Fee_Owner, New frm_Fee_Company}
             Dim Kind As Para.TypeOfDepartment = If(TypeOf Frm Is frm_Fee_Owner, Para.TypeOfDepartment.Owner, Para.TypeOfDepartment.Company)
-            Dim ID As ULong = AddHouse(Kind, "撤销" & Kind.ToString)
+            Dim ID As ULong = AddHouse(Kind, "撤销" & Kind.ToString, "1")
             For Each Paid As String In {"100,'2025-01-01'", "50,'2025-07-01'"}
                 Pool.DBCommon.ExecuteNonQuery("insert into DetaiFeeCommon(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" & ID & ",'2025-01-01','2025-12-31'," & Paid & ",0,'0','admin')")
             Next
-            Using Main As Form = Gate.AddForm(Frm)
+            Using Main As Form = Gate.AddForm(Frm), D As New Dialogs(DialogResult.Yes, DialogResult.OK, DialogResult.Yes, DialogResult.OK)
                 Find(Of TreeView)(Main, "TreeView1").SelectedNode = Find(Of TreeView)(Main, "TreeView1").Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "撤销" & Kind.ToString).Nodes(0)
                 Find(Of TabControl)(Main, "TabControl1").SelectedTab = Find(Of TabPage)(Main, "TabPage4")
                 Find(Of RadioButton)(Main, "rbtn_water").Checked = True
                 For i As Integer = 1 To 2
-                    Answer(DialogResult.Yes, DialogResult.OK)
                     Find(Of Button)(Main, "btn_feeGongtanUn").PerformClick()
                 Next
             End Using
@@ -187,19 +158,14 @@ Public Class SlipTests
             Pool.DBCommon.ExecuteNonQuery("insert into DetaiFeeCommonStaticCar(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" & ID & ",'2025-01-01','2025-12-31'," & Paid & ",0,0,'admin')")
         Next
         Try
-            Using Main As Form = Gate.AddForm(New frm_Fee_CarStatic)
-                Dim Tick As New Timer With {.Interval = 50}
-                AddHandler Tick.Tick, Sub()
-                                          Dim Finder As frmFindOwner = Application.OpenForms.OfType(Of frmFindOwner)().FirstOrDefault()
-                                          If Finder Is Nothing Then Return
-                                          Tick.Stop()
-                                          Find(Of ComboBox)(Finder, "cmbBox").SelectedValue = "CarNo"
-                                          Find(Of TextBox)(Finder, "txtValue").Text = "粤B1717"
-                                          Find(Of Button)(Finder, "btnFind").PerformClick()
-                                          Find(Of DataGridView)(Finder, "DataGridView1").Rows(0).Selected = True
-                                          Find(Of Button)(Finder, "btnOK").PerformClick()
-                                      End Sub
-                Tick.Start()
+            Using Main As Form = Gate.AddForm(New frm_Fee_CarStatic), D As New Dialogs(DialogResult.Yes, DialogResult.OK, DialogResult.Yes, DialogResult.OK)
+                D.Answer(Of frmFindOwner)(Sub(Finder)
+                                              Find(Of ComboBox)(Finder, "cmbBox").SelectedValue = "CarNo"
+                                              Find(Of TextBox)(Finder, "txtValue").Text = "粤B1717"
+                                              Click(Finder, "btnFind")
+                                              Find(Of DataGridView)(Finder, "DataGridView1").Rows(0).Selected = True
+                                              Click(Finder, "btnOK")
+                                          End Sub)
                 Find(Of Button)(Main, "btnFind").PerformClick()
                 Find(Of TextBox)(Main, "txtMonthCount").Text = "2"
                 Assert.Equal("666.67", Find(Of TextBox)(Main, "txtShouldFee").Text)
@@ -207,7 +173,6 @@ Public Class SlipTests
                 Find(Of TabControl)(Main, "TabControl1").SelectedTab = Find(Of TabPage)(Main, "TabPage2")
                 Find(Of RadioButton)(Main, "rbtn_water").Checked = True
                 For i As Integer = 1 To 2
-                    Answer(DialogResult.Yes, DialogResult.OK)
                     Find(Of Button)(Main, "btn_feeGongtanUn").PerformClick()
                 Next
             End Using

@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
 
 ''' <summary>
 ''' Tests of the program's own wiring run in this collection: Pool's EventCenter reads the database
@@ -17,32 +15,11 @@ Public Class SqlServerFixture
     Public Const Database As String = "Solledex"
     Public ReadOnly Port As Integer
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "sqlserver-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly Server As Process
+    Private ReadOnly Server As StandIn
 
     Public Sub New()
-        Dim Root = AppDomain.CurrentDomain.BaseDirectory
-        While Not File.Exists(Path.Combine(Root, "Enterprise.sln"))
-            Root = Path.GetDirectoryName(Root.TrimEnd(Path.DirectorySeparatorChar))
-        End While
-        Dim Dll = Directory.GetFiles(Path.Combine(Root, "stubs", "SqlServer", "bin"), "SqlServer.dll", SearchOption.AllDirectories).
-            OrderByDescending(Function(f) File.GetLastWriteTime(f)).First()
-        Dim Free As New TcpListener(IPAddress.Loopback, 0)
-        Free.Start()
-        Port = CType(Free.LocalEndpoint, IPEndPoint).Port
-        Free.Stop()
-        Server = Process.Start(New ProcessStartInfo("dotnet", """" & Dll & """ " & Port & " """ & Folder & """") With {.UseShellExecute = False})
-        Dim Started As Boolean = False
-        For i = 1 To 300
-            Try
-                Using c As New TcpClient("127.0.0.1", Port)
-                End Using
-                Started = True
-                Exit For
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        If Not Started Then Throw New TimeoutException("the SQL Server stand-in did not start")
+        Port = StandIn.FreePort
+        Server = New StandIn("SqlServer", Port, Port.ToString, Folder)
         Using Conn As New SqlClient.SqlConnection(ConnectionString()), Cmd As SqlClient.SqlCommand = Conn.CreateCommand
             Conn.Open()
             Cmd.CommandText = "CREATE DATABASE [" & Database & "]"
@@ -65,8 +42,7 @@ Public Class SqlServerFixture
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Server.Kill()
-        Server.WaitForExit()
+        Server.Dispose()
         Directory.Delete(Folder, True)
     End Sub
 End Class
