@@ -69,6 +69,15 @@ Public Module Gate
     End Sub
 
     ''' <summary>
+    ''' Types each text into the control of the name before it (a list picks the item of that text).
+    ''' </summary>
+    Public Sub SetText(ByVal Parent As Control, ByVal ParamArray NamesAndTexts As String())
+        For i As Integer = 0 To NamesAndTexts.Length - 1 Step 2
+            Find(Of Control)(Parent, NamesAndTexts(i)).Text = NamesAndTexts(i + 1)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Pumps the message loop until Condition holds or Seconds pass, for what other threads show
     ''' through BeginInvoke.
     ''' </summary>

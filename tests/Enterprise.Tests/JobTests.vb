@@ -255,16 +255,6 @@ Public Class JobTests
     End Sub
 
     ''' <summary>
-    ''' Puts each value in the control of its name: an index for a list, the text for a box.
-    ''' </summary>
-    Private Shared Sub Fill(ByVal Frm As Control, ByVal Values As Dictionary(Of String, String))
-        For Each V In Values
-            Dim C As Control = Find(Of Control)(Frm, V.Key)
-            If TypeOf C Is ComboBox Then CType(C, ComboBox).SelectedIndex = CInt(V.Value) Else C.Text = V.Value
-        Next
-    End Sub
-
-    ''' <summary>
     ''' Selects the one row of the grid whose Column holds Value.
     ''' </summary>
     Private Shared Sub SelectRow(ByVal Grid As DataGridView, ByVal Column As String, ByVal Value As String)
@@ -277,19 +267,20 @@ Public Class JobTests
     <Fact>
     Public Sub Job14_RatesOfEachKind_AddedChangedDeleted()
         DBStore.AddCarPlace(New CarPlace With {.PlaceNo = "费率-14", .FeeRatio = 1401, .JFDate = Today, .CardExpireDate = Today})
-        Dim Tabs = {New With {.Kind = "House", .ID = "txtIDHourse", .Add = New Dictionary(Of String, String) From {{"txtNameHouse", "住宅"}, {"txtFeeHouse", "1.5"}}, .Change = New Dictionary(Of String, String) From {{"txtFeeHouse", "1.8"}}},
-                    New With {.Kind = "Company", .ID = "txtIDCompany", .Add = New Dictionary(Of String, String) From {{"txtNameCompany", "商铺"}, {"txtFeeCompany", "3"}}, .Change = New Dictionary(Of String, String) From {{"txtFeeCompany", "3.5"}}},
-                    New With {.Kind = "TempCar", .ID = "txtIDTempCar", .Add = New Dictionary(Of String, String) From {{"txtNameTempCar", "首小时"}, {"txtStartTimeTempCar", "0"}, {"txtEndTimeTempCar", "60"}, {"txtFeeTempCar", "5"}}, .Change = New Dictionary(Of String, String) From {{"txtStartTimeTempCar", "15"}, {"txtFeeTempCar", "4"}}},
-                    New With {.Kind = "Car", .ID = "txtIDCar", .Add = New Dictionary(Of String, String) From {{"txtNameCar", "月卡"}, {"txtNumberCar", "3"}, {"cmbCarType", "1"}, {"cmbUnitCar", "1"}, {"txtFeeCar", "600"}}, .Change = New Dictionary(Of String, String) From {{"txtNumberCar", "1"}, {"cmbCarType", "2"}, {"cmbUnitCar", "2"}, {"txtFeeCar", "500"}}}}
+        Dim Tabs = {New With {.Kind = "House", .Add = {"txtIDHourse", "1401", "txtNameHouse", "住宅", "txtFeeHouse", "1.5"}, .Change = {"txtFeeHouse", "1.8"}},
+                    New With {.Kind = "Company", .Add = {"txtIDCompany", "1401", "txtNameCompany", "商铺", "txtFeeCompany", "3"}, .Change = {"txtFeeCompany", "3.5"}},
+                    New With {.Kind = "TempCar", .Add = {"txtIDTempCar", "1401", "txtNameTempCar", "首小时", "txtStartTimeTempCar", "0", "txtEndTimeTempCar", "60", "txtFeeTempCar", "5"},
+                              .Change = {"txtStartTimeTempCar", "15", "txtFeeTempCar", "4"}},
+                    New With {.Kind = "Car", .Add = {"txtIDCar", "1401", "txtNameCar", "月卡", "txtNumberCar", "3", "cmbCarType", "中型车", "cmbUnitCar", "季度", "txtFeeCar", "600"},
+                              .Change = {"txtNumberCar", "1", "cmbCarType", "大型车", "cmbUnitCar", "年", "txtFeeCar", "500"}}}
         Using Frm As New frm_Ratio, D As New Dialogs()
             Frm.Show()
             For Each T In Tabs
                 Find(Of TabControl)(Frm, "TabControl1").SelectedTab = Find(Of TabPage)(Frm, "Tab" & T.Kind)
-                Find(Of TextBox)(Frm, T.ID).Text = "1401"
-                Fill(Frm, T.Add)
+                SetText(Frm, T.Add)
                 Click(Frm, "btnAdd" & T.Kind)
                 SelectRow(Find(Of DataGridView)(Frm, "dgv" & T.Kind), T.Kind & "ID", "1401")
-                Fill(Frm, T.Change)
+                SetText(Frm, T.Change)
                 Click(Frm, "btnModify" & T.Kind)
             Next
             Assert.True(DBStore.IsExistFeeRatioHouse(1401) And DBStore.IsExistFeeRatioCompany(1401) And DBStore.IsExistFeeRatioTempCar(1401) And DBStore.IsExistFeeRatioCar(1401))
@@ -323,20 +314,17 @@ Public Class JobTests
         Dim Right = Sub(Dlg As Form, Column As String, Value As Boolean) CType(Find(Of DataGridView)(Dlg, "DataGridView1").DataSource, DataTable).Select("ModuleID=302")(0)(Column) = Value
         Using Roles As Form = AddForm(New frm_Roles With {.Tag = 108}), Users As Form = AddForm(New frm_Users With {.Tag = 107}), D As New Dialogs()
             D.Answer(Of frm_Roles_Add)(Sub(F)
-                                           F.txt_RoleID.Text = "58"
-                                           F.txt_Name.Text = "收费员"
+                                           SetText(F, "txt_RoleID", "58", "txt_Name", "收费员")
                                            Right(F, "Read", True)
                                            Right(F, "WriteDatabase", True)
                                            Click(F, "btnNext")
                                            Find(Of CheckBox)(F, "chkHouse").Checked = True
-                                           Dim Houses As ComboBox = Find(Of ComboBox)(F, "cmbHouse")
-                                           Houses.SelectedIndex = Houses.FindStringExact("五八小区")
+                                           SetText(F, "cmbHouse", "五八小区")
                                            Click(F, "btnFinish")
                                        End Sub)
             Find(Of ToolStrip)(Roles, "ToolStrip1").Items("btn_add").PerformClick()
             D.Answer(Of frm_Users_Add)(Sub(F)
-                                           Fill(F, New Dictionary(Of String, String) From {{"txt_UserName", "li"}, {"txt_NickName", "李四"}, {"txt_Password", "1"}, {"txt_PasswordConfirm", "1"}})
-                                           F.cbo_Roles.SelectedValue = 58
+                                           SetText(F, "txt_UserName", "li", "txt_NickName", "李四", "txt_Password", "1", "txt_PasswordConfirm", "1", "cbo_Roles", "收费员")
                                            Click(F, "btn_OK")
                                            F.Close()
                                        End Sub)
@@ -348,7 +336,7 @@ Public Class JobTests
             Assert.Equal(CULng(Pool.DBCommon.ExecuteScalar("select ID from DepartmentHouse where Department=N'五八小区'")), Stored.HouseID)
 
             D.Answer(Of frm_Roles_Add)(Sub(F)
-                                           F.txt_Name.Text = "出纳"
+                                           SetText(F, "txt_Name", "出纳")
                                            Right(F, "WriteDatabase", False)
                                            Click(F, "btnNext")
                                            Find(Of CheckBox)(F, "chkHouse").Checked = False
@@ -360,7 +348,7 @@ Public Class JobTests
             SelectRow(Find(Of DataGridView)(Roles, "DataGridView1"), "RoleID", "58")
             Find(Of ToolStrip)(Roles, "ToolStrip1").Items("btn_edit").PerformClick()
             D.Answer(Of frm_Users_Add)(Sub(F)
-                                           Fill(F, New Dictionary(Of String, String) From {{"txt_NickName", "小李"}, {"txt_Password", "2"}, {"txt_PasswordConfirm", "2"}})
+                                           SetText(F, "txt_NickName", "小李", "txt_Password", "2", "txt_PasswordConfirm", "2")
                                            Click(F, "btn_OK")
                                        End Sub)
             SelectRow(Find(Of DataGridView)(Users, "DataGridView1"), "UserName", "li")

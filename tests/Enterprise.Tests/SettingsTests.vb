@@ -27,10 +27,6 @@ Public Class SettingsTests
     End Sub
 
 #Region "Driving the forms"
-    Private Shared Sub SetText(ByVal Parent As Control, ByVal Name As String, ByVal Text As String)
-        Find(Of Control)(Parent, Name).Text = Text
-    End Sub
-
     ''' <summary>
     ''' Shows the tab page that holds the control, as the user does before pressing its buttons.
     ''' </summary>
