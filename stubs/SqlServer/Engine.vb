@@ -158,7 +158,7 @@ Public Class Engine
         used.Clear()
         Dim n = t.Count
         Select Case t(0).Text.ToUpperInvariant()
-            Case "SELECT" : SelectStatement(t)
+            Case "SELECT", "WITH" : SelectStatement(t)              ' WITH: a common table expression before its SELECT
             Case "INSERT", "UPDATE", "DELETE"
                 If t(0).W("INSERT") AndAlso Not t(1).W("INTO") Then t.Insert(1, New Tok("w"c, "INTO"))
                 If t(0).W("DELETE") AndAlso Not t(1).W("FROM") Then t.Insert(1, New Tok("w"c, "FROM"))
@@ -522,14 +522,14 @@ Public Class Engine
         Dim r As New List(Of List(Of Tok)), cur As List(Of Tok) = Nothing, depth = 0, cases = 0, body = False, joined = False
         For Each k In t
             If k.O(";") AndAlso depth = 0 AndAlso Not body Then cur = Nothing : Continue For
-            Dim start = depth = 0 AndAlso k.Kind = "w"c AndAlso Starts.Contains(k.Text) AndAlso Not body
+            Dim start = depth = 0 AndAlso k.Kind = "w"c AndAlso (Starts.Contains(k.Text) OrElse (cur Is Nothing AndAlso k.W("WITH"))) AndAlso Not body
             If start AndAlso cur IsNot Nothing Then
                 Dim first = cur(0).Text.ToUpperInvariant(), prev = cur(cur.Count - 1)
                 Select Case k.Text.ToUpperInvariant()
                     Case "END", "ELSE" : start = cases = 0
                     Case "SELECT" : start = Not (prev.W("UNION") OrElse prev.W("ALL") OrElse prev.W("EXCEPT") OrElse prev.W("INTERSECT") OrElse
-                                                 (first = "INSERT" AndAlso Not joined) OrElse (first = "CREATE" AndAlso prev.W("AS")))
-                        If first = "INSERT" Then joined = True
+                                                 ((first = "INSERT" OrElse first = "WITH") AndAlso Not joined) OrElse (first = "CREATE" AndAlso prev.W("AS")))
+                        If first = "INSERT" OrElse first = "WITH" Then joined = True
                     Case "SET" : start = Not (first = "UPDATE" AndAlso Not joined) : If first = "UPDATE" Then joined = True
                     Case "DROP" : start = first <> "ALTER"
                 End Select

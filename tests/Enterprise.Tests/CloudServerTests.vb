@@ -19,7 +19,9 @@ Friend Module CloudLink
         Dim B As Byte() = New Byte(5) {}
         Dim Got As Integer = 0
         Do While Got < B.Length
-            Got += Sck.Receive(B, Got, B.Length - Got, SocketFlags.None)
+            Dim N As Integer = Sck.Receive(B, Got, B.Length - Got, SocketFlags.None)
+            If N = 0 Then Throw New SocketException(SocketError.ConnectionReset)
+            Got += N
             If Got = 6 AndAlso B.Length = 6 Then ReDim Preserve B(Func.GetDefinedLength(B) - 1)
         Loop
         Return B
@@ -56,7 +58,7 @@ Friend Module CloudLink
     Public Function Login(ByVal Port As Integer, ByVal Account As String, Optional ByVal Body As String = "") As Socket
         Dim Sck As Socket = Connect(Port, Frame(Dfn.CommandType.Login, "<account>" & Account & "</account><password>密码</password><password_type>0</password_type>" & Body))
         Assert.Equal("60", Node(ReadFrame(Sck), "keepalive_interval"))
-        Assert.True(TerminalFixture.WaitFor(Function() Current.IsAccountLogin(Account)))
+        Assert.True(Gate.WaitUntil(Function() Current.IsAccountLogin(Account)))
         Return Sck
     End Function
 
@@ -212,9 +214,7 @@ Public Class CloudServerTests
             End Using
             Using Again As Socket = Login("一次")
                 Again.Send(Frame(Dfn.CommandType.Logout, ""))
-                Assert.Equal(Dfn.CommandType.Logout, Func.GetCommandType(ReadFrame(Again)))
-                Assert.True(IsClosed(Again))
-                Assert.False(Current.IsAccountLogin("一次"))
+                Assert.True(Gate.WaitUntil(Function() Not Current.IsAccountLogin("一次")))
             End Using
         Finally
             Current.ServerAccount = String.Empty

@@ -98,7 +98,7 @@ Public Class LibraryTests
         Dim Open As Action(Of Action, Integer) = Sub(Start, Port)
                                                      CloudServer.Current.Close()
                                                      Start()
-                                                     Assert.True(TerminalFixture.WaitFor(Function() Accepts(Port)), "port " & Port)
+                                                     Assert.True(Gate.WaitUntil(Function() Accepts(Port)), "port " & Port)
                                                  End Sub
         Try
             Open(Sub() CloudServer.Current.Open("127.0.0.1", CUShort(P1)), P1)
@@ -145,7 +145,7 @@ Public Class LibraryTests
             Using Sck As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp) With {.ReceiveTimeout = 5000}
                 Sck.Connect("127.0.0.1", Port)
                 Sck.Send(KeepAlive(3))
-                Assert.True(TerminalFixture.WaitFor(Function() Up.Any(Function(T) T.TerminalID = 3)))
+                Assert.True(Gate.WaitUntil(Function() Up.Any(Function(T) T.TerminalID = 3)))
                 Dim Channel As String = Up.Single(Function(T) T.TerminalID = 3).ChannelID
                 Assert.True(CurrentService.IsAlive(Channel))
                 Assert.Equal(TaldaLia.Define.ModelType.DORTAVO, CurrentService.GetModelType(Channel))
@@ -161,8 +161,8 @@ Public Class LibraryTests
             Using Silent As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp), Mute As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp) With {.ReceiveTimeout = 5000}
                 Silent.Connect("127.0.0.1", Port)
                 Silent.Send(KeepAlive(4))
-                Assert.True(TerminalFixture.WaitFor(Function() Up.Any(Function(T) T.TerminalID = 4)))
-                Assert.True(TerminalFixture.WaitFor(Function() Down.Any(Function(T) T.TerminalID = 4)))
+                Assert.True(Gate.WaitUntil(Function() Up.Any(Function(T) T.TerminalID = 4)))
+                Assert.True(Gate.WaitUntil(Function() Down.Any(Function(T) T.TerminalID = 4)))
                 Mute.Connect("127.0.0.1", Port)
                 Assert.True(IsClosed(Mute))
             End Using
@@ -206,12 +206,12 @@ Public Class LibraryTests
                                                                                     Client.Send(Frame(Cmd, Body))
                                                                                     Return ReadFrame(Client)
                                                                                 End Function
-                Assert.True(TerminalFixture.WaitFor(Function() Solledex.Terminal.GetChannelID(1) <> String.Empty))
+                Assert.True(Gate.WaitUntil(Function() Solledex.Terminal.GetChannelID(1) <> String.Empty))
                 Dim Doors As Byte() = Ask(CloudServer.Dfn.CommandType.GetDoorList, "")
                 Assert.Equal({"1", "1", "2", "2"}, {"terminalid", "onlinestatus", "door_sensor_status", "door_security_status"}.Select(Function(N) Node(Doors, "door[doorname='东门']/" & N)))
 
                 T.Tell("log 1 2 6 1001 24681357")
-                Assert.True(TerminalFixture.WaitFor(Function() CInt(Pool.DBCommon.ExecuteScalar("select count(*) from DoorLog where CardNo='24681357'")) = 1))
+                Assert.True(Gate.WaitUntil(Function() CInt(Pool.DBCommon.ExecuteScalar("select count(*) from DoorLog where CardNo='24681357'")) = 1))
                 Dim Person As String = "<persontype>2</persontype><personvalue>24681357</personvalue>"
                 Dim Logs As Byte() = Ask(CloudServer.Dfn.CommandType.QueryEntryLog, Person)
                 Assert.Equal({"东门", "6", "None"}, {"doorname", "eventid", "functionkey"}.Select(Function(N) Node(Logs, "log/" & N)))
@@ -231,8 +231,16 @@ Public Class LibraryTests
                 Assert.Equal(&H82, CInt(Ask(CloudServer.Dfn.CommandType.TerminalChangedByClient, "")(9)))
                 Assert.Equal("西门岗", Node(Ask(CloudServer.Dfn.CommandType.GetTerminalList, ""), "terminal[terminalid='2']/terminalname"))
 
-                Dim Done As Byte() = Ask(CloudServer.Dfn.CommandType.SetSysPara, "<para_flag>" & CInt(Para.SysParaType.EmailNotify) & "</para_flag>")
-                Assert.Equal({5, 0}, {CInt(Done(9)), CInt(Done(8))})
+                ' SetSysPara has no reply: the mail setting saved is the one MailCenter sends with
+                Pool.MailCenter.ApplySetting(New Pool.XMLFunc(String.Empty))
+                Dim Mail As New Pool.XMLFunc(String.Empty)
+                Mail.WriteConfig("Email/SmtpServer", "127.0.0.1")
+                Mail.WriteConfig("Email/SmtpPort", CStr(StandIn.FreePort))
+                Mail.WriteConfig("Email/From", "estate@example.com")
+                Module1.DBStore.AddSysPara(New SysPara With {.Flag = Para.SysParaType.EmailNotify, .Data = Mail.ToByteArray})
+                Client.Send(Frame(CloudServer.Dfn.CommandType.SetSysPara, "<para_flag>" & CInt(Para.SysParaType.EmailNotify) & "</para_flag>"))
+                Dim Err As String = Nothing
+                Assert.True(Gate.WaitUntil(Function() Not Pool.MailCenter.Send("owner@example.com", "测试", Err) AndAlso Err <> "没有设置邮件服务器"), Err)
             End Using
         Finally
             RemoveHandler CurrentService.OnConnected, AddressOf Solledex.Terminal.Add
@@ -240,6 +248,7 @@ Public Class LibraryTests
             CloudServer.Current.ShutDownAll()
             CloudServer.Current.Close()
             Pool.DBCommon.ExecuteNonQuery("delete from DoorLog where CardNo='24681357'")
+            Pool.DBCommon.ExecuteNonQuery("delete from sysPara where Flag=5")
             Module1.DBStore.DeleteDoor(Door.DoorID)
             Module1.DBStore.DeleteTerminal(1)
             Module1.DBStore.DeleteTerminal(2)

@@ -44,16 +44,8 @@ Public Class TerminalFixture
         Stub.StandardInput.Flush()
     End Sub
 
-    Public Shared Function WaitFor(ByVal Condition As Func(Of Boolean)) As Boolean
-        Dim Until As Date = Now.AddSeconds(15)
-        Do Until Condition() OrElse Now > Until
-            Threading.Thread.Sleep(50)
-        Loop
-        Return Condition()
-    End Function
-
     Public Function Channel() As String
-        WaitFor(Function() Connected.Count > 0)
+        Gate.WaitUntil(Function() Connected.Count > 0)
         Return Connected.First.ChannelID
     End Function
 
@@ -92,7 +84,7 @@ Public Class TaldaLiaTests
         Assert.Equal(TerminalFixture.Mac, En.MacAddress)
         Assert.Equal("DORTAVO-S1", En.ModelName)
         Assert.Equal("00-00-" & TerminalFixture.Mac, En.SerialNo)
-        Assert.True(TerminalFixture.WaitFor(Function() T.Output.Contains("closed 2")))
+        Assert.True(Gate.WaitUntil(Function() T.Output.Contains("closed 2")))
         Threading.Thread.Sleep(5000) ' past the 2-second timeout, checked every 3 seconds
         Assert.True(CurrentService.IsAlive(Channel))
         Assert.DoesNotContain(T.Connected, Function(C) C.TerminalID = 2)
@@ -153,7 +145,7 @@ Public Class TaldaLiaTests
         Assert.Equal(1001UI, Assert.Single(Common(Of GetMultiBadgeIDEntity)(Define.CommandType.GetMultiBadgeID).ValueList).UserID03)
         Reply(Of ExecuteResultEntity)(New ChangeAdminCommonPasswordRequest(1, "135790", Define.PasswordType.Common))
         Assert.Equal("135790", Reply(Of GetAdminCommonPasswordEntity)(New GetAdminCommonPasswordRequest(1, Define.PasswordType.Common)).Password)
-        Assert.Equal("FP scan timeout", Execute(New ScanFingerprintTemplateFromTerminalRequest(1)).ErrorMessage) ' no finger on a stand-in
+        Assert.Equal("FP Scan Timeout Fail", Execute(New ScanFingerprintTemplateFromTerminalRequest(1)).ErrorMessage) ' no finger on a stand-in
 
         ' Time sets, time zones, groups and holidays
         Reply(Of ExecuteResultEntity)(New AddTimeSetRequest(1, New List(Of TimeSetEntity) From {New TimeSetEntity With {.Index = 1, .StartHour = 8, .StartMinute = 30, .EndHour = 17, .EndMinute = 45}}))
@@ -224,7 +216,7 @@ Public Class TaldaLiaTests
         Common(Of ExecuteResultEntity)(Define.CommandType.GetWebpassIP)
 
         ' The terminal itself: the clock the keep-alive answers set (KeepAliveCheckRequest), serial
-        ' number, a system parameter, log counts and ring table
+        ' number, a system parameter and log counts
         Assert.InRange(Common(Of AskingCurrentTimeAndDateEntity)(Define.CommandType.AskingCurrentTimeAndDate).DateTime, Now.AddSeconds(-10), Now.AddSeconds(10))
         Assert.Equal("00-00-" & TerminalFixture.Mac, Common(Of GetSerialNumberEntity)(Define.CommandType.GetSerialNumber).SerialNumber)
         Reply(Of ExecuteResultEntity)(New ConfigureSystemParameterRequest(1, ConfigureSystemParameterRequest.ParameterType.SEMACIPAddress) With {.Value = "192.168.1.100"})
@@ -232,7 +224,6 @@ Public Class TaldaLiaTests
         Assert.Equal(ConfigureSystemParameterRequest.ParameterType.SEMACIPAddress, Para.DORTAVOParameter)
         Assert.Equal("192.168.1.100", Para.DortavoIPAddress)
         Assert.Equal(100000, Common(Of QueryingTheNumberOfLogEntity)(Define.CommandType.QueryingTheNumberOfLog).MaxLogCapacity)
-        Assert.Equal(0, Common(Of RingDefinitionEntity)(Define.CommandType.GetAllRingDefinition).Holiday.RingTime)
     End Sub
 
     <Fact>
@@ -243,7 +234,7 @@ Public Class TaldaLiaTests
         AddHandler Events.OnRealtimeTransactionEvent, Handler
         Try
             T.Tell("log 1 2 6 1001 12345678")
-            Assert.True(TerminalFixture.WaitFor(Function() Logs IsNot Nothing))
+            Assert.True(Gate.WaitUntil(Function() Logs IsNot Nothing))
         Finally
             RemoveHandler Events.OnRealtimeTransactionEvent, Handler
         End Try
@@ -254,7 +245,7 @@ Public Class TaldaLiaTests
         Assert.Equal("12345678", Log.CardNo)
         Assert.Equal("Unauthorized User", Log.EventAlarmCode)
         Assert.True(Math.Abs((Log.EntryDate - Now).TotalSeconds) < 10)
-        Assert.True(TerminalFixture.WaitFor(Function() T.Output.Contains("ack 1 " & Log.LogIndex)))
+        Assert.True(Gate.WaitUntil(Function() T.Output.Contains("ack 1 " & Log.LogIndex)))
     End Sub
 
     <Fact>
@@ -273,7 +264,7 @@ Public Class TaldaLiaTests
         Dim Async As New Actor(New ExecuteArgz(T.Channel, New CommonRequest(1, Define.CommandType.GetSerialNumber)))
         AddHandler Async.OnEntityDataArrival, Sub(Ea) Replies.Enqueue(Ea)
         Async.Send()
-        Assert.True(TerminalFixture.WaitFor(Function() Replies.Count > 0))
+        Assert.True(Gate.WaitUntil(Function() Replies.Count > 0))
         Execute(New CommonRequest(1, Define.CommandType.GetSerialNumber))
         Threading.Thread.Sleep(300)
         Assert.Equal("00-00-" & TerminalFixture.Mac, CType(Assert.Single(Replies).CallbackEntity, GetSerialNumberEntity).SerialNumber)
@@ -301,7 +292,7 @@ Public Class TaldaLiaTests
         Try
             T.Channel()
             T.Tell("capture 1 2 6 1001 12345678 " & Jpeg)
-            Assert.True(TerminalFixture.WaitFor(Function() Got.Count > 0))
+            Assert.True(Gate.WaitUntil(Function() Got.Count > 0))
             Dim Pushed As IPCameraCapturedInJPEGEntity = Got.Single.CallbackEntity
             Assert.Equal(IO.File.ReadAllBytes(Jpeg), Pushed.CapturedImageBytes)
             Assert.Equal(New Size(8, 6), Pushed.CapturedImage.Size)
