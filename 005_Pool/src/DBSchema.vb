@@ -9,6 +9,8 @@ Partial Public Class DBFactory
     ' Each object once: its name and the batch that creates it. CREATE VIEW and CREATE PROCEDURE must
     ' begin their batch, so every object is a batch of its own. No column beyond those the code uses:
     ' many joins name columns unqualified. Department columns hold the tree node's Did as text.
+    ' PersonDoorAccession keeps one row per door of a person: a new person's rights, stored by the door
+    ' tree's upload before 确定, come again in AddOwner.
     ' The Excel import: frm_InputExcel fills tbInput A, B, ... from the sheet's columns and runs
     ' calcInputExcel 0 (houses) or 1 (shops), or calcInputExcelCar. A is the house, shop or car place
     ' number, B its department; then the columns of AddHouse (MSSQLDB.vb), resp. AddCarPlace, in their
@@ -36,7 +38,7 @@ Partial Public Class DBFactory
             "[HRentState] int, [Note] nvarchar(255), [CarNo] nvarchar(50), [CarStyle] int, [CarColor] nvarchar(50), [CarUserName] nvarchar(50), " &
             "[CarUserPhone] nvarchar(50), [CarUserEmail] nvarchar(100), [CardNo] nvarchar(50), [CardState] bit, [CardExpireDate] datetime)"},
         {"Person_Photo", "CREATE TABLE [Person_Photo]([UserID] bigint, [Photo] varbinary(max))"},
-        {"PersonDoorAccession", "CREATE TABLE [PersonDoorAccession]([UserID] bigint, [DoorID] int)"},
+        {"PersonDoorAccession", "CREATE TABLE [PersonDoorAccession]([UserID] bigint, [DoorID] int, PRIMARY KEY([UserID], [DoorID]) WITH (IGNORE_DUP_KEY = ON))"},
         {"PersonDoorAccessionBlueIn", "CREATE TABLE [PersonDoorAccessionBlueIn]([UserID] bigint, [DoorID] int)"},
         {"PersonDoorAccessionBlueOut", "CREATE TABLE [PersonDoorAccessionBlueOut]([UserID] bigint, [DoorID] int)"},
         {"PersonFloorAccession", "CREATE TABLE [PersonFloorAccession]([UserID] bigint, [FloorData] varbinary(max))"},

@@ -251,7 +251,9 @@ Public Class Engine
                     While e < r.Item2 AndAlso Not t(e).W("WITH") AndAlso Not (t(e).W("ON") AndAlso t(e + 1).Text.Equals("PRIMARY", StringComparison.OrdinalIgnoreCase))
                         e = If(t(e).O("("), Match(t, e), e) + 1
                     End While
-                    defs.Add(Rw(t, r.Item1, e))
+                    ' but for IGNORE_DUP_KEY = ON: a duplicate row is left out, as SQLite's ON CONFLICT IGNORE does
+                    Dim ignore = Enumerable.Range(e, r.Item2 - e).Any(Function(k) t(k).W("IGNORE_DUP_KEY") AndAlso t(k + 2).W("ON"))
+                    defs.Add(Rw(t, r.Item1, e) & If(ignore, " ON CONFLICT IGNORE", ""))
                 Else
                     defs.Add(Column(t, r.Item1, r.Item2, False))
                 End If

@@ -151,6 +151,10 @@ Public Class HouseAndOwnerTests
         AddHouse(Para.TypeOfDepartment.Owner, "六六号院", "66-101")
         ' The card numbers Law.ini would load from the licence (Law is Friend).
         GetType(frm_OwnerAdd).Assembly.GetType("Solledex.Law").GetMethod("AddCardNo").Invoke(Nothing, {New String() {"660001", "660002"}})
+        ' A door of a terminal that is offline: the upload before the person is saved stores its right.
+        DBStore.AddTerminal(New DBData.Terminal With {.TerminalID = 66, .TerminalName = "六六号门", .Department = DBStore.AddTerminalDepartment(New CommonDepartment With {.Department = "六六区"})})
+        Dim Door As New Door With {.DoorName = "六六号门", .TerminalID = 66, .DoorIndex = 1, .DoorType = Para.TypeOfDoor.UserWay}
+        DBStore.AddDoor(Door)
         Using Main As Form = Gate.AddForm(New frm_HouseAndOwner)
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
             Tree.SelectedNode = Node(Node(Tree.Nodes(0), "六六号院"), "66-101")
@@ -163,9 +167,12 @@ Public Class HouseAndOwnerTests
                                        Find(Of CheckBox)(F, "chkCheckExpire").Checked = True
                                        Find(Of DateTimePicker)(F, "dtpCardExpireFrom").Value = #3/1/2025#
                                        Find(Of DateTimePicker)(F, "dtpCardExpireTo").Value = #2/28/2026#
+                                       Find(Of TreeView)(Find(Of Control)(F, "Tab_Door"), "TreeView1").Nodes.Find(CStr(Door.DoorID), True).Single(Function(N) N.Tag.Equals(Para.DepartmentLevel.DoorLevel)).Checked = True
+                                       Click(F, "btnUpload")
                                        Click(F, "btnOK")
                                    End Sub)
             Click(Main, "btnAddUser")
+            Assert.Equal({Door.DoorID}, DBStore.GetAccessibleDoorListByUserID(9401))
             Find(Of DataGridView)(Main, "dgvOwner").Rows(0).Selected = True
             ' 补卡: the new number is typed into frmInputCardNo, sent (no terminal is online) and saved.
             D.Answer(Of frm_OwnerAdd)(Sub(F)

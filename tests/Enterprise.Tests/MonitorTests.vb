@@ -222,41 +222,56 @@ Public Class MonitorTests
     End Sub
 
     ''' <summary>
-    ''' The name of a user as terminal 1 keeps it.
+    ''' A user as terminal 1 keeps it.
     ''' </summary>
-    Private Shared Function NameOnTerminal(ByVal UserID As UInteger) As String
+    Private Shared Function UserOnTerminal(ByVal UserID As UInteger) As TaldaLia.Entity.GetUserDataEntity
         Dim Ea As New TaldaLia.Service.ExecuteArgz(Terminal.GetChannelID(1), New TaldaLia.Request.GetUserDataRequest(1, UserID))
         Dim Reply As TaldaLia.Service.ExecuteArgz = New TaldaLia.Service.Actor(Ea).SendAndReceive()
-        Return If(Reply.IsCompleted, CType(Reply.CallbackEntity, TaldaLia.Entity.GetUserDataEntity).UserName, "")
+        Return If(Reply.IsCompleted, CType(Reply.CallbackEntity, TaldaLia.Entity.GetUserDataEntity), New TaldaLia.Entity.GetUserDataEntity)
     End Function
 
-    ' Jobs 29, 30, 31: a visitor signed in with a temporary card, signed out, and found in the visitor log. The
-    ' card's door rights are refused: only a card of the licence's card list (which Law.ini loads behind the
-    ' trial gate) may have them.
+    ' Jobs 29, 30, 31: a visitor signed in with a temporary card, signed out, and found in the visitor log. Door
+    ' rights go only to a card of the licence's card list (which Law.ini loads behind the trial gate): the
+    ' licensed card's door is stored under the visitor's user ID and the card sent, enabled, to the terminal.
     <Fact>
     Public Sub Visitor_SignedInWithATemporaryCard_AndSignedOut()
         Dim House As String = Module1.DBStore.AddOwnerDepartment(New DBData.CommonDepartment With {.Department = "三栋"})
         Module1.DBStore.AddOwner(New DBData.Owner With {.UserID = 7301, .UserName = "李四", .DepType = Solledex.Para.TypeOfPerson.House, .Department = House,
                                                         .PersonalPhone = "13800000000", .CarNo = "", .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
+        GetType(frm_Visitor_Add).Assembly.GetType("Solledex.Law").GetMethod("AddCardNo").Invoke(Nothing, {New String() {"99000001"}})
+        Dim Door As Integer = DoorOf(1)
         Dim Visit As New frm_Visitor_Add
-        Using Main As Form = Gate.AddForm(Visit), D As New Dialogs()
-            D.Answer(Of frmFindOwner)(Sub(Dlg)
-                                          Find(Of ComboBox)(Dlg, "cmbBox").SelectedValue = "UserName"
-                                          Find(Of TextBox)(Dlg, "txtValue").Text = "李四"
-                                          Click(Dlg, "btnFind")
-                                          Find(Of DataGridView)(Dlg, "DataGridView1").Rows(0).Selected = True
-                                          Click(Dlg, "btnOK")
-                                      End Sub)
-            Find(Of TextBox)(Visit, "txtUserName_V").Text = "王五"
-            Find(Of TextBox)(Visit, "txtCardNo_V").Text = "99000001"
-            Find(Of Button)(Visit, "btnFindOwner").PerformClick()
-            Assert.Equal("李四", Find(Of TextBox)(Visit, "txtUserName_O").Text)
-            Find(Of Button)(Visit, "btnAccessVisitor").PerformClick()
-            Find(Of Button)(Visit, "btnOK").PerformClick()
-            Assert.Equal("卡号未导入系统！卡号:99000001", D.Messages(0))
-            Assert.StartsWith("添加成功", D.Messages(1))
-        End Using
-        Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from VisitorCardNoStatus where CardNo='99000001'")))
+        WithTerminalInZone(
+            Sub()
+                Using Main As Form = Gate.AddForm(Visit), D As New Dialogs()
+                    D.Answer(Of frmFindOwner)(Sub(Dlg)
+                                                  Find(Of ComboBox)(Dlg, "cmbBox").SelectedValue = "UserName"
+                                                  Find(Of TextBox)(Dlg, "txtValue").Text = "李四"
+                                                  Click(Dlg, "btnFind")
+                                                  Find(Of DataGridView)(Dlg, "DataGridView1").Rows(0).Selected = True
+                                                  Click(Dlg, "btnOK")
+                                              End Sub)
+                    D.Answer(Of frmSetAccession)(Sub(Frm)
+                                                     Find(Of TreeView)(Find(Of Panel)(Frm, "pnlUser"), "TreeView1").Nodes.Find(CStr(Door), True).Single(Function(N) N.Tag.Equals(Solledex.Para.DepartmentLevel.DoorLevel)).Checked = True
+                                                     Click(Frm, "btnUserWay")
+                                                 End Sub, Function(Frm) Frm.Controls.Find("TreeView1", True).Length = 2)
+                    Find(Of TextBox)(Visit, "txtUserName_V").Text = "王五"
+                    Find(Of TextBox)(Visit, "txtCardNo_V").Text = "99000009"
+                    Find(Of Button)(Visit, "btnAccessVisitor").PerformClick()
+                    Find(Of TextBox)(Visit, "txtCardNo_V").Text = "99000001"
+                    Find(Of Button)(Visit, "btnFindOwner").PerformClick()
+                    Assert.Equal("李四", Find(Of TextBox)(Visit, "txtUserName_O").Text)
+                    Find(Of Button)(Visit, "btnAccessVisitor").PerformClick()
+                    Find(Of Button)(Visit, "btnOK").PerformClick()
+                    Assert.Equal("卡号未导入系统！卡号:99000009", D.Messages(0))
+                    Assert.StartsWith("执行成功", D.Messages(1))
+                    Assert.StartsWith("添加成功", D.Messages(2))
+                End Using
+            End Sub)
+        Dim VisitorID As UInteger = CUInt(DBCommon.ExecuteScalar("select UserID from VisitorCardNoStatus where CardNo='99000001'"))
+        Assert.Equal({Door}, Module1.DBStore.GetAccessibleDoorListByUserID(VisitorID))
+        Dim Card As TaldaLia.Entity.GetUserDataEntity = UserOnTerminal(VisitorID)
+        Assert.Equal({"99000001", "True"}, {Card.CardNo, Card.Status.ToString})
         Assert.Equal(1, CInt(DBCommon.ExecuteScalar("select count(*) from Visitor where CardNo='99000001' and OutDate is null")))
 
         Dim Finder As New frm_Visitor_Find
@@ -305,7 +320,7 @@ Public Class MonitorTests
                 End Using
             End Sub)
         Assert.Equal({CarGate.DoorID}, Module1.DBStore.GetAccessibleDoorListByUserID(7401))
-        Assert.Equal("粤A12345", NameOnTerminal(7401))
+        Assert.Equal("粤A12345", UserOnTerminal(7401).UserName)
     End Sub
 
     ''' <summary>

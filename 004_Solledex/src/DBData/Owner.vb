@@ -6,7 +6,7 @@ Namespace DBData
 Public Class Owner
     Public ID As ULong
     Public UserID As UInt32
-    Public UserName As String
+    Public UserName As String = String.Empty
     Public Department As String
     Public DepType As Para.TypeOfPerson
     Public PersonalPassword As String
@@ -20,9 +20,9 @@ Public Class Owner
 
     Public CardNo As String
     Public CardType As Integer
-    Public CardState As Integer
-    Public CardExpireFrom As DateTime
-    Public CardExpireDate As DateTime
+    Public CardState As Integer = 1 '正常
+    Public CardExpireFrom As DateTime = Today
+    Public CardExpireDate As DateTime = Today
     Public CheckExpire As Boolean
 
     Public BirthDate As DateTime
