@@ -136,6 +136,11 @@ Partial Public Class DBFactory
     ' Terminal.vb gives each door of a new group.
     Private Shared ReadOnly TimeZones As String() = {"无", "全天"}
 
+    ' The Bluetooth entrances (sysblue stype 0: 入口1, 入口2, ...) and exits (stype 1: 出口1, ...) a
+    ' database gets when it has none: four of each, NO 1 to 4. frm_OwnerCarBlue only renames them and
+    ' frm_OwnerCarAdd only lists them, so these rows are all a database has.
+    Private Const BlueDoorCount As Integer = 4
+
     ''' <summary>
     ''' The tree nodes an import adds, as the program's tree adds them: the department B (DType 0) and
     ''' under it one node A (DType 1) for each new row, both with Did NULL until the import gives each
@@ -160,8 +165,8 @@ Partial Public Class DBFactory
     ''' <summary>
     ''' Run by DBHelp.ini at every start, on a command open on the program's database: creates every
     ''' table, view and procedure that is missing and leaves the others as they are. A new TimeZone
-    ''' table gets its rows; sysPara stays empty (Law.ini starts the trial only on an empty sysPara
-    ''' and ends the program on rows without a trial record).
+    ''' table gets its rows, an empty sysblue its entrances and exits; sysPara stays empty (Law.ini
+    ''' starts the trial only on an empty sysPara and ends the program on rows without a trial record).
     ''' </summary>
     Public Shared Sub UpdateDatabase(ByVal Cmd As SqlCommand)
         For i As Integer = 0 To Schema.GetLength(0) - 1
@@ -183,5 +188,19 @@ Partial Public Class DBFactory
             End If
         Next
         Cmd.Parameters.Clear()
+        Cmd.CommandText = "select count(*) from sysblue"
+        If CInt(Cmd.ExecuteScalar) = 0 Then
+            Cmd.CommandText = "insert into sysblue([NO],SName,stype) values(@NO,@SName,@stype)"
+            For SType As Integer = 0 To 1
+                For No As Integer = 1 To BlueDoorCount
+                    Cmd.Parameters.Clear()
+                    Cmd.Parameters.AddWithValue("@NO", No)
+                    Cmd.Parameters.AddWithValue("@SName", If(SType = 0, "入口", "出口") & No)
+                    Cmd.Parameters.AddWithValue("@stype", SType)
+                    Cmd.ExecuteNonQuery()
+                Next
+            Next
+            Cmd.Parameters.Clear()
+        End If
     End Sub
 End Class

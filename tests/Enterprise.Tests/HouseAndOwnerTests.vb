@@ -188,9 +188,6 @@ Public Class HouseAndOwnerTests
     <Fact>
     Public Sub Job67_CarEdited_WithItsBluetoothEntranceAndExit()
         AddHouse(Para.TypeOfDepartment.Owner, "六七号院", "67-101")
-        For Each Row As String In {"1,N'东门入口',0", "1,N'东门出口',1", "2,N'西门出口',1"}
-            Pool.DBCommon.ExecuteNonQuery("insert into sysblue(NO,SName,stype) values(" & Row & ")")
-        Next
         Dim Seen As New List(Of String)
         Using Main As Form = Gate.AddForm(New frm_HouseAndOwner)
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
@@ -218,7 +215,7 @@ Public Class HouseAndOwnerTests
             Menu.Items("btnModifyCar").PerformClick()
             Assert.Equal("黑", Find(Of DataGridView)(Main, "dgvCar").Rows(0).Cells("CarColor").Value)
         End Using
-        Assert.Equal({"苏A9501", "东门入口", "西门出口"}, Seen)
+        Assert.Equal({"苏A9501", "入口1", "出口2"}, Seen)
         Assert.Equal("2", Pool.DBCommon.ExecuteScalar("select DoorID from PersonDoorAccessionBlueOut where UserID=9501").ToString)
         Assert.Empty(D.Messages)
     End Sub

@@ -405,19 +405,19 @@ Public Class MonitorTests
         Assert.Equal(CByte(1), Module1.DBStore.GetPersonFloorData(7501)(2))
     End Sub
 
-    ' Job 73: the names of the Bluetooth entrances renamed in their grid are saved.
+    ' Job 73: the Bluetooth exits of the new database listed in their grid, one renamed and saved.
     <Fact>
     Public Sub OwnerCarBlue_SavesTheEntranceNames()
-        DBCommon.ExecuteNonQuery("delete from sysblue where stype=1 insert into sysblue([NO],SName,stype) values(1,'入口1',1) insert into sysblue([NO],SName,stype) values(2,'入口2',1)")
         Using Frm As New frm_OwnerCarBlue With {.Stype = "1"}, D As New Dialogs()
             Frm.Show()
             Application.DoEvents()
-            Find(Of DataGridView)(Frm, "DataGridView1").Rows(1).Cells(1).Value = "东入口"
+            Assert.Equal("出口2", Find(Of DataGridView)(Frm, "DataGridView1").Rows(1).Cells(1).Value)
+            Find(Of DataGridView)(Frm, "DataGridView1").Rows(1).Cells(1).Value = "东出口"
             Find(Of Button)(Frm, "Button1").PerformClick()
             Assert.Equal({"保存成功"}, D.Messages)
         End Using
-        Assert.Equal("东入口", DBCommon.ExecuteScalar("select SName from sysblue where stype=1 and [NO]=2"))
-        DBCommon.ExecuteNonQuery("delete from sysblue where stype=1")
+        Assert.Equal("东出口", DBCommon.ExecuteScalar("select SName from sysblue where stype=1 and [NO]=2"))
+        DBCommon.ExecuteNonQuery("update sysblue set SName=N'出口2' where stype=1 and [NO]=2")
     End Sub
 
     ' Job 78: the captured images older than the months CapturedImage/DeleteMonth keeps are deleted.

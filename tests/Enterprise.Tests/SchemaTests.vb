@@ -52,14 +52,14 @@ Public Class SchemaTests
             Cmd.CommandText = "select count(*) from sysobjects"
             Dim Objects As Integer = CInt(Cmd.ExecuteScalar)
             Assert.Equal(58, Objects) ' 55 tables, the view, the two procedures
-            Cmd.CommandText = "drop table tbInput drop view VDetaiFeeCommon drop procedure calcInputExcelCar"
+            Cmd.CommandText = "drop table tbInput drop view VDetaiFeeCommon drop procedure calcInputExcelCar delete from sysblue"
             Cmd.ExecuteNonQuery()
             DBFactory.UpdateDatabase(Cmd)
             DBFactory.UpdateDatabase(Cmd)
-            Cmd.CommandText = "select (select count(*) from sysobjects), (select count(*) from TimeZone), (select count(*) from sysPara)"
+            Cmd.CommandText = "select (select count(*) from sysobjects), (select count(*) from TimeZone), (select count(*) from sysPara), (select count(*) from sysblue)"
             Using Reader As SqlDataReader = Cmd.ExecuteReader
                 Reader.Read()
-                Assert.Equal({Objects, 2, 0}, {Reader.GetInt32(0), Reader.GetInt32(1), Reader.GetInt32(2)})
+                Assert.Equal({Objects, 2, 0, 8}, {Reader.GetInt32(0), Reader.GetInt32(1), Reader.GetInt32(2), Reader.GetInt32(3)})
             End Using
         End Using
         Using Conn As DbConnection = DBFactory.CreateConnection

@@ -21,8 +21,8 @@ Public Class SettingsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Boxes.Dispose()
-        ' Other tests start from an empty sysPara, as a first start does.
-        DBCommon.ExecuteNonQuery("delete from sysPara delete from sysblue")
+        ' Other tests start from an empty sysPara and the seeded entrance names, as a first start does.
+        DBCommon.ExecuteNonQuery("delete from sysPara update sysblue set SName=N'入口1' where stype=0 and [NO]=1")
         IO.Directory.Delete(Folder, True)
     End Sub
 
@@ -377,7 +377,6 @@ Public Class SettingsTests
     Public Sub Job56_SysPara_CardTypesAndBluetoothNames_LicenceRefused()
         ' The card types sit on the rows the first start writes; a settings record stands in for them.
         DBStore.AddSysPara(New SysPara With {.Flag = Solledex.Para.SysParaType.SysSettings, .Data = {}})
-        DBCommon.ExecuteNonQuery("delete from sysblue insert into sysblue([NO],SName,stype) values(1,N'入口1',0) insert into sysblue([NO],SName,stype) values(1,N'出口1',1)")
         Dim Licence As String = IO.Path.Combine(Folder, "mac.lic")
         IO.File.WriteAllText(Licence, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("<lists><Data>00-11-22-33-44-77</Data></lists>")))
         Using F As New frm_SysPara
@@ -404,7 +403,7 @@ Public Class SettingsTests
             F.Show()
             Assert.Equal("蓝牙卡", Find(Of ComboBox)(F, "cmbCarCardType").Text)
         End Using
-        Assert.Equal({"东门入口", "出口1"}, DBCommon.GetDatatable("select SName from sysblue order by stype").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+        Assert.Equal({"东门入口", "出口1"}, DBCommon.GetDatatable("select SName from sysblue where [NO]=1 order by stype").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
         Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from sysPara where Flag=4")))
     End Sub
 End Class
