@@ -231,7 +231,7 @@ Public Class frmSendSMS
                 En.IsSuccess = False
                 En.Note = "未找到相关信息"
             Else
-
+                En.PersonID = CType(Row.Item("ID"), ULong)
                 En.Memo = CType(Row.Item("Department"), String)
 
                 Select Case SendT

@@ -283,14 +283,17 @@ Public Class SettingsTests
     End Sub
 
     ' Job 76 (AutoSMSControl(Email), one of MainForm's background jobs): at the minute set in frm_Email the
-    ' owing check mails the notice to a house whose fee has run out, and logs it.
+    ' owing check mails the notice to a house whose fee has run out, and logs it, though 邮件通知 mailed a
+    ' house whose Did is that house's ID just before (2-201 in department 2, then 2-202 with House.ID 2).
     <Fact>
     Public Sub Job76_AutoEmail_OwingNoticeMailedAtTheSetMinute()
-        Dim Did As String = DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = "欠费小区"})
-        DBStore.AddHouse(New House With {.HouseNo = "9-901", .Department = Did, .Email = "owing@example.com"})
-        Dim HouseID As ULong = CULng(DBStore.LoadHousePage(1, 50, " AND House.Department=N'" & Did & "'", 0, Nothing).Rows(0)("ID"))
+        Dim HouseID As ULong = AddHouse(Solledex.Para.TypeOfDepartment.Owner, "欠费小区", "9-901")
+        DBCommon.ExecuteNonQuery("update House set Email=N'owing@example.com' where ID=" & HouseID)
+        ' The batch mails the first house of that Did, which may be another test's: each gets an address.
+        DBStore.AddHouse(New House With {.HouseNo = "9-902", .Department = HouseID.ToString, .Email = "batch@example.com"})
+        DBCommon.ExecuteNonQuery("update House set Email=N'batch@example.com' where Department=N'" & HouseID & "'")
         ' The timer first ticks a minute after the start, in the minute after this one.
-        If Now.Second >= 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
+        If Now.Second >= 45 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         Dim SendAt As Date = Now.AddMinutes(1)
         Dim Port As Integer = StandIn.FreePort
         SaveMailSetting(Port, Sub(F)
@@ -300,6 +303,9 @@ Public Class SettingsTests
                                   Find(Of DateTimePicker)(F, "dtpZQ1").Value = SendAt
                               End Sub)
         Using Server As New StandIn("MailServer", Port, Port.ToString, Folder), Host As New Form
+            Dim Batch As New frmSendSMS("明日停水", SMSLog.TypeOfLog.Email) With {.OwnerList = New List(Of ULong) From {HouseID}}
+            Batch.Show()
+            Assert.True(WaitUntil(AddressOf BatchSent))
             Host.Controls.Add(New AutoSMSControl(SMSLog.TypeOfLog.Email))
             Host.Show()
             Try
