@@ -2,9 +2,6 @@
 # Starts the program: builds it, starts the SQL Server stand-in on 127.0.0.1 (port SQL_PORT, default 14330;
 # its database files in .run/data, kept across starts), writes the settings file's Connection/* nodes for
 # it when they are missing, and runs Solledex under Mono (on a virtual display where there is none).
-#   scripts/start.sh              the program and the SQL Server stand-in
-#   scripts/start.sh --terminal   also one door terminal stand-in (MAC 00-11-22-33-44-55, terminal 1),
-#                                 connecting to the listener at Option/ListenPort (default 2000)
 set -euo pipefail
 cd "$(dirname "$0")/.."
 scripts/setup.sh
@@ -36,18 +33,6 @@ if conn is None or not (conn.findtext("ServerName") or "").strip():
         node.text = value
     ET.ElementTree(root).write(path, encoding="utf-8", xml_declaration=True)
 EOF
-
-if [ "${1:-}" = "--terminal" ]; then
-    # The stand-in connects once the program listens (after logon) and waits for the port until then. It
-    # reads its commands from .run/terminal.in (e.g. echo "log 1 1 6 1001 12345678" > .run/terminal.in) and
-    # ends with this script, which holds that pipe open.
-    PORT=$(python3 -c "import sys,xml.etree.ElementTree as E; r=E.parse(sys.argv[1]).getroot(); print((r.findtext('Option/ListenPort') or '').strip() or 2000)" "$BIN/Config.xml")
-    rm -f .run/terminal.in && mkfifo .run/terminal.in && exec 4<>.run/terminal.in
-    ( until (exec 3<>"/dev/tcp/127.0.0.1/$PORT") 2>/dev/null; do sleep 2; done
-      exec dotnet stubs/Terminal/bin/Debug/net10.0/Terminal.dll 127.0.0.1 "$PORT" 30 00-11-22-33-44-55,1,0 < .run/terminal.in
-    ) > .run/terminal.log 2>&1 &
-    PIDS+=($!)
-fi
 
 RUN=(mono "$BIN/Solledex.exe")
 if [ -z "${DISPLAY:-}" ]; then RUN=(xvfb-run -a "${RUN[@]}"); fi
