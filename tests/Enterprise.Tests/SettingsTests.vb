@@ -21,8 +21,8 @@ Public Class SettingsTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Boxes.Dispose()
-        ' Other tests start from an empty sysPara, as a first start does.
-        DBCommon.ExecuteNonQuery("delete from sysPara delete from sysblue")
+        ' Other tests start from an empty sysPara and the seeded entrance names, as a first start does.
+        DBCommon.ExecuteNonQuery("delete from sysPara update sysblue set SName=N'入口1' where stype=0 and [NO]=1")
         IO.Directory.Delete(Folder, True)
     End Sub
 
@@ -283,14 +283,17 @@ Public Class SettingsTests
     End Sub
 
     ' Job 76 (AutoSMSControl(Email), one of MainForm's background jobs): at the minute set in frm_Email the
-    ' owing check mails the notice to a house whose fee has run out, and logs it.
+    ' owing check mails the notice to a house whose fee has run out, and logs it, though 邮件通知 mailed a
+    ' house whose Did is that house's ID just before (2-201 in department 2, then 2-202 with House.ID 2).
     <Fact>
     Public Sub Job76_AutoEmail_OwingNoticeMailedAtTheSetMinute()
-        Dim Did As String = DBStore.AddOwnerDepartment(New CommonDepartment With {.Department = "欠费小区"})
-        DBStore.AddHouse(New House With {.HouseNo = "9-901", .Department = Did, .Email = "owing@example.com"})
-        Dim HouseID As ULong = CULng(DBStore.LoadHousePage(1, 50, " AND House.Department=N'" & Did & "'", 0, Nothing).Rows(0)("ID"))
+        Dim HouseID As ULong = AddHouse(Solledex.Para.TypeOfDepartment.Owner, "欠费小区", "9-901")
+        DBCommon.ExecuteNonQuery("update House set Email=N'owing@example.com' where ID=" & HouseID)
+        ' The batch mails the first house of that Did, which may be another test's: each gets an address.
+        DBStore.AddHouse(New House With {.HouseNo = "9-902", .Department = HouseID.ToString, .Email = "batch@example.com"})
+        DBCommon.ExecuteNonQuery("update House set Email=N'batch@example.com' where Department=N'" & HouseID & "'")
         ' The timer first ticks a minute after the start, in the minute after this one.
-        If Now.Second >= 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
+        If Now.Second >= 45 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         Dim SendAt As Date = Now.AddMinutes(1)
         Dim Port As Integer = StandIn.FreePort
         SaveMailSetting(Port, Sub(F)
@@ -300,6 +303,9 @@ Public Class SettingsTests
                                   Find(Of DateTimePicker)(F, "dtpZQ1").Value = SendAt
                               End Sub)
         Using Server As New StandIn("MailServer", Port, Port.ToString, Folder), Host As New Form
+            Dim Batch As New frmSendSMS("明日停水", SMSLog.TypeOfLog.Email) With {.OwnerList = New List(Of ULong) From {HouseID}}
+            Batch.Show()
+            Assert.True(WaitUntil(AddressOf BatchSent))
             Host.Controls.Add(New AutoSMSControl(SMSLog.TypeOfLog.Email))
             Host.Show()
             Try
@@ -377,7 +383,6 @@ Public Class SettingsTests
     Public Sub Job56_SysPara_CardTypesAndBluetoothNames_LicenceRefused()
         ' The card types sit on the rows the first start writes; a settings record stands in for them.
         DBStore.AddSysPara(New SysPara With {.Flag = Solledex.Para.SysParaType.SysSettings, .Data = {}})
-        DBCommon.ExecuteNonQuery("delete from sysblue insert into sysblue([NO],SName,stype) values(1,N'入口1',0) insert into sysblue([NO],SName,stype) values(1,N'出口1',1)")
         Dim Licence As String = IO.Path.Combine(Folder, "mac.lic")
         IO.File.WriteAllText(Licence, Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("<lists><Data>00-11-22-33-44-77</Data></lists>")))
         Using F As New frm_SysPara
@@ -404,7 +409,7 @@ Public Class SettingsTests
             F.Show()
             Assert.Equal("蓝牙卡", Find(Of ComboBox)(F, "cmbCarCardType").Text)
         End Using
-        Assert.Equal({"东门入口", "出口1"}, DBCommon.GetDatatable("select SName from sysblue order by stype").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+        Assert.Equal({"东门入口", "出口1"}, DBCommon.GetDatatable("select SName from sysblue where [NO]=1 order by stype").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
         Assert.Equal(0, CInt(DBCommon.ExecuteScalar("select count(*) from sysPara where Flag=4")))
     End Sub
 End Class
