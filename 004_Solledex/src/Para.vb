@@ -229,13 +229,13 @@ Public Class Para
     End Enum
 
     ''' <summary>
-    ''' Read from config on every call. Only "0" selects text; any other value, empty included,
-    ''' selects captured images.
+    ''' Read from config on every call. "0" or no setting selects text; any other value (the
+    ''' setting dialog writes "1") selects captured images.
     ''' </summary>
     Public Shared Function GetCapturedImageMonitorType() As CapturedImageMonitorType
         Dim Rs As String = Pool.Func.GetNodeValue("MonitorImage/MonitorType")
         Select Case Rs
-            Case "0"
+            Case "0", ""
                 Return CapturedImageMonitorType.Text
             Case Else
                 Return CapturedImageMonitorType.CapturedImage

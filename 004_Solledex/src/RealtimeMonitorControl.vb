@@ -30,7 +30,7 @@ Public Class RealtimeMonitorControl
         Dim sb As New System.Text.StringBuilder
         sb.Append("时间:" & En.EntryDate.ToString)
         sb.Append(vbCrLf & "姓名:" & En.UserName)
-        sb.Append(vbCrLf & "部门:" & En.Department)
+        sb.Append(vbCrLf & "部门:" & Pool.Func.GetDepartmentHouseName(Val(En.Department)))
         sb.Append(vbCrLf & "用户编号:" & IIf(En.UserID = 0, String.Empty, En.UserID.ToString))
         sb.Append(vbCrLf & "卡号:" & En.CardNo)
         sb.Append(vbCrLf & "门名称:" & En.DoorName)

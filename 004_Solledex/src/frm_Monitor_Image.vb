@@ -45,7 +45,7 @@ Public Class frm_Monitor_Image
 
         ToolTip1.ToolTipTitle = Me.Text
 
-        If MonitorType() = Para.CapturedImageMonitorType.CapturedImage Then
+        If Para.GetCapturedImageMonitorType() = Para.CapturedImageMonitorType.CapturedImage Then
             ' This is added after Ini, whose DoBind would otherwise remove it.
             AddHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf DisposePopTimer
             ' The first tip shows after 1 s, then every 20 s until the first IPEG capture event
@@ -100,7 +100,7 @@ Public Class frm_Monitor_Image
         RemoveHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf Add
         RemoveHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf DisposePopTimer
         RemoveHandler WelsarexEventCenter.OnRealtimeTransaction, AddressOf AddRealtime
-        If MonitorType() = Para.CapturedImageMonitorType.CapturedImage Then
+        If Para.GetCapturedImageMonitorType() = Para.CapturedImageMonitorType.CapturedImage Then
             AddHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf Add
         Else
             AddHandler WelsarexEventCenter.OnRealtimeTransaction, AddressOf AddRealtime
@@ -399,14 +399,6 @@ Public Class frm_Monitor_Image
             End SyncLock
         End If
     End Sub
-
-    ''' <summary>
-    ''' Text shows the terminals' door logs, CapturedImage the camera captures, as the settings
-    ''' choose; frm_Monitor_Text always shows the door logs.
-    ''' </summary>
-    Protected Overridable Function MonitorType() As Para.CapturedImageMonitorType
-        Return Para.GetCapturedImageMonitorType()
-    End Function
 
     ''' <summary>
     ''' Another monitor of the same kind in a window of its own.

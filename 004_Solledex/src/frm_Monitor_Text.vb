@@ -1,12 +1,8 @@
 ''' <summary>
-''' 实时文字监控: the image monitor in its text mode, listing the terminals' real-time door logs.
+''' 实时文字监控: the image monitor in the mode its setting chooses (Para.GetCapturedImageMonitorType).
 ''' </summary>
 Public Class frm_Monitor_Text
     Implements Pool.IForm
-
-    Protected Overrides Function MonitorType() As Para.CapturedImageMonitorType
-        Return Para.CapturedImageMonitorType.Text
-    End Function
 
     Public Sub SetRight(ByVal Smc As Pool.AppAccession) Implements Pool.IForm.SetRight
         If Not Smc.Read Then

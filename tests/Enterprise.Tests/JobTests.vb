@@ -22,7 +22,7 @@
 ' jobs 25, 72: MonitorTests.MapAdded_WithADoorWhoseLightFollowsTheTerminal
 ' jobs 26, 42, 79, 80: MonitorTests.RealtimeLog_IsSaved_AndShownInTheTextMonitorAndThePersonLog
 ' jobs 27, 71: MonitorTests.ControlCenter_OpensDoor_AndDownloadsTheTerminalsLogs
-' job 28: MonitorControlTests.MonitorImage_ShowsActivatedEventInItsColour
+' job 28: MonitorControlTests.MonitorImage_ShowsActivatedEventInItsColour, MonitorTests.RealtimeLog_IsSaved_AndShownInTheTextMonitorAndThePersonLog
 ' jobs 29, 30, 31: MonitorTests.Visitor_SignedInWithATemporaryCard_AndSignedOut
 ' job 32: MonitorTests.PersonLift_BatchModifiesThePersonsFloors
 ' jobs 33 to 40, 43, 44: FeeAndReportTests.Jobs33To40And43To44_InformationAndAccessReports_ShowTheRowsOfTheDatabase

@@ -38,19 +38,40 @@ Public Class MonitorTests
     End Function
 
     ' Jobs 26, 28, 79, 80, 42: the listener takes the log, the event centre saves it and the text monitor (which
-    ' opens another of itself in a window of its own) and the person log report show it.
+    ' opens another of itself in a window of its own) shows it with the person's department by name, and the
+    ' person log report; once its setting chooses the captured images, the monitor shows the terminal's image.
     <Fact>
     Public Sub RealtimeLog_IsSaved_AndShownInTheTextMonitorAndThePersonLog()
         Func.WriteConfigChildrenValue(New Dictionary(Of String, String) From {{"a", "6"}}, "MonitorImage/ActivatedEvent")
+        Func.WriteConfig("MonitorImage/MonitorType", "")
+        Dim Did As String = Nothing
+        AddHouse(Solledex.Para.TypeOfDepartment.Owner, "监控花园", "6-601", 0, Did)
+        Module1.DBStore.AddOwner(New DBData.Owner With {.UserID = 4321, .UserName = "韩九", .DepType = Solledex.Para.TypeOfPerson.House, .Department = Did, .CardState = 1, .CardExpireFrom = Today, .CardExpireDate = Today})
+        Dim Jpeg As String = IO.Path.GetTempFileName
+        Using Picture As New Bitmap(8, 6)
+            Picture.Save(Jpeg, Imaging.ImageFormat.Jpeg)
+        End Using
         Dim Monitor As New frm_Monitor_Text
-        Using Main As Form = Gate.AddForm(Monitor)
+        Dim WasText As Boolean
+        Using Main As Form = Gate.AddForm(Monitor), D As New Dialogs()
             F.T.Tell("log 1 2 6 4321 87654321")
-            Assert.True(WaitUntil(Function() Monitor.Controls.Find("txt_DateTime", True).Any(Function(C) C.Text.Contains("卡号:87654321"))))
+            Assert.True(WaitUntil(Function() Monitor.Controls.Find("txt_DateTime", True).Any(Function(C) C.Text.Contains("卡号:87654321") AndAlso C.Text.Contains("部门:监控花园\6-601"))))
+            D.Answer(Of frm_Monitor_Image_Setting)(Sub(Dlg)
+                                                       WasText = Find(Of RadioButton)(Dlg, "rad_MonitorRealTime").Checked
+                                                       Find(Of RadioButton)(Dlg, "rad_MonitorCapturedImage").Checked = True
+                                                       Click(Dlg, "btn_OK")
+                                                   End Sub, Function(Dlg) Find(Of GroupBox)(Dlg, "grp_MonitorMode").Controls.OfType(Of RadioButton).Any(Function(R) R.Checked))
+            Find(Of ToolStrip)(Monitor, "ToolStrip1").Items("btn_setting").PerformClick()
+            Assert.True(WasText)
+            F.T.Tell("capture 1 2 6 4321 12121212 " & Jpeg)
+            Assert.True(WaitUntil(Function() Find(Of Control)(Monitor, "pnl_Main").Controls.OfType(Of RealtimeMonitorControl).Any(
+                                      Function(R) Find(Of Control)(R, "txt_DateTime").Text.Contains("卡号:12121212") AndAlso Find(Of PictureBox)(R, "pic_Realtime").Image IsNot Nothing)))
             Find(Of ToolStrip)(Monitor, "ToolStrip1").Items("btn_NewWindow").PerformClick()
             Using Another As Form = Application.OpenForms.OfType(Of frm_Monitor_Text).Single(Function(W) W IsNot Monitor)
                 Assert.True(Another.TopLevel)
             End Using
         End Using
+        IO.File.Delete(Jpeg)
         Assert.True(WaitUntil(Function() DoorLogCount("CardNo='87654321' and EventID=6 and DoorNo=2") = 1))
         Dim Report As New frmReportCar_Log(1)
         Using Main As Form = Gate.AddForm(Report)
