@@ -326,7 +326,9 @@ Public Class AsyncExecuteControl
     Private Sub AsyncExecuteControl_ParentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ParentChanged
         If Not IsNothing(Me.Parent) Then
             ' Placing the control in a container starts the batch, and removing it detaches events
-            ' and stops the timer.
+            ' and stops the timer. The handle is made first: the container makes it only after this
+            ' event, and a reply that came back before would be dropped by HandleEntityList.
+            Me.CreateControl()
             DoSend()
         Else
             DoRelease()

@@ -82,7 +82,8 @@ Public Class MonitorTests
     End Sub
 
     ' Jobs 27, 71: the control centre opens a door of the selected terminal, then downloads the log the terminal
-    ' made of it into DoorLog.
+    ' made of it into DoorLog; downloads again and again, each finished (the terminal's answer may come before
+    ' the progress row has its window handle).
     <Fact>
     Public Sub ControlCenter_OpensDoor_AndDownloadsTheTerminalsLogs()
         Dim Center As New frm_ControlCenter
@@ -99,6 +100,11 @@ Public Class MonitorTests
             Assert.StartsWith("执行成功", D.Messages(0))
             Assert.StartsWith("执行成功.Amount:", D.Messages(1))
             Assert.True(WaitUntil(Function() DoorLogCount("EventID=47 and DoorNo=1") > Before))
+            For i As Integer = 1 To 20
+                Find(Of ToolStrip)(Center, "ToolStrip1").Items("btn_DownloadLog").PerformClick()
+            Next
+            Assert.All(D.Messages.Skip(2), Sub(M) Assert.Equal("执行成功.Amount:0", M))
+            Assert.Equal(22, D.Messages.Count)
         End Using
     End Sub
 
