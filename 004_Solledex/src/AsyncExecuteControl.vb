@@ -108,9 +108,9 @@ Public Class AsyncExecuteControl
         Try
             If exec.TerminalID <> _TerminalID Then Exit Sub
             ' Replies to other commands from the same terminal are ignored, and only the command
-            ' currently in flight counts; after the last one (e.g. the reply to the download's
-            ' confirmation) there is none.
-            If _CurrentIndex >= _CmdList.Count OrElse exec.CommandType <> _CmdList(_CurrentIndex).CommandType Then Exit Sub
+            ' currently in flight counts; before the first is sent and after the last one (e.g. the
+            ' reply to the download's confirmation) there is none.
+            If _CurrentIndex < 0 OrElse _CurrentIndex >= _CmdList.Count OrElse exec.CommandType <> _CmdList(_CurrentIndex).CommandType Then Exit Sub
             If Not exec.IsCompleted Then
                 '错误直接显示
                 DoFinished("Error:" & exec.ErrorMessage)
