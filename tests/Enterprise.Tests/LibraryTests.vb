@@ -72,7 +72,8 @@ Public Class LibraryTests
             Assert.Equal({"127.0.0.1", CStr(P1)}, {CurrentService.IP, CStr(CurrentService.Port)})
             Assert.True(Accepts(P1))
             CurrentService.StopListen()
-            Assert.False(Accepts(P1))
+            ' Under Mono the closed port may still accept for a moment.
+            Assert.True(Gate.WaitUntil(Function() Not Accepts(P1)))
             CurrentService.StartListen()
             Assert.True(Accepts(P1))
             CurrentService.StopListen()
