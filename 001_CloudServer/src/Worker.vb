@@ -119,7 +119,7 @@ Class Worker
                                     End If
                                     RecAmount = x2.Length
                                     ReDim RecBytes(RecAmount - 1)
-                                    Array.Copy(state.Buffer, 0, RecBytes, 0, RecAmount)
+                                    Array.Copy(x2, 0, RecBytes, 0, RecAmount)
 
 
 
@@ -355,7 +355,7 @@ Class Worker
             End Select
 
         Catch ex As Exception
-
+            Func.WriteLog("AppWorker.GenerateEntity", ex.Message)
         End Try
 
     End Sub
@@ -388,7 +388,6 @@ Class Worker
         Try
             Dim handler As Socket = CType(ar.AsyncState, Socket)
             Dim bytesSent As Int32 = handler.EndSend(ar)
-            LastArrivalTime = Now()
         Catch ex As Exception
         End Try
     End Sub
