@@ -47,15 +47,16 @@ Public Class KeepAliveCheckRequest
         ParentRequest.SetLength(RequestData)
         ParentRequest.SetTerminlID(RequestData, TerminalID)
         RequestData(8) = Me.Command
-        RequestData(9) = Now.Second
-        RequestData(10) = Now.Minute
-        RequestData(11) = Now.Hour
+        Dim CurrentTime As Date = Now
+        RequestData(9) = CurrentTime.Second
+        RequestData(10) = CurrentTime.Minute
+        RequestData(11) = CurrentTime.Hour
         ' DayOfWeek counts from Sunday = 0.
-        RequestData(12) = Now.DayOfWeek
-        RequestData(13) = Now.Month
-        RequestData(14) = Now.Day
+        RequestData(12) = CurrentTime.DayOfWeek
+        RequestData(13) = CurrentTime.Month
+        RequestData(14) = CurrentTime.Day
         ' Two-digit year; for example, 2024 sends 24.
-        RequestData(15) = Now.Year - 2000
+        RequestData(15) = CurrentTime.Year - 2000
         'RTS/CTS/ZF/RESV for Client Auto Answer or not.
         RequestData(16) = 0
         RequestData(17) = 0
