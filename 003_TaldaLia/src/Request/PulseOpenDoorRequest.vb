@@ -29,9 +29,8 @@ Public Class PulseOpenDoorRequest
             ' Values outside 1..8 add nothing.
             For Index As Integer = 1 To 8
                 If DoorNo = Index Then
-                    ' A door listed twice adds its bit twice, which carries into the next door's
-                    ' bit. An empty list sends 0.
-                    DoorNoValue += 2 ^ (Index - 1)
+                    ' A door listed twice sets its bit only once. An empty list sends 0.
+                    DoorNoValue = DoorNoValue Or (1 << (Index - 1))
                     Exit For
                 End If
             Next
