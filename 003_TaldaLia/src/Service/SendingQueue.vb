@@ -25,12 +25,14 @@ Namespace Service
         Private myTimer As Timer = Nothing
         Private IsAsync As Boolean = True
         Private IsReturned As Boolean = False
+        Private intDone As Integer = 0
         Public Sub New(ByVal ExecuteObject As ExecuteArgz)
             _Ea = ExecuteObject
 
         End Sub
         Public Sub Send()
             Try
+                intDone = 0
                 ' Removing before adding keeps a second Send on the same instance from subscribing
                 ' twice, which would handle one reply twice.
                 RemoveHandler Events.OnEntityDataArrivalEvent, AddressOf HandleEntityArrival
@@ -63,6 +65,7 @@ Namespace Service
         End Sub
         Public Function SendAndReceive() As ExecuteArgz
             Try
+                intDone = 0
                 RemoveHandler Events.OnEntityDataArrivalEvent, AddressOf HandleEntityArrival
                 RemoveHandler Events.OnEntityListArrivalEvent, AddressOf HandleEntityListArrival
                 RemoveHandler Events.OnSendErrorEvent, AddressOf HandleEntityArrival
@@ -102,6 +105,7 @@ Namespace Service
             ' from the same terminal completes this actor, whichever request it answers.
             If Not Ea.CommandType = _Ea.CommandType Then Exit Sub
             If Not Ea.TerminalID = _Ea.TerminalID Then Exit Sub
+            If Interlocked.CompareExchange(intDone, 1, 0) <> 0 Then Exit Sub
             ' The arriving object is tagged with the caller's channel, so the result refers to the
             ' channel the request was sent on.
             Ea.ChannelID = _Ea.ChannelID
@@ -122,6 +126,7 @@ Namespace Service
         Private Sub HandleEntityListArrival(ByVal Ea As ExecuteArgz)
             If Not Ea.CommandType = _Ea.CommandType Then Exit Sub
             If Not Ea.TerminalID = _Ea.TerminalID Then Exit Sub
+            If Interlocked.CompareExchange(intDone, 1, 0) <> 0 Then Exit Sub
             Ea.ChannelID = _Ea.ChannelID
             Me.Dispose()
 
@@ -139,6 +144,7 @@ Namespace Service
         ''' the wait loop, which then returns _Ea with IsCompleted False and "Time Out!".
         ''' </summary>
         Private Sub CheckTimeOut(ByVal obj As Object)
+            If Interlocked.CompareExchange(intDone, 1, 0) <> 0 Then Exit Sub
             _Ea.IsCompleted = False
             _Ea.ErrorMessage = "Time Out!"
             If IsAsync Then
