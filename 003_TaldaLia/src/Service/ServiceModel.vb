@@ -95,6 +95,14 @@ Namespace Service
             Catch ex1 As Threading.ThreadAbortException
 
             Catch ex2 As SocketException
+                Try
+                    Dim AcceptSocket As Socket = CType(ia.AsyncState, Socket)
+                    If (IsNothing(AcceptSocket)) Then Return
+
+                    AcceptSocket.BeginAccept(AddressOf OnSocketAccepted, AcceptSocket)
+                Catch ex4 As Exception
+
+                End Try
 
             Catch ex As Exception
                 Try
@@ -107,9 +115,10 @@ Namespace Service
 
                 End Try
                 Try
-                    If (IsNothing(ListenSocket)) Then Return
+                    Dim AcceptSocket As Socket = CType(ia.AsyncState, Socket)
+                    If (IsNothing(AcceptSocket)) Then Return
 
-                    ListenSocket.BeginAccept(AddressOf OnSocketAccepted, ListenSocket)
+                    AcceptSocket.BeginAccept(AddressOf OnSocketAccepted, AcceptSocket)
                 Catch ex3 As Exception
 
                 End Try
@@ -127,6 +136,7 @@ Namespace Service
             Dim ChannelID As String = String.Empty
             Try
                 sck.ReceiveBufferSize = 32888
+ReceiveRequest:
                 Dim byteData() As Byte = New Byte(10000) {}
                 sck.ReceiveTimeout = Settings.TimeOutOfConnection * 1000
                 Dim bytesReceived As Integer = sck.Receive(byteData)
@@ -163,7 +173,7 @@ Namespace Service
                             Dim AMP As New Request.AuthenticateMD5PasscodeRequest(GetTerminalIDFromBytes(byteData), ByteRand)
                             sck.Send(AMP.GetHashBytes)
                             AMP = Nothing
-                            HandleAccepted(sck)
+                            GoTo ReceiveRequest
                             Return
                         Case CommandType.KeepAliveCheck, CommandType.KeepAliveCheckV2
                             If bytesReceived < 80 Then
