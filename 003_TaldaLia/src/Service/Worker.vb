@@ -188,6 +188,7 @@ Out:
 					'Raise bytes data event for the developer can handle some special case. If they handled it, they will throw exception
 					Events.RaiseBytesDataEvent(TotalBytes, Result.TerminalID, Result.CommandType)
 				Catch ex As Exception
+					Exit Sub
 				End Try
 				'If the command already complete all jobs. The IsCompleted property should be set signal to True here
 				'Some command, such as KeepAlive, does not make database destory and should be executed as many as possible
@@ -315,6 +316,10 @@ Out:
 		Public Sub Dispose()
 			Try
 				WorkSocket.Shutdown(SocketShutdown.Both)
+			Catch ex As Exception
+				Func.WriteLog("Worker.Dispose", ex.Message)
+			End Try
+			Try
 				WorkSocket.Close()
 				WorkSocket = Nothing
 			Catch ex As Exception
@@ -454,6 +459,7 @@ Out:
 				Dim DoorList As List(Of DoorStatusEntity)
 				Dim IsChanged As Boolean = False
 				DoorList = GetDoorStatusListFromKeepAlive(B)
+				SyncLock ServiceModel.doorCollection
 				If Not ServiceModel.doorCollection.ContainsKey(TerminalID) Then
 					SyncLock ServiceModel.doorCollection
 						ServiceModel.doorCollection.Add(TerminalID, DoorList)
@@ -471,6 +477,7 @@ Out:
 						End If
 					Next
 				End If
+				End SyncLock
 				If IsChanged Then Events.RaiseDoorStatusEvents(TerminalID)
 			End Sub
 			Public Sub DoUpdateRelayStatus(ByVal B() As Byte)
