@@ -302,6 +302,7 @@ Public Class AsyncExecuteControl
     ''' </summary>
     Public Sub CheckTimeOut(ByVal obj As Object)
         InvokeNoteString("Error:Request timeout!", Nothing)
+        DoRelease()
         InvokeFinished(Nothing, Nothing)
     End Sub
     ''' <summary>
