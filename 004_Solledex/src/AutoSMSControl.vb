@@ -146,6 +146,7 @@ Partial Public Class AutoSMSControl
     End Sub
 
     Private Sub OweCheck(ByVal obj As Object)
+        Dim bOwnRun As Boolean = False
         Try
             If IsEnabled = False Then
                 Exit Sub
@@ -168,6 +169,7 @@ Partial Public Class AutoSMSControl
                 Exit Sub
             End If
             IsRunning = True
+            bOwnRun = True
             ' Stop the timer while the queries run so no second tick starts meanwhile. Finally
             ' restarts it 60 s later, so the next tick falls in a later minute and the same minute
             ' is not sent twice.
@@ -221,7 +223,7 @@ Partial Public Class AutoSMSControl
             If myEn.OweFeeEveryCount <= 0 Then
                 s = "select *,DepartmentCar.Department as DepartmentName from CarPlace " & _
                             " left join DepartmentCar ON DepartmentCar.Did=CarPlace.Department" & _
-                        " where CarPlace.ID not IN(select distinct HouseID from tmpDetailFeeStaticCar where ExpireDate>'" & dtSql & "') AND CarPlace.ID NOT IN(select distinct PersonID from tmpCarSMSLog SMSLog inner join tmpDetailFeeStaticCar DetailFeeStaticCar ON SMSLog.PersonID=DetailFeeStaticCar.HouseID where SMSLog.AddDate>DetailFeeStaticCar.ExpireDate AND IsSuccess=1 AND LogType=" & CInt(myT) & " AND SMSLog.DepType=2 union select distinct PersonID from tmpCarSMSLog SMSLog where PersonID NOT IN(select distinct HouseID from DetailFeeStaticCar) AND IsSuccess=1 AND LogType=" & CInt(myT) & " AND SMSLog.DepType=2)"
+                        " where CarPlace.ID not IN(select distinct HouseID from tmpDetailFeeStaticCar where ExpireDate>'" & dtSql & "') AND CarPlace.ID NOT IN(select distinct PersonID from tmpCarSMSLog SMSLog inner join tmpDetailFeeStaticCar DetailFeeStaticCar ON SMSLog.PersonID=DetailFeeStaticCar.HouseID where SMSLog.AddDate>DetailFeeStaticCar.ExpireDate AND IsSuccess=1 AND LogType=" & CInt(myT) & " AND SMSLog.DepType=2 union select distinct PersonID from tmpCarSMSLog SMSLog where PersonID NOT IN(select distinct HouseID from tmpDetailFeeStaticCar) AND IsSuccess=1 AND LogType=" & CInt(myT) & " AND SMSLog.DepType=2)"
             Else
                 Dim dtComp As DateTime = Now
                 Select Case myEn.OweFeeEveryUnit
@@ -250,7 +252,9 @@ Partial Public Class AutoSMSControl
         Catch ex As Exception
             Pool.Func.WriteLog(sTitle & ".OweCheck", ex.Message)
         Finally
-            IsRunning = False
+            If bOwnRun Then
+                IsRunning = False
+            End If
             Try
                 ' DoDispose may have disposed the timer or set it to Nothing while this run was
                 ' going. The failed Change is swallowed so a stopped timer stays stopped.
@@ -264,6 +268,7 @@ Partial Public Class AutoSMSControl
     End Sub
 
     Private Sub PreOweCheck(ByVal obj As Object)
+        Dim bOwnRun As Boolean = False
         Try
             If IsEnabled = False Then
                 Exit Sub
@@ -284,6 +289,7 @@ Partial Public Class AutoSMSControl
                 Exit Sub
             End If
             IsRunning = True
+            bOwnRun = True
             PreOweTimer.Change(0 - 1, 0 - 1)
 
             Dim dtNow As DateTime = Now
@@ -360,7 +366,9 @@ Partial Public Class AutoSMSControl
         Catch ex As Exception
             Pool.Func.WriteLog(sTitle & ".PreOweCheck", ex.Message)
         Finally
-            IsRunning = False
+            If bOwnRun Then
+                IsRunning = False
+            End If
             Try
                 PreOweTimer.Change(CheckInterval, CheckInterval)
             Catch ex As Exception
@@ -392,7 +400,7 @@ Partial Public Class AutoSMSControl
     End Sub
 
     Private Sub Send(ByVal Tbl As DataTable, ByVal Flag As Integer, ByVal Tbl2 As DataTable, ByVal Flag2 As Integer, ByVal Msg As String, ByVal SendReason As String)
-        If Tbl.Rows.Count <= 0 Then
+        If Tbl.Rows.Count <= 0 AndAlso Tbl2.Rows.Count <= 0 Then
             Exit Sub
         End If
         Dim frmS As New frmSendSMS(Tbl, Flag, Msg, myT)
