@@ -13,7 +13,7 @@ Imports Pool
 Public Class AutoSyncPersonControl
     ''' <summary>
     ''' Shared so the shared ExecuteAtOnce can reach instances; every constructed instance
-    ''' subscribes, so each one queues its own run.
+    ''' subscribes until detached from its parent, so each one queues its own run.
     ''' </summary>
     Private Shared Event ExecuteNow()
     Public Sub New()
@@ -147,13 +147,18 @@ Public Class AutoSyncPersonControl
     ''' shared.
     ''' </summary>
     Private Sub DoWork(ByVal obj As Object)
-        If Para.IsBuse Then
-            WriteLog("Begin", "Busy,Skipped")
-            Exit Sub
-        ElseIf IsRunning Then
-            WriteLog("Begin", "Busy,is running.Skipped")
-            Exit Sub
-        End If
+        SyncLock RunLock
+            If Para.IsBuse Then
+                WriteLog("Begin", "Busy,Skipped")
+                DoCheck()
+                Exit Sub
+            ElseIf IsRunning Then
+                WriteLog("Begin", "Busy,is running.Skipped")
+                DoCheck()
+                Exit Sub
+            End If
+            _IsRunning = True
+        End SyncLock
 
         If IsNothing(myTimer) = False Then
             ' Stops further ticks during the run; the DoCheck in Finally creates a fresh timer.
@@ -226,6 +231,9 @@ Public Class AutoSyncPersonControl
                     Exit While
                 End If
             End While
+            SyncLock EaList
+                KeepWait = False
+            End SyncLock
 
             Dim g As Para.GroupMode = Para.GetGroupMode
             Dim myLink As New FuncInst
@@ -315,6 +323,7 @@ Public Class AutoSyncPersonControl
 
     End Sub
     Private Shared _IsRunning As Boolean = False
+    Private Shared ReadOnly RunLock As New Object
     Private Shared UserIDList As List(Of UInt32) = New List(Of UInt32)
     Private KeepWait As Boolean = False
     Private EaList As New List(Of TaldaLia.Service.ExecuteArgz)
@@ -328,28 +337,33 @@ Public Class AutoSyncPersonControl
         If Ea.CommandType <> TaldaLia.Define.CommandType.RetrievingUserIDList Then
             Exit Sub
         End If
-        Try
-            CurrentCount += 1
-            If Ea.IsCompleted = True Then
-                Dim uilEn As RetrievingUserIDListEntity = Ea.CallbackEntity
-                For Each Uid As UInteger In uilEn.Items
-                    If UserIDList.Contains(Uid) = False Then
-                        '删除不存在的用户
-                        Dim dreq As New UserDeletionRequest(Ea.TerminalID, Uid)
-                        Dim dea As New ExecuteArgz(Ea.ChannelID, dreq)
-                        EaList.Add(dea)
-                    End If
-                Next
-            Else
-                WriteLog("GetTerminalUserIDList", "Error:" & Ea.ErrorMessage & ",TerminalID:" & Ea.TerminalID)
+        SyncLock EaList
+            If KeepWait = False Then
+                Exit Sub
             End If
-        Catch ex As Exception
-        End Try
+            Try
+                CurrentCount += 1
+                If Ea.IsCompleted = True Then
+                    Dim uilEn As RetrievingUserIDListEntity = Ea.CallbackEntity
+                    For Each Uid As UInteger In uilEn.Items
+                        If UserIDList.Contains(Uid) = False Then
+                            '删除不存在的用户
+                            Dim dreq As New UserDeletionRequest(Ea.TerminalID, Uid)
+                            Dim dea As New ExecuteArgz(Ea.ChannelID, dreq)
+                            EaList.Add(dea)
+                        End If
+                    Next
+                Else
+                    WriteLog("GetTerminalUserIDList", "Error:" & Ea.ErrorMessage & ",TerminalID:" & Ea.TerminalID)
+                End If
+            Catch ex As Exception
+            End Try
 
-        ' Checked outside the Try, so a reply that throws still counts.
-        If CurrentCount >= TerTotalCount Then
-            KeepWait = False
-        End If
+            ' Checked outside the Try, so a reply that throws still counts.
+            If CurrentCount >= TerTotalCount Then
+                KeepWait = False
+            End If
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -357,6 +371,10 @@ Public Class AutoSyncPersonControl
     ''' </summary>
     Private Sub AutoSyncPersonControl_ParentChanged(sender As Object, e As EventArgs) Handles Me.ParentChanged
         If IsNothing(Me.Parent) = False Then
+            RemoveHandler frm_Sync.OnRefresh, AddressOf LoadData
+            AddHandler frm_Sync.OnRefresh, AddressOf LoadData
+            RemoveHandler ExecuteNow, AddressOf OnExecuteNow
+            AddHandler ExecuteNow, AddressOf OnExecuteNow
             LoadData()
         Else
             DoDispose()
@@ -369,6 +387,7 @@ Public Class AutoSyncPersonControl
             myTimer = Nothing
         End If
         RemoveHandler frm_Sync.OnRefresh, AddressOf LoadData
+        RemoveHandler ExecuteNow, AddressOf OnExecuteNow
     End Sub
     Private Sub DisposeTimer()
 
