@@ -172,7 +172,7 @@ Public Class CloudHelper
             '先更新当前的终端机
             Terminal.LoadTerminalFromDB()
         Catch ex As Exception
-
+            Pool.Func.WriteLog("Server.ReloadTerminalInfoFromDatabase", ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -190,7 +190,7 @@ Public Class CloudHelper
                     SMSCenter.UpdateSetting()
             End Select
         Catch ex As Exception
-
+            Pool.Func.WriteLog("Server.SetSysPara", ex.Message)
         End Try
     End Sub
 
