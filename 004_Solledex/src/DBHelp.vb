@@ -4,11 +4,13 @@ Imports System.Data.SqlClient
 Public Class DBHelp
 
     Public Shared Sub ini()
+        Dim conn As DbConnection = Nothing
+        Dim comm As System.Data.Common.DbCommand = Nothing
         Try
-            Dim conn As DbConnection = Pool.DBFactory.CreateConnection
+            conn = Pool.DBFactory.CreateConnection
             conn.Open()
 
-            Dim comm As System.Data.Common.DbCommand = conn.CreateCommand
+            comm = conn.CreateCommand
 
             Pool.DBFactory.UpdateDatabase(CType(comm, SqlCommand))
 
@@ -18,6 +20,9 @@ Public Class DBHelp
             conn = Nothing
         Catch ex As Exception
             Pool.Func.WriteLog("DBHelp.ini", ex.Message)
+        Finally
+            If comm IsNot Nothing Then comm.Dispose()
+            If conn IsNot Nothing Then conn.Dispose()
         End Try
     End Sub
 
