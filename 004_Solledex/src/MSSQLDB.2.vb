@@ -10,6 +10,7 @@ Partial Class MSSQLDB
         Dim Con As DbConnection = DBFactory.CreateConnection()
         Con.Open()
         Dim cmd As DbCommand = Con.CreateCommand()
+        Try
         CreateCarPlacePara(cmd, En)
         Dim sqlCmd As String = "update CarPlace set  HSize=@HSize,OwnerName=@OwnerName,OwnerPhone=@OwnerPhone,HStyle=@HStyle,HJFDate=@HJFDate,HLife=@HLife,HFeeRatio=@HFeeRatio,HRentState=@HRentState,Note=@Note,CarNo=@CarNo,CarStyle=@CarStyle,CarColor=@CarColor, CarUserName=@CarUserName,CarUserPhone=@CarUserPhone,CarUserEmail=@CarUserEmail,CardNo=@CardNo,CardState=@CardState,CardExpireDate=@CardExpireDate   where PlaceNo=@PlaceNo"
 
@@ -24,8 +25,10 @@ Partial Class MSSQLDB
             cmd.ExecuteNonQuery()
         End If
 
+        Finally
         cmd.Dispose()
         Con.Close()
+        End Try
         Con = Nothing
         WriteLog("修改车位", En.Department)
 
@@ -187,7 +190,7 @@ Partial Class MSSQLDB
 
             If dtB.Rows.Count > 0 Then
                 Dim dr As DataRow = dtB.Rows(0)
-                If String.IsNullOrEmpty(dr("carFeeRatiobz")) Then Return Nothing
+                If IsDBNull(dr("carFeeRatiobz")) OrElse String.IsNullOrEmpty(dr("carFeeRatiobz")) Then Return Nothing
 
                 re = New DBData.CarPlace
                 re.PlaceNo = 0
@@ -359,6 +362,7 @@ Partial Class MSSQLDB
 
         cmd.CommandText = "SELECT COUNT(*) From Persons left join DepartmentHouse On DepartmentHouse.Did=Persons.Department where DepType=" & CType(DepID, Integer) & FindStr
 
+        Try
         Conn.Open()
         TotalCount = cmd.ExecuteScalar
 
@@ -371,9 +375,12 @@ Partial Class MSSQLDB
         sql = Nothing
 
 
+        Finally
+        cmd.Dispose()
         If Not Conn.State = ConnectionState.Closed Then Conn.Close()
 
         Conn.Dispose()
+        End Try
         Conn = Nothing
 
         Return Ds.Tables(0)
@@ -471,6 +478,7 @@ Partial Class MSSQLDB
 
         cmd.CommandText = "SELECT COUNT(*) From Persons LEFT JOIN FeeCar ON Persons.carFeeRatiobz=FeeCar.FID  left join (select HouseID,MAX(ExpireDate) as endDate from DetailFeeStaticCar group by HouseID) df on df.HouseID=Persons.id  where DepType IN " & InStr & FindStr
 
+        Try
         Conn.Open()
         TotalCount = cmd.ExecuteScalar
 
@@ -482,9 +490,12 @@ Partial Class MSSQLDB
         sql = Nothing
 
 
+        Finally
+        cmd.Dispose()
         If Not Conn.State = ConnectionState.Closed Then Conn.Close()
 
         Conn.Dispose()
+        End Try
 
         Conn = Nothing
 
@@ -512,7 +523,7 @@ Partial Class MSSQLDB
     Public Function IsOwnerCarNoInUsingExceptMe(ByVal CarNo As String, ByVal PlaceNo As String) As Boolean Implements iDBStore.IsOwnerCarNoInUsingExceptMe
         If String.IsNullOrEmpty(CarNo) Then Return False
 
-        If DBCommon.ExecuteScalar("select count(*) from CarPlace where CarNo=N'" & Replace(CarNo, "'", "''") & "' and PlaceNo=N'" & Replace(PlaceNo, "'", "''") & "'") > 0 Then
+        If DBCommon.ExecuteScalar("select count(*) from CarPlace where CarNo=N'" & Replace(CarNo, "'", "''") & "' and PlaceNo<>N'" & Replace(PlaceNo, "'", "''") & "'") > 0 Then
             Return True
         Else
             Return False
