@@ -444,8 +444,9 @@ Partial Class MSSQLDB
         cnt.Open()
         Dim command As DbCommand
         command = cnt.CreateCommand
-        Dim dr As DbDataReader
+        Dim dr As DbDataReader = Nothing
         Dim strContent As String
+        Try
 
         command.CommandText = "Select * from RoleTerminal where RoleID=" & RoleID
         dr = command.ExecuteReader()
@@ -512,8 +513,12 @@ Partial Class MSSQLDB
             End If
         End If
 
-        cnt.Close()
-        cnt = Nothing
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            cnt.Close()
+            cnt.Dispose()
+            cnt = Nothing
+        End Try
 
         Return En
     End Function
