@@ -74,6 +74,7 @@ Partial Class MSSQLDB
         pPassword.DbType = DbType.String
         pPassword.Value = Password
         tt_Command.Parameters.Add(pPassword)
+        Try
         tt_DBConnection.Open()
         If tt_Command.ExecuteScalar > 0 Then
             blResult = True
@@ -91,10 +92,12 @@ Partial Class MSSQLDB
                 End If
             End If
         End If
+        Finally
         tt_Command = Nothing
         tt_DBConnection.Close()
         tt_DBConnection.Dispose()
         tt_DBConnection = Nothing
+        End Try
         Return blResult
     End Function
 
@@ -109,8 +112,10 @@ Partial Class MSSQLDB
         pUserName.DbType = DbType.String
         pUserName.Value = UserName
         tt_Command.Parameters.Add(pUserName)
+        Dim reader As Common.DbDataReader = Nothing
+        Try
         tt_DBConnection.Open()
-        Dim reader As Common.DbDataReader = tt_Command.ExecuteReader
+        reader = tt_Command.ExecuteReader
         While reader.Read
             En = New DBData.UserEntity
             En.UserName = CType(reader("UserName"), String)
@@ -127,11 +132,13 @@ Partial Class MSSQLDB
 
             End If
         End While
-        reader.Close()
+        Finally
+        If reader IsNot Nothing Then reader.Close()
         tt_Command = Nothing
         tt_DBConnection.Close()
         tt_DBConnection.Dispose()
         tt_DBConnection = Nothing
+        End Try
         Return En
     End Function
 
@@ -535,9 +542,11 @@ Partial Class MSSQLDB
         Dim DBConnection As Common.DbConnection = DBFactory.CreateConnection
         DBConnection.Open()
         Dim DbCommand As Common.DbCommand = DBConnection.CreateCommand
+        Dim dbreader As Common.DbDataReader = Nothing
+        Try
 
         DbCommand.CommandText = "SELECT TOP 2 DateTime,LogIndex,TerminalID,DoorNo,InOutID FROM DoorLog WHERE UserID=" & UserID.ToString & " ORDER BY LogArrivalDateTime DESC"
-        Dim dbreader As Common.DbDataReader = DbCommand.ExecuteReader
+        dbreader = DbCommand.ExecuteReader
 
         '认为UserID及时间 不会相同 相同就是脏数据
         Dim MinLogIndex As Integer = 0
@@ -570,10 +579,15 @@ Partial Class MSSQLDB
             dbreader.Close()
         End If
 
+        Finally
+        If dbreader IsNot Nothing Then dbreader.Close()
         dbreader = Nothing
 
+        DbCommand.Dispose()
         DBConnection.Close()
+        DBConnection.Dispose()
         DBConnection = Nothing
+        End Try
 
         Return DoorImage
     End Function
