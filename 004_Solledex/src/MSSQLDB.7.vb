@@ -38,13 +38,16 @@ Partial Friend Class MSSQLDB
 
         cmd = conn.CreateCommand
         cmd.CommandText = "SELECT COUNT(*) From Doorlog  WHERE Doorlog.DepType " & DepStr & FindStr
+        Try
         conn.Open()
         TotalCount = cmd.ExecuteScalar
         adp = DBFactory.CreateDataAdapter(SelectStr, conn)
         adp.Fill(ds)
         adp = Nothing : SelectStr = Nothing
+        Finally
         If Not conn.State = ConnectionState.Closed Then conn.Close()
         conn.Dispose() : conn = Nothing
+        End Try
         Return ds.Tables(0)
     End Function
 
@@ -62,8 +65,11 @@ Partial Friend Class MSSQLDB
         Dim conn As DbConnection = DBFactory.CreateConnection
         Dim cmd As DbCommand = conn.CreateCommand
         conn.Open()
+        Dim dbt As DbTransaction = conn.BeginTransaction
+        cmd.Transaction = dbt
 
         Dim SuccessStr As String = String.Empty
+        Try
         For Each uid As String In EmpList
             cmd.CommandText = "DELETE FROM PersonFloorAccession WHERE UserID =" & uid.ToString()
             cmd.ExecuteNonQuery()
@@ -72,7 +78,13 @@ Partial Friend Class MSSQLDB
             Else : SuccessStr &= "," & uid
             End If
         Next
-        conn.Close() : conn = Nothing
+        dbt.Commit()
+        Catch ex As Exception
+            dbt.Rollback() : Throw ex
+        Finally
+            dbt.Dispose()
+            conn.Close() : conn = Nothing
+        End Try
 
         Func.WriteLog("删除人员楼层权限", "Success.UserID List:" & SuccessStr)
         Return EmpList.Count
@@ -127,7 +139,7 @@ Partial Friend Class MSSQLDB
             dbt.Commit()
             Func.WriteLog("修改人员楼层权限", "Success.UserID List:" & SuccessStr)
         Catch ex As Exception
-            dbt.Rollback() : dbt = Nothing : conn = Nothing
+            dbt.Rollback() : dbt = Nothing : conn.Close() : conn = Nothing
             Throw ex
         End Try
         dbt.Dispose() : dbt = Nothing
@@ -206,7 +218,7 @@ Partial Friend Class MSSQLDB
             conn.Close() : conn = Nothing
             Func.WriteLog("访客登记", En.UserName)
         Catch ex As Exception
-            dbt.Rollback() : Throw ex
+            dbt.Rollback() : cmd.Dispose() : conn.Close() : Throw ex
         End Try
     End Sub
 
@@ -247,13 +259,16 @@ Partial Friend Class MSSQLDB
         End Select
         cmd = conn.CreateCommand
         cmd.CommandText = "SELECT COUNT(*) From Visitor where 1=1 " & FindStr
+        Try
         conn.Open()
         TotalCount = cmd.ExecuteScalar
         adp = DBFactory.CreateDataAdapter(SelectStr, conn)
         adp.Fill(ds)
         adp = Nothing : SelectStr = Nothing
+        Finally
         If Not (conn.State = ConnectionState.Closed) Then conn.Close()
         conn.Dispose() : conn = Nothing
+        End Try
         Return ds.Tables(0)
     End Function
 
@@ -413,7 +428,7 @@ Partial Friend Class MSSQLDB
                 Next
             End If
         End If
-        If CurrentUserID = 0 Then Throw New Exception("找不到可用的访客卡编号")
+        If CurrentUserID = 0 Then conn.Close() : Throw New Exception("找不到可用的访客卡编号")
         cmd.CommandText = "insert into VisitorCardNoStatus(UserID,CardNo) values(" & CurrentUserID.ToString & ",N'" & Replace(CardNo, "'", "''") & "')"
         cmd.ExecuteNonQuery()
         conn.Close() : conn = Nothing
