@@ -335,6 +335,7 @@ Partial Class MSSQLDB
         Dim DBConn As DbConnection = Pool.DBFactory.CreateConnection()
         DBConn.Open()
         Dim cmd As DbCommand = DBConn.CreateCommand()
+        Try
 
         Dim Par As DbParameter
 
@@ -398,6 +399,10 @@ Partial Class MSSQLDB
 
         DBConn.Close()
         Return ID
+        Finally
+            cmd.Dispose()
+            If DBConn IsNot Nothing Then DBConn.Dispose()
+        End Try
     End Function
 
     Public Function LoadGroup(ByVal FindStr As String) As DataTable Implements iDBStore.LoadGroup
