@@ -24,11 +24,11 @@ Partial Friend Class MSSQLDB
         para.DbType = DbType.String
         comm.Parameters.Add(para)
         Try
-            comm.CommandText = "delete from Persons where DepType IN(2,3) AND Department IN(select Did from DepartmentHouse where Flag=1 and Department like @Dep + '%') "
+            comm.CommandText = "delete from Persons where DepType IN(2,3) AND Department IN(select Did from DepartmentHouse where Flag=1 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')) "
             comm.ExecuteNonQuery()
-            comm.CommandText = "delete from House where DepType=1 AND Department IN(select Did from DepartmentHouse where Flag=1 and Department like @Dep + '%') "
+            comm.CommandText = "delete from House where DepType=1 AND Department IN(select Did from DepartmentHouse where Flag=1 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')) "
             comm.ExecuteNonQuery()
-            comm.CommandText = "delete from DepartmentHouse where Flag=1 and Department like @Dep + '%'"
+            comm.CommandText = "delete from DepartmentHouse where Flag=1 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')"
             comm.ExecuteNonQuery()
             tran.Commit()
             WriteLog("删除商铺", En.Department)
@@ -67,7 +67,7 @@ Partial Friend Class MSSQLDB
         para.DbType = DbType.String
         comm.Parameters.Add(para)
         Try
-            comm.CommandText = "update DepartmentHouse set Department=Replace([Department],@OldDep,@NewDep)   where Flag=1 and Department like @OldDep + '%'"
+            comm.CommandText = "update DepartmentHouse set Department=@NewDep + SUBSTRING([Department],LEN(@OldDep)+1,LEN([Department]))   where Flag=1 and (Department=@OldDep OR LEFT(Department,LEN(@OldDep)+1)=@OldDep + '\')"
             comm.ExecuteNonQuery()
             tran.Commit()
             WriteLog("修改商铺名称", "原:" & OldDep & ",新:" & En.Department)
@@ -102,9 +102,9 @@ Partial Friend Class MSSQLDB
         para.DbType = DbType.String
         comm.Parameters.Add(para)
         Try
-            comm.CommandText = "delete from CarPlace where Department IN(select Did from DepartmentCar where Department like @Dep + '%')"
+            comm.CommandText = "delete from CarPlace where Department IN(select Did from DepartmentCar where Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')"
             comm.ExecuteNonQuery()
-            comm.CommandText = "delete from DepartmentCar where Department like @Dep + '%'"
+            comm.CommandText = "delete from DepartmentCar where Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\'"
             comm.ExecuteNonQuery()
             tran.Commit()
             WriteLog("删除车位", En.Department)
@@ -345,12 +345,15 @@ Partial Friend Class MSSQLDB
         Dim conn As DbConnection, comm As DbCommand
         conn = DBFactory.CreateConnection
         conn.Open()
-        comm = conn.CreateCommand
-        CreateHousePara(comm, En)
-        comm.CommandText = commtext
-        comm.ExecuteNonQuery()
-        comm.Dispose()
-        conn.Close()
+        Try
+            comm = conn.CreateCommand
+            CreateHousePara(comm, En)
+            comm.CommandText = commtext
+            comm.ExecuteNonQuery()
+            comm.Dispose()
+        Finally
+            conn.Close()
+        End Try
         conn = Nothing
         WriteLog("新增住宅", En.Department)
     End Sub
@@ -399,12 +402,15 @@ Partial Friend Class MSSQLDB
         CMT = CurCn.CreateCommand
         CMT.CommandText = "SELECT COUNT(*) From House left join (select HouseID,MAX(ExpireDate) as endDate from DetailFeeOwner group by HouseID) df on House.ID=df.HouseID where DepType=" & DepType & FindStr
         CurCn.Open()
-        TotalCount = CMT.ExecuteScalar
-        DA = DBFactory.CreateDataAdapter(sqlStr, CurCn)
-        DA.Fill(ds)
-        DA = Nothing : sqlStr = Nothing
-        If CurCn.State <> ConnectionState.Closed Then CurCn.Close()
-        CurCn.Dispose()
+        Try
+            TotalCount = CMT.ExecuteScalar
+            DA = DBFactory.CreateDataAdapter(sqlStr, CurCn)
+            DA.Fill(ds)
+            DA = Nothing : sqlStr = Nothing
+        Finally
+            If CurCn.State <> ConnectionState.Closed Then CurCn.Close()
+            CurCn.Dispose()
+        End Try
         CurCn = Nothing
         Return ds.Tables(0)
     End Function
@@ -422,13 +428,16 @@ Partial Friend Class MSSQLDB
         Dim commtext As String
         Dim conn As DbConnection = DBFactory.CreateConnection, comm As DbCommand
         conn.Open()
-        comm = conn.CreateCommand
-        CreateHousePara(comm, En)
-        commtext = "update House set  HSize=@HSize,OwnerName=@OwnerName,OwnerPhone=@OwnerPhone,HStyle=@HStyle,HJFDate=@HJFDate,HLife=@HLife,HFeeRatio=@HFeeRatio,HRentState=@HRentState,Note=@Note,FamilyPhone=@FamilyPhone,Email=@Email, FullName=@FullName,ShortName=@ShortName,Products=@Products,WorkTimeBegin=@WorkTimeBegin,WorkTimeEnd=@WorkTimeEnd,BossName=@BossName,BossPhone=@BossPhone   where Department=@Department"
-        comm.CommandText = commtext
-        comm.ExecuteNonQuery()
-        comm.Dispose()
-        conn.Close()
+        Try
+            comm = conn.CreateCommand
+            CreateHousePara(comm, En)
+            commtext = "update House set  HSize=@HSize,OwnerName=@OwnerName,OwnerPhone=@OwnerPhone,HStyle=@HStyle,HJFDate=@HJFDate,HLife=@HLife,HFeeRatio=@HFeeRatio,HRentState=@HRentState,Note=@Note,FamilyPhone=@FamilyPhone,Email=@Email, FullName=@FullName,ShortName=@ShortName,Products=@Products,WorkTimeBegin=@WorkTimeBegin,WorkTimeEnd=@WorkTimeEnd,BossName=@BossName,BossPhone=@BossPhone   where Department=@Department"
+            comm.CommandText = commtext
+            comm.ExecuteNonQuery()
+            comm.Dispose()
+        Finally
+            conn.Close()
+        End Try
         conn = Nothing
         WriteLog("修改住宅", En.Department)
     End Sub
@@ -564,12 +573,15 @@ Partial Friend Class MSSQLDB
         Dim conn As DbConnection, comm As DbCommand
         conn = DBFactory.CreateConnection
         conn.Open()
-        comm = conn.CreateCommand
-        CreateCarPlacePara(comm, En)
-        comm.CommandText = commtext
-        comm.ExecuteNonQuery()
-        comm.Dispose()
-        conn.Close()
+        Try
+            comm = conn.CreateCommand
+            CreateCarPlacePara(comm, En)
+            comm.CommandText = commtext
+            comm.ExecuteNonQuery()
+            comm.Dispose()
+        Finally
+            conn.Close()
+        End Try
         conn = Nothing
         WriteLog("新增车位", En.Department)
     End Sub
@@ -596,12 +608,15 @@ Partial Friend Class MSSQLDB
         CMT.CommandText = "SELECT COUNT(*) From CarPlace left join Persons ON Persons.CarPlaceNo=CarPlace.PlaceNo " & _
             "left join (select HouseID,MAX(ExpireDate) as endDate from DetailFeeStaticCar group by HouseID) df on df.HouseID=Persons.id and Persons.CarPlaceNo=CarPlace.PlaceNo Where 1=1 " & FindStr
         CurCn.Open()
-        TotalCount = CMT.ExecuteScalar
-        DA = DBFactory.CreateDataAdapter(sqlStr, CurCn)
-        DA.Fill(ds)
-        DA = Nothing : sqlStr = Nothing
-        If CurCn.State <> ConnectionState.Closed Then CurCn.Close()
-        CurCn.Dispose()
+        Try
+            TotalCount = CMT.ExecuteScalar
+            DA = DBFactory.CreateDataAdapter(sqlStr, CurCn)
+            DA.Fill(ds)
+            DA = Nothing : sqlStr = Nothing
+        Finally
+            If CurCn.State <> ConnectionState.Closed Then CurCn.Close()
+            CurCn.Dispose()
+        End Try
         CurCn = Nothing
         Return ds.Tables(0)
     End Function
