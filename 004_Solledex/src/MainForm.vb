@@ -360,7 +360,7 @@ Public Class MainForm
             fm.IsAdd = False
             fm.SetValue(frm_Visitor_Find.SelectedRow)
             fm.Tag = 502
-            fm.ShowDialog()
+            PopDialog(fm)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
