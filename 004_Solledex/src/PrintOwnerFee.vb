@@ -23,6 +23,7 @@ Friend Class PrintOwnerFee
     Public Shared Sub Print(ByVal EnFee As Solledex.DBData.DetailFeeOwner, ByVal ReportName As String)
         ReportTitle = ReportName
         Dim bConfig As Boolean = True
+        Dim PrintForm As PrintPreviewDialog = Nothing
         Try
             En = EnFee
             'Set Paper size and Landscape/Potriat
@@ -33,7 +34,7 @@ Friend Class PrintOwnerFee
             printDoc.DefaultPageSettings.Landscape = False
 
 
-            Dim PrintForm As PrintPreviewDialog = New PrintPreviewDialog
+            PrintForm = New PrintPreviewDialog
             PrintForm.ShowIcon = False
             PrintForm.Document = printDoc
             PrintForm.WindowState = FormWindowState.Maximized
@@ -56,7 +57,9 @@ Friend Class PrintOwnerFee
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-
+            RemoveHandler printDoc.BeginPrint, AddressOf PrintDoc_BeginPrint
+            RemoveHandler printDoc.PrintPage, AddressOf PrintDoc_PrintPage
+            If PrintForm IsNot Nothing Then PrintForm.Dispose()
         End Try
     End Sub
 
