@@ -23,20 +23,24 @@ Public Class Terminal
             Exit Sub
         End If
         SyncLock (GetType(Terminal))
-            _TerminalTable = New DataTable
+            If Not _TerminalTable Is Nothing Then
+                Exit Sub
+            End If
+            Dim Tbl As New DataTable
             Try
-                _TerminalTable.Columns.Add(New DataColumn("ChannelID", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("Status", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("TerminalID", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("Name", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("Protocol", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("IPAddress", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("MacAddress", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("SerialNo", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("ModelName", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("ModelID", GetType(Integer)))
-                _TerminalTable.Columns.Add(New DataColumn("FirmwareVersion", GetType(System.String)))
-                _TerminalTable.Columns.Add(New DataColumn("Note", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("ChannelID", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("Status", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("TerminalID", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("Name", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("Protocol", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("IPAddress", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("MacAddress", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("SerialNo", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("ModelName", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("ModelID", GetType(Integer)))
+                Tbl.Columns.Add(New DataColumn("FirmwareVersion", GetType(System.String)))
+                Tbl.Columns.Add(New DataColumn("Note", GetType(System.String)))
+                _TerminalTable = Tbl
                 LoadTerminalFromDB()
             Catch ex As Exception
                 WriteLog("Terminal.IniTerminalTable", ex.Message)
@@ -94,7 +98,7 @@ Public Class Terminal
             For Each Rd As DataRow In RecTable.Rows
                 Ter.TerminalID = CInt(Rd("TerminalID"))
                 Ter.TerminalName = CStr(Rd("TerminalName"))
-                Ter.Note = CStr(Rd("Note"))
+                Ter.Note = Rd("Note").ToString
                 ' Rows already in the table only get Name and Note refreshed, so their online
                 ' state survives a reload. Rows missing from the database are not removed here.
                 AddFromDB(Ter)
@@ -265,14 +269,16 @@ Public Class Terminal
 
                 ' Name and Note come from the table so the cloud gets the database name, not what
                 ' the controller reported.
-                For i As Integer = 0 To _TerminalTable.Rows.Count - 1
-                    Dim dr As DataRow = _TerminalTable.Rows(i)
-                    If dr("TerminalID").ToString = Ter.TerminalID.ToString Then
-                        TerEn.TerminalName = dr("Name")
-                        TerEn.Note = dr("Note")
-                        Exit For
-                    End If
-                Next
+                SyncLock (_TerminalTable)
+                    For i As Integer = 0 To _TerminalTable.Rows.Count - 1
+                        Dim dr As DataRow = _TerminalTable.Rows(i)
+                        If dr("TerminalID").ToString = Ter.TerminalID.ToString Then
+                            TerEn.TerminalName = dr("Name")
+                            TerEn.Note = dr("Note")
+                            Exit For
+                        End If
+                    Next
+                End SyncLock
 
                 CloudServer.Tools.SendToAll_TerminalConnected(TerEn)
             End If
