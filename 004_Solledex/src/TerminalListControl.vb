@@ -112,6 +112,7 @@ Public Class TerminalListControl
             End If
             Dim dt As System.Data.DataTable = dgv1.DataSource
             If IsNothing(dt) Then Return
+            If _Filter = Solledex.Para.TerminalDisplayType.Camera AndAlso Not (Ter.ModelName & "").Contains("S3") Then Return
             ' Every column set below must exist in the table from Terminal.Copy, or the assignment
             ' throws and the catch drops the event.
             Dim dr As System.Data.DataRow = dt.NewRow
@@ -186,10 +187,10 @@ Public Class TerminalListControl
                     dt.Rows(i)("Status") = strOffLine
                     ' This stays 0 when no row matches. ReCount does not use Tid.
                     IsFoundTerminal = CInt(dt.Rows(i)("TerminalID"))
+                    ReCount(False, IsFoundTerminal)
                     Exit For
                 End If
             Next
-            ReCount(False, IsFoundTerminal)
         Catch ex As Exception
         End Try
     End Sub
