@@ -170,6 +170,10 @@ Public Class WelsarexEventCenter
                 CapturedEntity.EntryDate = En.EntryDate
                 CapturedEntity.TerminalID = En.TerminalID
                 CapturedEntity.DoorNo = En.DoorNo
+                CapturedEntity.DoorID = En.DoorID
+                CapturedEntity.DoorName = En.DoorName
+                CapturedEntity.UserName = En.UserName
+                CapturedEntity.Department = En.Department
                 CapturedEntity.LogIndex = En.LogIndex
                 CapturedEntity.UserID = En.UserID
                 CapturedEntity.CardNo = En.CardNo
