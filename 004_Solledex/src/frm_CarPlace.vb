@@ -57,12 +57,15 @@ Public Class frm_CarPlace
         ' Level1 node is a single parking space that can be saved.
         Dim Level As Para.DepartmentLevel = DepCtr.SelectedNodeLevel()
         If Level = Para.DepartmentLevel.Top Then
+            btnSaveHouse.Enabled = False
             btnAdd.Enabled = False
         ElseIf Level = Para.DepartmentLevel.Department Then
             ClearHouse()
             btnSaveHouse.Enabled = False
             btnAdd.Enabled = CanDB
         ElseIf Level = Para.DepartmentLevel.Level1 Then
+            ClearHouse()
+            CurrentOwnerID = 0
             txtHouseNo.Text = DepCtr.SelectedNode.Text
             Dim TotalRow As Integer = 0
             ' Single quotes in the department id are doubled so they cannot end the N'...'
@@ -246,10 +249,12 @@ Public Class frm_CarPlace
         f.ShowDialog()
 
         ' This reloads the list because the rate dialog may have changed the rates.
+        Dim fr As Object = cmbHouseFeeRatio.SelectedValue
         Dim dt As DataTable = DBStore.LoadFeeRatioCar()
         cmbHouseFeeRatio.DisplayMember = "Note"
         cmbHouseFeeRatio.ValueMember = "FID"
         cmbHouseFeeRatio.DataSource = dt
+        If fr Is Nothing Then cmbHouseFeeRatio.SelectedIndex = -1 Else cmbHouseFeeRatio.SelectedValue = fr
     End Sub
 
     Private Sub btn_inputCW_Click(sender As Object, e As EventArgs) Handles btn_inputCW.Click
