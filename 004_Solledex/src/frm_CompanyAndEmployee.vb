@@ -2,7 +2,7 @@ Imports Pool
 Public Class frm_CompanyAndEmployee
     Implements IForm
     Private CanDB As Boolean = True '数据库可操作状态
-    Private CanTerminal As Boolean = False '终端可控制状态
+    Private CanTerminal As Boolean = True '终端可控制状态
     Private DepCtr As DepartmentTreeControl = Nothing
     ''' <summary>
     ''' CurrentDep is the department path shown in dialogs. CurrentDid is the id used in filters and
@@ -67,9 +67,15 @@ Public Class frm_CompanyAndEmployee
             Me.CurrentDid = DepCtr.GetSelectedDid
         End If
         Dim Level As Para.DepartmentLevel = DepCtr.SelectedNodeLevel
-        ' At the top node the grids and shop fields keep their previous contents; only the add
+        ' At the top node the grids and shop fields are cleared, and the menus, save and add
         ' buttons are disabled.
         If Level = Para.DepartmentLevel.Top Then '顶级节点，无数据
+            Me.ClearHouse()
+            Me.dgvCar.DataSource = Nothing
+            Me.dgvOwner.DataSource = Nothing
+            Me.MenuCar.Enabled = False
+            Me.MenuOwner.Enabled = False
+            Me.btnSaveHouse.Enabled = False
             Me.btnAddCar.Enabled = False
             Me.btnAddUser.Enabled = False
             Me.btnAddHouse.Enabled = False
@@ -99,8 +105,8 @@ Public Class frm_CompanyAndEmployee
             Dim Filter As Object = " AND House.Department=N'" & CurrentDid.Replace("'", "''") & "'"
             ' This asks for page 1 of 50 rows, but only the first row is used for the form.
             Dim dt As DataTable = DBStore.LoadCompanyPage(1, 50, Filter, Total, Nothing)
-            ' When no row matches, only the shop number is updated. The other shop fields and the
-            ' expiry date keep what was shown before.
+            ' When no row matches, the other shop fields and the expiry date are cleared and only
+            ' the shop number is shown.
             If dt.Rows.Count > 0 Then
                 Dim row As DataRow = dt.Rows(0)
                 Me.txtHouseNo.Text = row.Item("HNo")
@@ -142,6 +148,9 @@ Public Class frm_CompanyAndEmployee
                     dtpWorkTimeEnd.Value = NullDate
                 End If
                 Me.RefreshLatestFee(row.Item("ID"))
+            Else
+                Me.ClearHouse()
+                Me.txtHouseNo.Text = DepCtr.SelectedNode.Text
             End If
             ' Lets the shop fields repaint before the two grids load.
             Application.DoEvents()
@@ -270,6 +279,7 @@ Public Class frm_CompanyAndEmployee
         txtHouseUsername.Text = String.Empty
         txtHousePhone.Text = String.Empty
         txtHouseStyle.Text = String.Empty
+        txtHouseJFDate.Text = String.Empty
         txtHouseLife.Text = String.Empty
         txtHouseFullname.Text = String.Empty
         txtHouseShortname.Text = String.Empty
@@ -355,7 +365,7 @@ Public Class frm_CompanyAndEmployee
             ' Rows are deleted one at a time. An exception stops the loop, leaves earlier
             ' deletions in place and skips the reload.
             For Each Row As DataGridViewRow In Me.dgvOwner.SelectedRows
-                DBStore.DeleteOwner(Row.Cells("UserID").Value, Row.Cells("UserName").Value, Para.TypeOfPerson.House)
+                DBStore.DeleteOwner(Row.Cells("UserID").Value, Row.Cells("UserName").Value, Para.TypeOfPerson.Company)
             Next
             LoadOwner()
         Catch ex As Exception
@@ -428,7 +438,7 @@ Public Class frm_CompanyAndEmployee
         If MessageBox.Show("是否删除选定的车辆?", btnDeleteCar.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then Return
         Try
             For Each Row As DataGridViewRow In Me.dgvCar.SelectedRows
-                DBStore.DeleteOwner(Row.Cells("CarUserID").Value, Row.Cells("CarUserName").Value, Para.TypeOfPerson.HouseCar)
+                DBStore.DeleteOwner(Row.Cells("CarUserID").Value, Row.Cells("CarUserName").Value, Para.TypeOfPerson.CompanyCar)
             Next
             LoadCar()
         Catch ex As Exception
