@@ -66,10 +66,11 @@ Partial Public Class frm_ControlCenter_AutoDownloadLogSetting
 
     Private Sub btn_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_OK.Click
         Try
+            ' CInt throws on non-numeric text. Nothing has then been written, and the dialog
+            ' stays open.
+            Dim intervalValue As Integer = CInt(ctr.Interval)
             Func.WriteConfig("AutoDownloadOldestNonRetrievedLogs/IsEnabled", IIf(ctr.IsEnabled, "1", "0"))
-            ' CInt throws on non-numeric text. IsEnabled has then been written but the rest has
-            ' not, and the dialog stays open.
-            Func.WriteConfig("AutoDownloadOldestNonRetrievedLogs/Interval", CInt(ctr.Interval))
+            Func.WriteConfig("AutoDownloadOldestNonRetrievedLogs/Interval", intervalValue)
             Func.WriteConfig("AutoDownloadOldestNonRetrievedLogs/IsFromSelectedTerminal", IIf(ctr.IsFromSelectedTerminal, "1", "0"))
             Func.WriteConfigChildrenValue(ctr.ValueCollection, "AutoDownloadOldestNonRetrievedLogs/TerminalList")
 
