@@ -237,7 +237,7 @@ Public Class frm_DatabaseConnection
 
     ''' <summary>
     ''' Without Read the whole wizard is disabled. Read without WriteDatabase still allows browsing
-    ''' and testing, but not btn_OK.
+    ''' and testing, but not btn_OK or btnCreateDatabase.
     ''' </summary>
     Public Sub SetRight(ByVal Smc As AppAccession) Implements IForm.SetRight
         With Smc
@@ -248,6 +248,7 @@ Public Class frm_DatabaseConnection
             End If
             If Not .WriteDatabase Then
                 btn_OK.Enabled = False
+                btnCreateDatabase.Enabled = False
             End If
         End With
     End Sub
@@ -268,7 +269,7 @@ Public Class frm_DatabaseConnection
             Else
                 Dim Account As String = txt_Account.Text
                 Dim Password As String = txt_Password.Text
-                ConnectionString = "Password=""" & Password & """;Persist Security Info=True;User ID=" & Account & ";Initial Catalog=" & DatabaseName & ";Data Source=" & ServiceName
+                ConnectionString = "Password=""" & Password.Replace("""", """""") & """;Persist Security Info=True;User ID=""" & Account.Replace("""", """""") & """;Initial Catalog=" & DatabaseName & ";Data Source=" & ServiceName
             End If
             Dim con As New SqlClient.SqlConnection(ConnectionString)
             Try
@@ -287,6 +288,7 @@ Public Class frm_DatabaseConnection
             ' they are.
             If table.Rows.Count >= 1 Then
                 ConnectionString = Replace(ConnectionString, "Initial Catalog=" & DatabaseName, "Initial Catalog=" & txt_DatabaseName.Text)
+                con.Dispose()
                 btn_OK_Click(sender, e)
                 Exit Sub
             End If
