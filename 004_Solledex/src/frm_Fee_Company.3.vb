@@ -48,12 +48,19 @@ Partial Public Class frm_Fee_Company
         If datatable.Rows.Count > 0 Then
             edtscchaobiaoDate.Text = datatable.Rows(0).Item("chaobiaoDate").ToString()
             edtscFeeValue.Text = datatable.Rows(0).Item("FeeValue").ToString()
+        Else
+            edtscchaobiaoDate.Text = String.Empty
+            edtscFeeValue.Text = String.Empty
         End If
         Dim datatable2 As DataTable = Pool.DBCommon.GetDatatable("select top 1 * from DetailFeeOwnerPower where HouseID=" & HouseID & " and flag=0 order by AddDate DESC")
         If datatable2.Rows.Count > 0 Then
             edtscchaobiaoDatePower.Text = datatable2.Rows(0).Item("chaobiaoDate").ToString()
             edtscFeeValuePower.Text = datatable2.Rows(0).Item("FeeValue").ToString()
             edtscFeeValueGuPower.Text = datatable2.Rows(0).Item("FeeValueGu").ToString()
+        Else
+            edtscchaobiaoDatePower.Text = String.Empty
+            edtscFeeValuePower.Text = String.Empty
+            edtscFeeValueGuPower.Text = String.Empty
         End If
         RefreshLatestFeeWater()
         RefreshLatestFeePower()
@@ -508,6 +515,8 @@ Partial Public Class frm_Fee_Company
             edtscFeeValue.Text = "0"
 
         End If
+        Dim parsed As Double
+        If Not Double.TryParse(edtFeeValue.Text, parsed) OrElse Not Double.TryParse(edtscFeeValue.Text, parsed) OrElse Not Double.TryParse(edtAmount.Text, parsed) Then Exit Sub
         If Double.Parse(edtFeeValue.Text) < Double.Parse(edtscFeeValue.Text) Then
             ' A reading lower than the previous one is taken as a meter that rolled over at 10000.
             ' For example, a previous reading of 9950 and a current reading of 30 give 30 + 10000
@@ -524,6 +533,10 @@ Partial Public Class frm_Fee_Company
     End Sub
 
     Private Sub btn_feeWater_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feeWater.Click
+        If HouseID <= 0 Then
+            MessageBox.Show("请先选择物业")
+            Exit Sub
+        End If
         ' The confirmation is asked before the fields are checked for empty values.
         If MessageBox.Show("请确认输入的数据是否正确，真的开始缴费吗?" & vbCrLf & vbCrLf & CurrentDep, "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then
             Exit Sub
@@ -548,7 +561,7 @@ Partial Public Class frm_Fee_Company
             MsgBox("缴费成功")
         End If
 
-        RefreshLatestFeeWater()
+        RefreshLatestFee()
     End Sub
 
     Private Sub btn_feeWaterUn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feeWaterUn.Click
@@ -573,7 +586,7 @@ Partial Public Class frm_Fee_Company
         ' The success message is shown without checking the result of the batch.
         Pool.DBCommon.ExecuteScalar(sql)
         MsgBox("撤销成功")
-        RefreshLatestFeeWater()
+        RefreshLatestFee()
     End Sub
 
     Private Sub btnPrintWater_Click(sender As Object, e As EventArgs) Handles btnPrintWater.Click
