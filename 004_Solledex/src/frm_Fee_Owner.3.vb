@@ -32,17 +32,24 @@ Partial Public Class frm_Fee_Owner
         '刷新所有信息
         RefreshLog()
         ' Previous readings come from the latest normal water and power rows only. The boxes are
-        ' left as they are when none exists.
+        ' cleared when none exists.
         Dim shuifeidatatable As DataTable = DBCommon.GetDatatable("select top 1 * from DetailFeeOwnerWater where HouseID=" & HouseID & " and flag=0 order by AddDate DESC")
         If shuifeidatatable.Rows.Count > 0 Then
             Me.edtscchaobiaoDate.Text = shuifeidatatable.Rows(0)("chaobiaoDate").ToString
             Me.edtscFeeValue.Text = shuifeidatatable.Rows(0)("FeeValue").ToString
+        Else
+            Me.edtscchaobiaoDate.Text = String.Empty
+            Me.edtscFeeValue.Text = String.Empty
         End If
         Dim DianfeiDataTable As DataTable = DBCommon.GetDatatable("select top 1 * from DetailFeeOwnerPower where HouseID=" & HouseID & " and flag=0 order by AddDate DESC")
         If DianfeiDataTable.Rows.Count > 0 Then
             Me.edtscchaobiaoDatePower.Text = DianfeiDataTable.Rows(0)("chaobiaoDate").ToString
             Me.edtscFeeValuePower.Text = DianfeiDataTable.Rows(0)("FeeValue").ToString
             Me.edtscFeeValueGuPower.Text = DianfeiDataTable.Rows(0)("FeeValueGu").ToString
+        Else
+            Me.edtscchaobiaoDatePower.Text = String.Empty
+            Me.edtscFeeValuePower.Text = String.Empty
+            Me.edtscFeeValueGuPower.Text = String.Empty
         End If
         RefreshLatestFeeWater()
         RefreshLatestFeePower()
@@ -314,10 +321,10 @@ Partial Public Class frm_Fee_Owner
                 Dim DiscountValue As Decimal = txtDiscountValue.Text
                 Select Case cmbDiscountUnit.SelectedIndex
                     Case 0
-                        ' Discount unit 0 means months off. The decimal is converted to whole
-                        ' months with VB rounding, so 3 months with 1 off charges 1.5 × 80 × 2 =
+                        ' Discount unit 0 means months off. Fractional months are kept as
+                        ' given, so 3 months with 1 off charges 1.5 × 80 × 2 =
                         ' 240.
-                        Dim MonthCount2 As Integer = MonthCount - DiscountValue
+                        Dim MonthCount2 As Decimal = MonthCount - DiscountValue
                         val = FeeRatio * HouseSize * MonthCount2
                     Case 1
                         ' Discount unit 1 is a fixed amount off, for example 360 - 50 = 310.
@@ -412,6 +419,8 @@ Partial Public Class frm_Fee_Owner
             btnUnFee.Enabled = False
             btnReadCard.Enabled = False
             btnPrint.Enabled = False
+            btn_feeWater.Enabled = False
+            btn_feeWaterUn.Enabled = False
             Exit Sub
         End If
         If Not Acc.WriteDatabase Then
@@ -419,6 +428,8 @@ Partial Public Class frm_Fee_Owner
             btnFind.Enabled = False
             btnUnFee.Enabled = False
             btnReadCard.Enabled = False
+            btn_feeWater.Enabled = False
+            btn_feeWaterUn.Enabled = False
         End If
         If Not Acc.Print Then
             btnPrint.Enabled = False
@@ -429,9 +440,10 @@ Partial Public Class frm_Fee_Owner
 #Region " ------------- 水费 -------------- "
     Private Sub edtAmount_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles edtFeeValue.TextChanged, edtAmount.TextChanged
         Dim errorflag As Integer = 1
+        Dim parsed As Double
         ' Usage and total are computed only once both the current reading and the unit price are
-        ' filled in.
-        If Not String.IsNullOrEmpty(Me.edtAmount.Text) AndAlso Not String.IsNullOrEmpty(Me.edtFeeValue.Text) Then
+        ' filled in with numbers.
+        If Double.TryParse(Me.edtAmount.Text, parsed) AndAlso Double.TryParse(Me.edtFeeValue.Text, parsed) Then
             errorflag = 0
         End If
         If errorflag = 0 Then
@@ -440,6 +452,7 @@ Partial Public Class frm_Fee_Owner
             If String.IsNullOrEmpty(Me.edtscFeeValue.Text) Then  '没有上次读数的情况，则上次读数为0
                 Me.edtscFeeValue.Text = "0"
             End If
+            If Not Double.TryParse(Me.edtscFeeValue.Text, parsed) Then Exit Sub
             If Double.Parse(Me.edtFeeValue.Text) < Double.Parse(Me.edtscFeeValue.Text) Then
                 ' A current reading below the previous one is taken as the meter rolling over at
                 ' 10000. For example, previous 9950 and current 30 give 30 + 10000 - 9950 = 80.
@@ -454,6 +467,10 @@ Partial Public Class frm_Fee_Owner
         End If
     End Sub
     Private Sub btn_feeWater_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feeWater.Click
+        If Not HouseID > 0 Then
+            MessageBox.Show("请先选择物业")
+            Exit Sub
+        End If
         If MessageBox.Show("请确认输入的数据是否正确，真的开始缴费吗?" & vbNewLine & vbNewLine & CurrentDep, "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then
             Exit Sub
         End If
@@ -486,7 +503,7 @@ Partial Public Class frm_Fee_Owner
         If 1 = DBCommon.ExecuteNonQuery(sql) Then
             MsgBox("缴费成功")
         End If
-        RefreshLatestFeeWater()
+        RefreshLatestFee()
     End Sub
 
     ''' <summary>
@@ -517,7 +534,7 @@ Partial Public Class frm_Fee_Owner
                  " update DetailFeeOwnerWater set flag=1 where id=" & shuifeidatatable.Rows(0)("id").ToString
             DBCommon.ExecuteScalar(sql)
             MsgBox("撤销成功")
-            RefreshLatestFeeWater()
+            RefreshLatestFee()
         End If
     End Sub
 
