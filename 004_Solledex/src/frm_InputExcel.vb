@@ -51,7 +51,7 @@ Public Class frm_InputExcel
 
                         Dim row As XSSFRow = rows.Current
                         Dim dr As DataRow = dt.NewRow()
-                        For i As Integer = 0 To row.LastCellNum - 1
+                        For i As Integer = 0 To Math.Min(row.LastCellNum, dt.Columns.Count) - 1
                             Dim cell As XSSFCell = row.GetCell(i)
                             If cell Is Nothing Then
                                 ' A DataRow stores Nothing as DBNull, which the insert loop turns
@@ -87,7 +87,7 @@ Public Class frm_InputExcel
                     While (rows.MoveNext())
                         Dim row As HSSFRow = rows.Current
                         Dim dr As DataRow = dt.NewRow()
-                        For i As Integer = 0 To row.LastCellNum - 1
+                        For i As Integer = 0 To Math.Min(row.LastCellNum, dt.Columns.Count) - 1
                             Dim cell As HSSFCell = row.GetCell(i)
                             If cell Is Nothing Then
                                 dr(i) = Nothing
@@ -132,10 +132,10 @@ Public Class frm_InputExcel
             If MessageBox.Show(str_msg, "", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes = False Then
                 Exit Sub
             End If
+            Dim dbconn As DbConnection = Nothing
+            Dim dbcomm As DbCommand = Nothing
             Try
 
-                Dim dbconn As DbConnection
-                Dim dbcomm As DbCommand
                 dbconn = DBFactory.CreateConnection
                 dbconn.Open()
                 dbcomm = dbconn.CreateCommand
@@ -205,6 +205,9 @@ Public Class frm_InputExcel
 
             Catch ex As Exception
                 MsgBox("错误：" & ex.Message)
+            Finally
+                If dbcomm IsNot Nothing Then dbcomm.Dispose()
+                If dbconn IsNot Nothing Then dbconn.Dispose()
             End Try
         End If
     End Sub
