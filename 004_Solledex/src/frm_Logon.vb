@@ -20,7 +20,9 @@ Public Class frm_Logon
             Case ControlChars.Cr
                 ' Enter in either box logs on. Nothing is passed as the event args because
                 ' btnLogon_Click never reads them.
-                Me.btnLogon_Click(sender, Nothing)
+                If BtnLogon.Enabled Then
+                    Me.btnLogon_Click(sender, Nothing)
+                End If
             Case Else
         End Select
     End Sub
