@@ -105,6 +105,9 @@ Public Class frm_Monitor_Image
         Else
             AddHandler WelsarexEventCenter.OnRealtimeTransaction, AddressOf AddRealtime
         End If
+        If Not IsNothing(PopTimer) Then
+            AddHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf DisposePopTimer
+        End If
     End Sub
 
     Private Sub Ini()
@@ -177,6 +180,7 @@ Public Class frm_Monitor_Image
                 If IsNumeric(AmountString) Then
                     Return CInt(AmountString)
                 End If
+                Return 10
             End If
         Catch ex As Exception
             Pool.Func.WriteLog("MonitorImage.GetMaxControlAmount", ex.Message)
@@ -365,6 +369,7 @@ Public Class frm_Monitor_Image
                             ' Rows at NewAmount and above are taken off the panel before ReDim
                             ' Preserve drops them from the array.
                             pnl_Main.Controls.Remove(Ctr(n))
+                            Ctr(n).Dispose()
                         Next
                         ReDim Preserve Ctr(NewAmount - 1)   '重新定义数组大小
                         CtrAmount = NewAmount
