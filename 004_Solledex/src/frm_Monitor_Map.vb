@@ -33,6 +33,7 @@ Partial Public Class frm_Monitor_Map : Implements Pool.IForm
     ''' </summary>
     Private ReadOnly MaxTipCount As Integer = 20
     Private DoorTable As New DataTable
+    Private IsReplaying As Boolean = False
     Private Sub frm_Monitor_Map_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         RemoveHandler frm_Monitor_Map_Add.OnRefreshEvent, AddressOf LoadData
         RemoveHandler WelsarexEventCenter.OnRealtimeTransaction, AddressOf HandleInOutEvent
@@ -69,7 +70,7 @@ Partial Public Class frm_Monitor_Map : Implements Pool.IForm
                 MapDoorTable.Columns.Add(newColumn)
             Next
             ' Find in HandleInOutEvent looks doors up by this key. If the same door is placed on
-            ' two maps, Rows.Add in LoadData throws, and the rows after it are not loaded.
+            ' two maps, LoadData keeps only its first placement.
             MapDoorTable.PrimaryKey = New DataColumn() {MapDoorTable.Columns("TerminalID"), MapDoorTable.Columns("DoorIndex")}
             ApplyConfig()
             LoadData()
@@ -130,7 +131,7 @@ Partial Public Class frm_Monitor_Map : Implements Pool.IForm
             Using mapDoortemp As DataTable = Module1.DBStore.LoadMapPoint("")
                 For Each newrow As DataRow In mapDoortemp.Rows
                     For Each currentrow As DataRow In DoorTable.Rows
-                        If newrow("DoorID") = currentrow("DoorID") Then
+                        If newrow("DoorID") = currentrow("DoorID") AndAlso IsNothing(MapDoorTable.Rows.Find(New Object() {currentrow("TerminalID"), currentrow("DoorIndex")})) Then
                             Dim nr As DataRow = MapDoorTable.NewRow
                             nr("MapID") = newrow("MapID")
                             nr("TerminalID") = currentrow("TerminalID")
@@ -158,6 +159,10 @@ Partial Public Class frm_Monitor_Map : Implements Pool.IForm
         If IsNothing(Ea.EntityList) Then Exit Sub
         If Not IsHandleCreated Then Exit Sub
         Try
+            If InvokeRequired Then
+                Me.BeginInvoke(New Action(Of Service.ExecuteArgz)(AddressOf HandleInOutEvent), New Object() {Ea})
+                Exit Sub
+            End If
             For Each Entity As DoorLogEntity In Ea.EntityList
                 ' Only event codes listed in lstActivatedEvent affect the map. All other codes are
                 ' ignored.
@@ -169,7 +174,7 @@ Partial Public Class frm_Monitor_Map : Implements Pool.IForm
                     NewRowMapID = NewRow.Item("MapID")
 
                     '自动弹出地图
-                    If Not (SplitContainer1.Panel1Collapsed) Then
+                    If Not (SplitContainer1.Panel1Collapsed) AndAlso Not IsReplaying Then
                         If blnShowInOutDetail AndAlso lstManualInOutEvent.Contains(Entity.EventAlarmCodeInt32) Then
                             '如果下一个地图与当前地图不同
                             If NewRowMapID <> CurrentMapID Then
@@ -287,7 +292,12 @@ Skip:
     ''' </summary>
     Public Sub InvokeTreenode(ByVal node As TreeNode, ByVal Ea As Service.ExecuteArgz)
         Tree_MapName.SelectedNode = node
-        HandleInOutEvent(Ea)
+        IsReplaying = True
+        Try
+            HandleInOutEvent(Ea)
+        Finally
+            IsReplaying = False
+        End Try
     End Sub
     Private Sub Tree_MapName_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles Tree_MapName.AfterSelect
         Dim selectedNode As TreeNode = Tree_MapName.SelectedNode
