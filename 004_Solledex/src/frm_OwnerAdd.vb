@@ -367,6 +367,10 @@ Public Class frm_OwnerAdd
                 ' Sex is saved from SelectedIndex, so only text equal to one of the items counts.
                 Me.cmbSex.Text = .Sex
                 Me.pic_Image.Image = .Photo
+                If Not IsNothing(.Photo) Then
+                    Me.lbl_NoPhoto.Visible = False
+                    Me.IsPhotoChanged = True
+                End If
             End With
 
         Catch ex As Exception
