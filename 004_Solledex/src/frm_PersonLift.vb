@@ -212,7 +212,7 @@ Public Class frm_PersonLift
             FloorA.CardState = r1.Cells("CardState").Value
             FloorA.PersonalPassword = r1.Cells("PersonalPassword").Value
 
-            Dim Frm As New frm_PersonLift_BatchModify(dt, FloorA)
+            Using Frm As New frm_PersonLift_BatchModify(dt, FloorA)
             ' The dialog is prefilled with the floor access of the first selected person.
             Dim D1 As Byte() = DBStore.GetPersonFloorData(DataGridView1.SelectedRows(0).Cells("UserID").Value)
             Frm.SetValue(D1)
@@ -220,6 +220,7 @@ Public Class frm_PersonLift
                 ' Only the floor panel is refreshed afterwards. The grid rows are not reloaded.
                 MultiPageDatagridviewControl1_SelectionChanged(Nothing, Nothing)
             End If
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
