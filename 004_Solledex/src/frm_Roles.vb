@@ -81,7 +81,7 @@ Public Class frm_Roles
             Dim frm As New frm_Roles_Add
             frm.IsAdd = False
             frm.txt_RoleID.Text = intNo
-            frm.txt_Note.Text = Row.Cells("Note").Value
+            frm.txt_Note.Text = Convert.ToString(Row.Cells("Note").Value)
             frm.txt_Name.Text = Row.Cells("RoleName").Value
             If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 LoadData()
