@@ -100,7 +100,7 @@ Public Class frm_SystemLog
             txt_ClientIP.Text = r.Cells("ClientIP").Value
             txt_Date.Text = r.Cells("LogDate").FormattedValue
             txt_Time.Text = r.Cells("LogTime").FormattedValue
-            txt_Action.Text = r.Cells("Action").Value
+            txt_Action.Text = r.Cells("Operation").Value
             txt_Detail.Text = r.Cells("Detail").Value
         End If
     End Sub
