@@ -129,7 +129,11 @@ Partial Public Class frm_TerminalAndDoor
                 argz.Add(arg)
                 ' The executor dialog sends the single request modally.
                 Dim f = Executor.CreateForm(argz, Nothing, "")
-                f.ShowDialog()
+                Try
+                    f.ShowDialog()
+                Finally
+                    f.Dispose()
+                End Try
             Else
 
                 ' Focus returns to the door index because that is the value the duplicate check
