@@ -411,8 +411,8 @@ Public Class frm_Visitor_Add
         Try
             Dim bib As New BrowseImageBox
             If bib.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' Image.FromFile keeps the file open for as long as the image is in use.
-                Me.picV.Image = Drawing.Image.FromFile(bib.FileName)
+                ' The file is read into memory, so it is not kept open while the image is in use.
+                Me.picV.Image = Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(bib.FileName)))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -442,7 +442,7 @@ Public Class frm_Visitor_Add
         Try
             Dim bib As New BrowseImageBox
             If bib.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Me.picB.Image = Drawing.Image.FromFile(bib.FileName)
+                Me.picB.Image = Drawing.Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(bib.FileName)))
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
