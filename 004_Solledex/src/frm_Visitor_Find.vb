@@ -104,7 +104,8 @@ Public Class frm_Visitor_Find
                 Dim name As String = c.Name
                 ' These keys stay out of the text filter list. Dates are filtered by the range
                 ' pickers instead.
-                If name = "ID" OrElse name = "CredentialTypeString" OrElse name = "CarTypeString" OrElse name = "AddDate" OrElse name = "OutDate" Then
+                If name = "ID" OrElse name = "CredentialTypeString" OrElse name = "CarTypeString" OrElse name = "AddDate" OrElse name = "OutDate" _
+                    OrElse name = "OwnerName" OrElse name = "OwnerPersonalPhone" OrElse name = "OwnerDepartment" Then
                     Continue For
                 End If
                 Dim dr As DataRow = dt.NewRow
