@@ -115,14 +115,18 @@ Public Class frm_Visitor_InOutLog
                     Continue For
                 End If
                 Select Case col.Name
-                    ' ID, the type text columns and the two dates are left out of the field list.
+                    ' ID, the type text columns, the two dates and the visited-person columns are
+                    ' left out of the field list.
                     ' Every Key offered here is placed straight into the query as a Visitor column
                     ' under a LIKE prefix match.
                     Case "ID",
                         "CredentialTypeString",
                         "CarTypeString",
                         "AddDate",
-                        "OutDate"
+                        "OutDate",
+                        "OwnerName",
+                        "OwnerPersonalPhone",
+                        "OwnerDepartment"
                     Case Else
                         dr = dt.NewRow
                         With dr
