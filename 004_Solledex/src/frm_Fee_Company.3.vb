@@ -379,10 +379,9 @@ Partial Public Class frm_Fee_Company
                 Dim DiscountValue As Decimal = Me.txtDiscountValue.Text
                 Select Case cmbDiscountUnit.SelectedIndex
                     Case 0
-                        ' Discount unit 0 means months off. The difference is converted to
-                        ' Integer, so a fractional month is rounded. For example, 3 months less 1
-                        ' gives 2 × 2.5 × 40 = 200.
-                        Dim iDiscount As Integer = iMonth - DiscountValue
+                        ' Discount unit 0 means months off. Fractional months are kept as given.
+                        ' For example, 3 months less 1 gives 2 × 2.5 × 40 = 200.
+                        Dim iDiscount As Decimal = iMonth - DiscountValue
                         Fee = FeeRatio * HouseSize * iDiscount
                     Case 1
                         ' Discount unit 1 means an amount off the full fee.
