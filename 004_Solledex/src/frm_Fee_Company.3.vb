@@ -491,12 +491,24 @@ Partial Public Class frm_Fee_Company
             btnUnFee.Enabled = False
             btnReadCard.Enabled = False
             btnPrint.Enabled = False
+            btn_feeWater.Enabled = False
+            btn_feeWaterUn.Enabled = False
+            btn_feePower.Enabled = False
+            btn_feePowerUn.Enabled = False
+            btn_feeGongtan.Enabled = False
+            btn_feeGongtanUn.Enabled = False
         Else
             If Not Acc.WriteDatabase Then
                 btnFee.Enabled = False
                 btnFind.Enabled = False
                 btnUnFee.Enabled = False
                 btnReadCard.Enabled = False
+                btn_feeWater.Enabled = False
+                btn_feeWaterUn.Enabled = False
+                btn_feePower.Enabled = False
+                btn_feePowerUn.Enabled = False
+                btn_feeGongtan.Enabled = False
+                btn_feeGongtanUn.Enabled = False
             End If
             If Not Acc.Print Then
                 btnPrint.Enabled = False

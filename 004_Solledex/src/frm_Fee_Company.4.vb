@@ -51,6 +51,10 @@ Partial Class frm_Fee_Company
     End Sub
 
     Private Sub btn_feePower_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feePower.Click
+        If HouseID <= 0 Then
+            MessageBox.Show("请先选择物业")
+            Exit Sub
+        End If
         Dim y As Boolean
         Dim _sql As String = Nothing
 
@@ -90,7 +94,7 @@ Partial Class frm_Fee_Company
             MsgBox("缴费成功")
         End If
 
-        RefreshLatestFeePower()
+        RefreshLatestFee()
 
     End Sub
 
@@ -114,7 +118,7 @@ Partial Class frm_Fee_Company
 
         MsgBox("撤销成功")
 
-        RefreshLatestFeePower()
+        RefreshLatestFee()
     End Sub
 
     Private Sub btnPrintPower_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintPower.Click
@@ -152,6 +156,10 @@ Partial Class frm_Fee_Company
     End Sub
 
     Private Sub btn_feeGongtan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feeGongtan.Click
+        If HouseID <= 0 Then
+            MessageBox.Show("请先选择物业")
+            Exit Sub
+        End If
 
         Dim y As Boolean
         Dim _sql As String = Nothing

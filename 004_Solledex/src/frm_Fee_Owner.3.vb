@@ -421,6 +421,10 @@ Partial Public Class frm_Fee_Owner
             btnPrint.Enabled = False
             btn_feeWater.Enabled = False
             btn_feeWaterUn.Enabled = False
+            btn_feePower.Enabled = False
+            btn_feePowerUn.Enabled = False
+            btn_feeGongtan.Enabled = False
+            btn_feeGongtanUn.Enabled = False
             Exit Sub
         End If
         If Not Acc.WriteDatabase Then
@@ -430,6 +434,10 @@ Partial Public Class frm_Fee_Owner
             btnReadCard.Enabled = False
             btn_feeWater.Enabled = False
             btn_feeWaterUn.Enabled = False
+            btn_feePower.Enabled = False
+            btn_feePowerUn.Enabled = False
+            btn_feeGongtan.Enabled = False
+            btn_feeGongtanUn.Enabled = False
         End If
         If Not Acc.Print Then
             btnPrint.Enabled = False

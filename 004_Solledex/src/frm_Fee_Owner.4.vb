@@ -30,6 +30,10 @@ Partial Public Class frm_Fee_Owner
     End Sub
 
     Private Sub btn_feePower_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feePower.Click
+        If Not HouseID > 0 Then
+            MessageBox.Show("请先选择物业")
+            Exit Sub
+        End If
         Dim sql As String
         If MessageBox.Show("请确认输入的数据是否正确，真的开始缴费吗?" + vbCrLf + vbCrLf + CurrentDep, "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then Exit Sub
         If (String.IsNullOrEmpty(edtAmountPower.Text) OrElse String.IsNullOrEmpty(edtFeeValuePower.Text)) And
@@ -48,7 +52,7 @@ Partial Public Class frm_Fee_Owner
         If DBCommon.ExecuteNonQuery(sql) = 1 Then
             MsgBox("缴费成功")
         End If
-        RefreshLatestFeePower()
+        RefreshLatestFee()
     End Sub
 
     Private Sub btn_feePowerUn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feePowerUn.Click
@@ -65,7 +69,7 @@ Partial Public Class frm_Fee_Owner
 
         DBCommon.ExecuteScalar(sql)
         MsgBox("撤销成功")
-        RefreshLatestFeePower()
+        RefreshLatestFee()
     End Sub
 
     Private Sub btnPrintPower_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintPower.Click
@@ -88,6 +92,10 @@ Partial Public Class frm_Fee_Owner
     End Sub
 
     Private Sub btn_feeGongtan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feeGongtan.Click
+        If Not HouseID > 0 Then
+            MessageBox.Show("请先选择物业")
+            Exit Sub
+        End If
         Dim sql As String
         If MessageBox.Show("请确认输入的数据是否正确，真的开始缴费吗?" + vbCrLf + vbCrLf + CurrentDep, "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then Exit Sub
         If edtfcIndate.Value.Date >= edtfcoutdate.Value.Date Then MsgBox("起缴日期不能大于等于截至日期") : Exit Sub
