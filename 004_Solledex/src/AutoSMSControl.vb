@@ -241,7 +241,7 @@ Partial Public Class AutoSMSControl
 
                 s = "select *,DepartmentCar.Department as DepartmentName from CarPlace " & _
                             " left join DepartmentCar ON DepartmentCar.Did=CarPlace.Department" & _
-                        " where CarPlace.ID not IN(select distinct HouseID from tmpDetailFeeStaticCar where ExpireDate>'" & dtSql & "') AND CarPlace.ID NOT IN(select distinct PersonID from tmpCarSMSLog SMSLog inner join tmpDetailFeeStaticCar DetailFeeStaticCar ON SMSLog.PersonID=DetailFeeStaticCar.HouseID where SMSLog.AddDate>='" & sComp & "' AND SMSLog.AddDate>DetailFeeStaticCar.ExpireDate AND IsSuccess=1 AND LogType=" & CInt(myT) & " AND SMSLog.DepType=2 union select distinct PersonID from tmpCarSMSLog SMSLog where PersonID NOT IN(select distinct HouseID from DetailFeeStaticCar) AND SMSLog.AddDate>='" & sComp & "' AND IsSuccess=1 AND LogType=" & CInt(myT) & " AND SMSLog.DepType=2)"
+                        " where CarPlace.ID not IN(select distinct HouseID from tmpDetailFeeStaticCar where ExpireDate>'" & dtSql & "') AND CarPlace.ID NOT IN(select distinct PersonID from tmpCarSMSLog SMSLog inner join tmpDetailFeeStaticCar DetailFeeStaticCar ON SMSLog.PersonID=DetailFeeStaticCar.HouseID where SMSLog.AddDate>='" & sComp & "' AND SMSLog.AddDate>DetailFeeStaticCar.ExpireDate AND IsSuccess=1 AND LogType=" & CInt(myT) & " AND SMSLog.DepType=2 union select distinct PersonID from tmpCarSMSLog SMSLog where PersonID NOT IN(select distinct HouseID from tmpDetailFeeStaticCar) AND SMSLog.AddDate>='" & sComp & "' AND IsSuccess=1 AND LogType=" & CInt(myT) & " AND SMSLog.DepType=2)"
             End If
 
             Dim tblCar As DataTable = Pool.DBCommon.GetDatatable(s)
