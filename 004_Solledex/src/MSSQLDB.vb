@@ -144,7 +144,7 @@ Partial Friend Class MSSQLDB
         para.DbType = DbType.String
         comm.Parameters.Add(para)
         Try
-            comm.CommandText = "update DepartmentCar set Department=Replace([Department],@OldDep,@NewDep)   where Department like @OldDep + '%'"
+            comm.CommandText = "update DepartmentCar set Department=@NewDep + SUBSTRING([Department],LEN(@OldDep)+1,LEN([Department]))   where (Department=@OldDep OR LEFT(Department,LEN(@OldDep)+1)=@OldDep + '\')"
             comm.ExecuteNonQuery()
             tran.Commit()
             WriteLog("修改商铺名称", "原:" & OldDep & ",新:" & En.Department)
@@ -165,9 +165,9 @@ Partial Friend Class MSSQLDB
         Return cmt
     End Function
     Public Sub DeleteOwnerDepartment(ByVal En As CommonDepartment) Implements Solledex.iDBStore.DeleteOwnerDepartment
-        ExecuteWithParameters("delete from Persons where DepType IN(0,1) AND Department IN(select Did from DepartmentHouse where Flag=0 and Department like @Dep + '%') " & _
-            "delete from House where DepType=0 AND Department IN(select Did from DepartmentHouse where Flag=0 and Department like @Dep + '%') " & _
-            "delete from DepartmentHouse where Flag=0 and Department like @Dep + '%'", False, "@Dep", En.Department)
+        ExecuteWithParameters("delete from Persons where DepType IN(0,1) AND Department IN(select Did from DepartmentHouse where Flag=0 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')) " & _
+            "delete from House where DepType=0 AND Department IN(select Did from DepartmentHouse where Flag=0 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')) " & _
+            "delete from DepartmentHouse where Flag=0 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')", False, "@Dep", En.Department)
         WriteLog("删除住宅", En.Department)
     End Sub
     Public Function LoadOwnerDepartment() As DataTable Implements Solledex.iDBStore.LoadOwnerDepartment
@@ -184,9 +184,9 @@ Partial Friend Class MSSQLDB
         Return cmt
     End Function
     Public Sub DeleteDevicesDepartment(ByVal En As CommonDepartment) Implements Solledex.iDBStore.DeleteDevicesDepartment
-        ExecuteWithParameters("delete from DevicesWB where DeviceID IN(select ID from Devices where Department IN(select Did from DepartmentHouse where Flag=2 and Department like @Dep + '%')) " & _
-            "delete from Devices where Department IN(select Did from DepartmentHouse where Flag=2 and Department like @Dep + '%') " & _
-            "delete from DepartmentHouse where Flag=2 and Department like @Dep + '%'", False, "@Dep", En.Department)
+        ExecuteWithParameters("delete from DevicesWB where DeviceID IN(select ID from Devices where Department IN(select Did from DepartmentHouse where Flag=2 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\'))) " & _
+            "delete from Devices where Department IN(select Did from DepartmentHouse where Flag=2 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')) " & _
+            "delete from DepartmentHouse where Flag=2 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')", False, "@Dep", En.Department)
         WriteLog("删除物品设施", En.Department)
     End Sub
     Public Function LoadDevicesDepartment() As DataTable Implements Solledex.iDBStore.LoadDevicesDepartment
@@ -207,9 +207,9 @@ Partial Friend Class MSSQLDB
         Return cmt
     End Function
     Public Sub DeleteGuanggaoDepartment(ByVal En As CommonDepartment) Implements Solledex.iDBStore.DeleteGuanggaoDepartment
-        ExecuteWithParameters("delete from GuanggaoWB where GuanggaoID IN(select ID from Guanggao where Department IN(select Did from DepartmentHouse where Flag=3 and Department like @Dep + '%')) " & _
-            "delete from Guanggao where Department IN(select Did from DepartmentHouse where Flag=3 and Department like @Dep + '%') " & _
-            "delete from DepartmentHouse where Flag=3 and Department like @Dep + '%'", False, "@Dep", En.Department)
+        ExecuteWithParameters("delete from GuanggaoWB where GuanggaoID IN(select ID from Guanggao where Department IN(select Did from DepartmentHouse where Flag=3 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\'))) " & _
+            "delete from Guanggao where Department IN(select Did from DepartmentHouse where Flag=3 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')) " & _
+            "delete from DepartmentHouse where Flag=3 and (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')", False, "@Dep", En.Department)
         WriteLog("删除广告位", En.Department)
     End Sub
     Public Function LoadGuanggaoDepartment() As DataTable Implements Solledex.iDBStore.LoadGuanggaoDepartment
@@ -230,7 +230,7 @@ Partial Friend Class MSSQLDB
             "@Dep", En.Department, "@DType", CInt(En.DType), "@Did", En.Department & Now.ToString, "@Flag", Flag).ToString
     End Function
     Private Sub UpdateHouseDepartment(ByVal En As CommonDepartment, ByVal OldDep As String, ByVal Flag As Integer)
-        ExecuteWithParameters("update DepartmentHouse set Department=Replace([Department],@OldDep,@NewDep)   where Flag=@Flag and Department like @OldDep + '%'", False, _
+        ExecuteWithParameters("update DepartmentHouse set Department=@NewDep + SUBSTRING([Department],LEN(@OldDep)+1,LEN([Department]))   where Flag=@Flag and (Department=@OldDep OR LEFT(Department,LEN(@OldDep)+1)=@OldDep + '\')", False, _
             "@OldDep", OldDep, "@NewDep", En.Department, "@Flag", Flag)
     End Sub
     ''' <summary>
@@ -268,8 +268,8 @@ Partial Friend Class MSSQLDB
         comm.Parameters.Add(para)
         Try
             Dim commtext As String
-            commtext = "delete from Terminal where Department In(select Did from DepartmentTerminal where Department like @Dep + '%') " & _
-                "delete from DepartmentTerminal where  Department like @Dep + '%'"
+            commtext = "delete from Terminal where Department In(select Did from DepartmentTerminal where (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')) " & _
+                "delete from DepartmentTerminal where  (Department=@Dep OR LEFT(Department,LEN(@Dep)+1)=@Dep + '\')"
             comm.CommandText = commtext
             comm.ExecuteNonQuery()
             tran.Commit()
@@ -322,7 +322,7 @@ Partial Friend Class MSSQLDB
         para.DbType = DbType.String
         comm.Parameters.Add(para)
         Try
-            comm.CommandText = "update DepartmentTerminal set Department=Replace([Department],@OldDep,@NewDep)   where Department like @OldDep + '%'"
+            comm.CommandText = "update DepartmentTerminal set Department=@NewDep + SUBSTRING([Department],LEN(@OldDep)+1,LEN([Department]))   where (Department=@OldDep OR LEFT(Department,LEN(@OldDep)+1)=@OldDep + '\')"
             comm.ExecuteNonQuery()
             tran.Commit()
             WriteLog("修改终端机节点名称", "原:" & OldDep & ",新:" & En.Department)
