@@ -6,7 +6,7 @@ Imports Pool
 Public Class frm_HouseAndOwner
     Implements IForm
     Private CanDB As Boolean = True '数据库可操作状态
-    Private CanTerminal As Boolean = False '终端可控制状态
+    Private CanTerminal As Boolean = True '终端可控制状态
     Private DepCtr As DepartmentTreeControl = Nothing
     ''' <summary>
     ''' CurrentDep is the department path shown in dialogs. CurrentDid is the id used in filters and
