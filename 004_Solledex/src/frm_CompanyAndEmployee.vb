@@ -509,11 +509,13 @@ Public Class frm_CompanyAndEmployee
         Dim frm As New frm_Ratio
         frm.ShowDialog()
         ' Rebinding after the dialog picks up fee plans added or edited there, whatever the dialog
-        ' returned. It also resets the combo's selection.
+        ' returned. The shop's plan stays selected.
+        Dim fr As Object = Me.cmbHouseFeeRatio.SelectedValue
         Dim dt As DataTable = DBStore.LoadFeeRatioCompany
         Me.cmbHouseFeeRatio.DisplayMember = "Note"
         Me.cmbHouseFeeRatio.ValueMember = "FID"
         Me.cmbHouseFeeRatio.DataSource = dt
+        If fr Is Nothing Then Me.cmbHouseFeeRatio.SelectedIndex = -1 Else Me.cmbHouseFeeRatio.SelectedValue = fr
     End Sub
 
     Private Sub btn_inputSP_Click(sender As Object, e As EventArgs) Handles btn_inputSP.Click

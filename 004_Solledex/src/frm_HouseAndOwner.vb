@@ -414,10 +414,12 @@ Public Class frm_HouseAndOwner
     Private Sub btnFeilv_Click(sender As Object, e As EventArgs) Handles btnFeilv.Click
         Dim frm As New frm_Ratio
         frm.ShowDialog()
+        Dim fr As Object = Me.cmbHouseFeeRatio.SelectedValue
         Dim dt As DataTable = DBStore.LoadFeeRatioHouse
         Me.cmbHouseFeeRatio.DisplayMember = "Note"
         Me.cmbHouseFeeRatio.ValueMember = "FID"
         Me.cmbHouseFeeRatio.DataSource = dt
+        If fr Is Nothing Then Me.cmbHouseFeeRatio.SelectedIndex = -1 Else Me.cmbHouseFeeRatio.SelectedValue = fr
     End Sub
 
     Private Sub btn_inputZZ_Click(sender As Object, e As EventArgs) Handles btn_inputZZ.Click
