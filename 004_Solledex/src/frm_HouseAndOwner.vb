@@ -62,6 +62,12 @@ Public Class frm_HouseAndOwner
         End If
         Dim Level As Para.DepartmentLevel = DepCtr.SelectedNodeLevel
         If Level = Para.DepartmentLevel.Top Then '顶级节点，无数据
+            Me.ClearHouse()
+            Me.dgvCar.DataSource = Nothing
+            Me.dgvOwner.DataSource = Nothing
+            Me.MenuCar.Enabled = False
+            Me.MenuOwner.Enabled = False
+            Me.btnSaveHouse.Enabled = False
             Me.btnAddCar.Enabled = False
             Me.btnAddUser.Enabled = False
             Me.btnAddHouse.Enabled = False
@@ -105,6 +111,9 @@ Public Class frm_HouseAndOwner
                 Me.txtEmail.Text = row.Item("Email")
                 Me.txtNote.Text = row.Item("Note")
                 Me.RefreshLatestFee(row.Item("ID"))
+            Else
+                Me.ClearHouse()
+                Me.txtHouseNo.Text = DepCtr.SelectedNode.Text
             End If
             Application.DoEvents()
             Me.LoadOwner()
