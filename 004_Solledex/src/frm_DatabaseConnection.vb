@@ -152,7 +152,7 @@ Public Class frm_DatabaseConnection
                     ' database exists.
                     ConnectionString = "Integrated Security=SSPI;Persist Security Info=False;User ID=sa;Initial Catalog=master;Data Source=" & txt_ServerName.Text.Trim()
                 Else
-                    ConnectionString = "Password=""" & txt_Password.Text.Trim & """;Persist Security Info=True;User ID=" & txt_Account.Text.Trim & ";Initial Catalog=master;Data Source=" & txt_ServerName.Text.Trim()
+                    ConnectionString = "Password=""" & txt_Password.Text.Trim.Replace("""", """""") & """;Persist Security Info=True;User ID=""" & txt_Account.Text.Trim.Replace("""", """""") & """;Initial Catalog=master;Data Source=" & txt_ServerName.Text.Trim()
                 End If
         End Select
         Try
