@@ -517,7 +517,7 @@ Partial Class MSSQLDB
                 t.TerminalID = CInt(dr("TerminalID"))
                 t.TerminalName = CStr(dr("TerminalName"))
                 t.Department = CStr(dr("Department"))
-                t.Note = CStr(dr("Note"))
+                t.Note = dr("Note").ToString
                 dr = Nothing
                 Return t
             End If

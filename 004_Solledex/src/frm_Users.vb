@@ -62,7 +62,7 @@ Public Class frm_Users
 
             frm.IsAdd = False '设置为修改
             frm.txt_UserName.Text = cls.Cells("UserName").Value
-            frm.txt_Note.Text = cls.Cells("Note").Value
+            frm.txt_Note.Text = Convert.ToString(cls.Cells("Note").Value)
             frm.txt_Password.Text = Encrypt.DeEncryptString(cls.Cells("Password").Value)
             frm.txt_PasswordConfirm.Text = frm.txt_Password.Text
             frm.txt_NickName.Text = cls.Cells("NickName").Value
