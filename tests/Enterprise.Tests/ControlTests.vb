@@ -15,6 +15,9 @@ Public Class ControlTests
     Public Sub DepartmentTree_LoadsTheStoresDepartments_AddsAChild_RenamesIt()
         DBStore.AddCarDepartment(New CommonDepartment With {.Department = "东区车库"})
         DBStore.AddCarDepartment(New CommonDepartment With {.Department = "东区车库\地下一层"})
+        ' Siblings whose names begin with the names of the floors renamed and deleted below.
+        DBStore.AddCarDepartment(New CommonDepartment With {.Department = "东区车库\地下一层东"})
+        DBStore.AddCarDepartment(New CommonDepartment With {.Department = "东区车库\地下一层东区"})
         Using Main As Form = Gate.AddForm(New frm_CarPlace), D As New Dialogs()
             Dim Tree As TreeView = Find(Of TreeView)(Main, "TreeView1")
             Dim Area As TreeNode = Tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "东区车库")
@@ -35,10 +38,15 @@ Public Class ControlTests
             D.Input("负一层")
             Tree.ContextMenuStrip.Items("mnuRename").PerformClick()
             Assert.Equal("负一层", Floor.Text)
+
+            Tree.SelectedNode = Area.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "地下一层东")
+            Tree.ContextMenuStrip.Items("mnuDelete").PerformClick()
         End Using
         Dim Paths As List(Of String) = DBStore.LoadCarDepartment().Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Department"))).ToList()
         Assert.Contains("东区车库\负一层\B-001", Paths)
         Assert.DoesNotContain("东区车库\地下一层", Paths)
+        Assert.DoesNotContain("东区车库\地下一层东", Paths)
+        Assert.Contains("东区车库\地下一层东区", Paths)
     End Sub
 
     <Fact>

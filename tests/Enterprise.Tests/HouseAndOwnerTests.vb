@@ -69,6 +69,14 @@ Public Class HouseAndOwnerTests
             Assert.Equal("王五", Find(Of DataGridView)(Main, "dgvOwner").Rows.Cast(Of DataGridViewRow).Single().Cells("UserName").Value)
             Dim Car As DataGridViewRow = Find(Of DataGridView)(Main, "dgvCar").Rows.Cast(Of DataGridViewRow).Single()
             Assert.Equal({"苏A9102", "电动车", "902"}, {Car.Cells("CarNo").Value, Car.Cells("CarStyleString").Value, Car.Cells("carFeeRatiobz").Value.ToString})
+            ' Opened to modify, the person dialog may upload: the administrator may operate terminals.
+            Dim CanUpload As Boolean
+            D.Answer(Of frm_OwnerAdd)(Sub(F)
+                                       CanUpload = Find(Of Button)(F, "btnUpload").Enabled
+                                       F.Close()
+                                   End Sub)
+            Find(Of TabPage)(Main, "TabOwner").ContextMenuStrip.Items("btnModifyUser").PerformClick()
+            Assert.True(CanUpload)
 
             ' Back on the house, its saved fields show again.
             Tree.SelectedNode = Yard
