@@ -182,6 +182,9 @@ Public Class TaldaLiaTests
         Assert.Equal({300, 2, 3}, {BF.LockReleaseTime, BF.CardOnlyTimeZoneIndex, BF.CardOnlyTimeZoneIndex_Out})
         Reply(Of ExecuteResultEntity)(New BF50RelayControlNo2No3Request(1) With {.DoorList = New List(Of Define.DoorNo) From {Define.DoorNo.Door01}, .Action = Define.EnabledDisabledType.Enabled})
         Reply(Of ExecuteResultEntity)(New PulseOpenDoorRequest(1, Define.DoorNo.Door01))
+        ' A door listed twice opens that door, not the next one (the stand-in logs each door it opens)
+        Reply(Of ExecuteResultEntity)(New PulseOpenDoorRequest(1, New List(Of Define.DoorNo) From {Define.DoorNo.Door01, Define.DoorNo.Door01}))
+        Assert.Equal(Define.DoorNo.Door01, CType(ListOf(New CommonRequest(1, Define.CommandType.RetrievingAllEntryExitLog)).Last, DoorLogEntity).DoorNo)
         Dim Sensors As DoorSensorStatusEntity = Common(Of DoorSensorStatusEntity)(Define.CommandType.GetDoorSensorStatus)
         Assert.Equal({2, 0}, {CInt(Sensors.Door02), CInt(Sensors.Door03)}) ' model 0 has doors 1 and 2
         Assert.Equal(1, CInt(Common(Of BF50BF20StatusEntity)(Define.CommandType.GetBF50BF20Status).Door01))
