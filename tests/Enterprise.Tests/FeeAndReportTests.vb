@@ -105,10 +105,13 @@ Public Class FeeAndReportTests
                 Click(Main, "btn_feeWater")
                 Assert.Equal("缴费成功", B.Messages.Last)
             End Using
+            ' The next bill is measured from the reading just paid; once undone, from none.
+            Assert.Equal("30", Find(Of TextBox)(Main, "edtscFeeValue").Text)
             Using B As New Dialogs(Yes, OK)
                 Click(Main, "btn_feeWaterUn")
                 Assert.Equal("撤销成功", B.Messages.Last)
             End Using
+            Assert.Equal("", Find(Of TextBox)(Main, "edtscFeeValue").Text)
             Assert.Equal({"撤销记录", "已撤销"}, Cells(Main, "状态", "dgv_waterlist"))
             Assert.Equal({"-75.00", "75.00"}, Cells(Main, "缴费总额", "dgv_waterlist"))
         End Using
@@ -341,6 +344,13 @@ Public Class FeeAndReportTests
                          New With {.Frm = CType(New frm_SystemLog, Form), .Tag = 719, .Column = "Detail", .Value = "冯四"}}
             Using Rep As Form = Report(Log.Frm, Log.Tag)
                 Assert.Equal(Log.Value, Cells(Rep, Log.Column)(0))
+                If TypeOf Log.Frm Is frm_SystemLog Then
+                    ' With the details shown, the selected row's operation fills them.
+                    Find(Of ToolStrip)(Rep, "ToolStrip1").Items("btn_ShowDetail").PerformClick()
+                    Find(Of DataGridView)(Rep, "DataGridView1").ClearSelection()
+                    Find(Of DataGridView)(Rep, "DataGridView1").Rows(0).Selected = True
+                    Assert.Equal("日志报表", Find(Of TextBox)(Rep, "txt_Action").Text)
+                End If
             End Using
         Next
     End Sub
