@@ -284,7 +284,8 @@ Public Class SettingsTests
 
     ' Job 76 (AutoSMSControl(Email), one of MainForm's background jobs): at the minute set in frm_Email the
     ' owing check mails the notice to a house whose fee has run out, and logs it, though 邮件通知 mailed a
-    ' house whose Did is that house's ID just before (2-201 in department 2, then 2-202 with House.ID 2).
+    ' house whose Did is that house's ID just before (2-201 in department 2, then 2-202 with House.ID 2);
+    ' at the next set minute, with no house owing, a car place owing is mailed.
     <Fact>
     Public Sub Job76_AutoEmail_OwingNoticeMailedAtTheSetMinute()
         Dim HouseID As ULong = AddHouse(Solledex.Para.TypeOfDepartment.Owner, "欠费小区", "9-901")
@@ -310,6 +311,13 @@ Public Class SettingsTests
             Host.Show()
             Try
                 Assert.True(WaitUntil(AddressOf BatchSent, 100))
+                ' Every house told, none owes: a car place with no fee paid is still mailed at the next set minute.
+                For Each Row As DataRow In DBCommon.GetDatatable("select ID from House").Rows
+                    DBStore.WriteEmailLog(New SMSLog With {.PersonID = CULng(Row("ID")), .IsSuccess = True})
+                Next
+                DBStore.AddCarPlace(New CarPlace With {.PlaceNo = "P-76", .CarUserEmail = "car@example.com"})
+                SaveMailSetting(Port, Sub(F) Find(Of DateTimePicker)(F, "dtpZQ1").Value = Now.AddMinutes(1))
+                Assert.True(WaitUntil(AddressOf BatchSent, 100))
             Finally
                 SaveMailSetting(Port) ' off: the control stops its timers
             End Try
@@ -317,6 +325,7 @@ Public Class SettingsTests
         Dim Mail As String() = Mails.Single(Function(m) m(0).Contains("To: owing@example.com"))
         Assert.Equal("物业费已到期", Text.Encoding.UTF8.GetString(Convert.FromBase64String(Mail(1))))
         Assert.Equal("自动欠费发送", DBCommon.ExecuteScalar("select SendReason from SMSLog where LogType=1 and IsSuccess=1 and DepType=0 and PersonID=" & HouseID))
+        Assert.Single(Mails, Function(m) m(0).Contains("To: car@example.com"))
     End Sub
 
     ' Job 75 (AutoSMSControl(SMS)): a terminal's real-time log of an event chosen in frm_SMS sends the
