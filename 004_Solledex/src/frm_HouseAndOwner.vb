@@ -6,7 +6,7 @@ Imports Pool
 Public Class frm_HouseAndOwner
     Implements IForm
     Private CanDB As Boolean = True '数据库可操作状态
-    Private CanTerminal As Boolean = False '终端可控制状态
+    Private CanTerminal As Boolean = True '终端可控制状态
     Private DepCtr As DepartmentTreeControl = Nothing
     ''' <summary>
     ''' CurrentDep is the department path shown in dialogs. CurrentDid is the id used in filters and
@@ -62,6 +62,12 @@ Public Class frm_HouseAndOwner
         End If
         Dim Level As Para.DepartmentLevel = DepCtr.SelectedNodeLevel
         If Level = Para.DepartmentLevel.Top Then '顶级节点，无数据
+            Me.ClearHouse()
+            Me.dgvCar.DataSource = Nothing
+            Me.dgvOwner.DataSource = Nothing
+            Me.MenuCar.Enabled = False
+            Me.MenuOwner.Enabled = False
+            Me.btnSaveHouse.Enabled = False
             Me.btnAddCar.Enabled = False
             Me.btnAddUser.Enabled = False
             Me.btnAddHouse.Enabled = False
@@ -105,6 +111,9 @@ Public Class frm_HouseAndOwner
                 Me.txtEmail.Text = row.Item("Email")
                 Me.txtNote.Text = row.Item("Note")
                 Me.RefreshLatestFee(row.Item("ID"))
+            Else
+                Me.ClearHouse()
+                Me.txtHouseNo.Text = DepCtr.SelectedNode.Text
             End If
             Application.DoEvents()
             Me.LoadOwner()
@@ -414,10 +423,12 @@ Public Class frm_HouseAndOwner
     Private Sub btnFeilv_Click(sender As Object, e As EventArgs) Handles btnFeilv.Click
         Dim frm As New frm_Ratio
         frm.ShowDialog()
+        Dim fr As Object = Me.cmbHouseFeeRatio.SelectedValue
         Dim dt As DataTable = DBStore.LoadFeeRatioHouse
         Me.cmbHouseFeeRatio.DisplayMember = "Note"
         Me.cmbHouseFeeRatio.ValueMember = "FID"
         Me.cmbHouseFeeRatio.DataSource = dt
+        If fr Is Nothing Then Me.cmbHouseFeeRatio.SelectedIndex = -1 Else Me.cmbHouseFeeRatio.SelectedValue = fr
     End Sub
 
     Private Sub btn_inputZZ_Click(sender As Object, e As EventArgs) Handles btn_inputZZ.Click
