@@ -132,7 +132,7 @@ Public Class SqlServerTests
         End Using
     End Sub
 
-    ' MSSQLDB.3.vb AddTerminal; MSSQLDB.vb LoadTerminalDepartmentByDoorType with DoorT 1 ("DoorType=1order by");
+    ' MSSQLDB.OwnerAndTerminal.vb AddTerminal; MSSQLDB.vb LoadTerminalDepartmentByDoorType with DoorT 1 ("DoorType=1order by");
     ' MSSQLDB.vb UpdateCompanyDepartment and DeleteCompanyDepartment (Replace, like @OldDep + '%').
     <Fact>
     Public Sub NLiterals_BracketedAndDboNames_PlusConcatenation_GluedTokens()
@@ -151,7 +151,7 @@ Public Class SqlServerTests
         End Using
     End Sub
 
-    ' MSSQLDB.4.vb DeleteOwnerLatestFee (DECLARE, SELECT TOP 1 @ID=, INSERT ... SELECT TOP 1, UPDATE in one batch),
+    ' MSSQLDB.FloorAccessionAndFees.vb DeleteOwnerLatestFee (DECLARE, SELECT TOP 1 @ID=, INSERT ... SELECT TOP 1, UPDATE in one batch),
     ' DeleteTempCarLatestFee (SET @ID=) and the fee pager's second page (TOP n glued to "Fee.ID", TOP in a derived table).
     <Fact>
     Public Sub Top_AndVariablesInBatchesWithoutSeparators()
@@ -187,7 +187,7 @@ Public Class SqlServerTests
     End Sub
 
     ' MSSQLDB.vb LoadHousePageExetutor (DATEDIFF(MONTH, ISNULL, GETDATE)) with frmReportBasic_House.vb's CONVERT(..., 121)
-    ' filter; MSSQLDB.5.vb LoadAllFeeSum (CONVERT(..., 112) between two yyyyMMdd strings).
+    ' filter; MSSQLDB.LogsRolesAndUsers.vb LoadAllFeeSum (CONVERT(..., 112) between two yyyyMMdd strings).
     <Fact>
     Public Sub DateAndStringFunctions()
         Using c = Open("Functions", "House", "DetailFeeOwner")
@@ -206,7 +206,7 @@ Public Class SqlServerTests
         End Using
     End Sub
 
-    ' MSSQLDB.8.vb AddSysPara: IF (SELECT COUNT(*) ...) > 0 BEGIN UPDATE END ELSE BEGIN INSERT END, as sp_executesql.
+    ' MSSQLDB.SysParaAndImport.vb AddSysPara: IF (SELECT COUNT(*) ...) > 0 BEGIN UPDATE END ELSE BEGIN INSERT END, as sp_executesql.
     <Fact>
     Public Sub IfBeginEndElse()
         Using c = Open("If", "sysPara")
@@ -242,7 +242,7 @@ Public Class SqlServerTests
     End Sub
 
     ' frm_DatabaseConnection.vb (master..sysdatabases look-up, CREATE DATABASE); DDL as the schema code sends it: a table with
-    ' IDENTITY and DEFAULT (getdate()), ALTER TABLE ADD, the view MSSQLDB.5.vb reads, the procedure frm_InputExcel.vb runs.
+    ' IDENTITY and DEFAULT (getdate()), ALTER TABLE ADD, the view MSSQLDB.LogsRolesAndUsers.vb reads, the procedure frm_InputExcel.vb runs.
     <Fact>
     Public Sub CreateDatabaseTableViewProcedure_AlterTable_Exec()
         Using m As New SqlConnection(Server.ConnectionString())
@@ -273,7 +273,7 @@ Public Class SqlServerTests
         End Using
     End Sub
 
-    ' MSSQLDB.6.vb IsUserNamePasswordMatch (text compares case-insensitively); frm_Devices.vb AddDevice (numbers sent in
+    ' MSSQLDB.UserMapAndDoorLog.vb IsUserNamePasswordMatch (text compares case-insensitively); frm_Devices.vb AddDevice (numbers sent in
     ' quotes) and its maintenance filter (DATEDIFF against such a number); MSSQLDB.vb's parking fee divisor (no integer division).
     <Fact>
     Public Sub CaseInsensitiveText_NumericText_DecimalArithmetic()
@@ -295,7 +295,7 @@ Public Class SqlServerTests
     End Sub
 
     ' frm_DevicesAdd.vb: a maintenance row inserted with 'yyyy-MM-dd HH:mm:ss' text and found again by equality;
-    ' frm_SMSLog.vb: [AddDate] within yyyyMMdd bounds; frm_Fee_Owner.3.vb AddWater: a reading date in the picker's short-date text.
+    ' frm_SMSLog.vb: [AddDate] within yyyyMMdd bounds; frm_Fee_Owner.PropertyAndWaterFees.vb AddWater: a reading date in the picker's short-date text.
     <Fact>
     Public Sub DatesSentAsText()
         Using c = Open("Dates", "DevicesWB", "SMSLog", "DetailFeeOwnerWater")
