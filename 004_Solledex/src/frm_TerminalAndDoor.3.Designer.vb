@@ -1,4 +1,0 @@
-Partial Class frm_TerminalAndDoor
-    Inherits System.Windows.Forms.Form
-
-End Class
