@@ -367,7 +367,7 @@ Public Class AutoSyncPersonControl
     End Sub
 
     ''' <summary>
-    ''' Attaching starts the schedule; detaching stops the timer and unhooks OnRefresh.
+    ''' Attaching hooks OnRefresh and ExecuteNow and starts the schedule; detaching stops the timer and unhooks both.
     ''' </summary>
     Private Sub AutoSyncPersonControl_ParentChanged(sender As Object, e As EventArgs) Handles Me.ParentChanged
         If IsNothing(Me.Parent) = False Then
