@@ -95,10 +95,10 @@ Public Class frm_Fee_CarStatic
                     .txtUserName.Text = oRow.Item("UserName").ToString
                     .txtCardNo.Text = oRow.Item("CardNo").ToString
                     .txtCardExpireDate.Text = CDate(oRow.Item("CardExpireDate")).ToString("d")
-                    .txtCarNo.Text = oRow.Item("CarNo")
-                    .txtCarStyle.Text = oRow.Item("CarStyleString")
-                    .txtCarColor.Text = oRow.Item("CarColor")
-                    .txtPersonalPhone.Text = oRow.Item("PersonalPhone")
+                    .txtCarNo.Text = oRow.Item("CarNo").ToString
+                    .txtCarStyle.Text = oRow.Item("CarStyleString").ToString
+                    .txtCarColor.Text = oRow.Item("CarColor").ToString
+                    .txtPersonalPhone.Text = oRow.Item("PersonalPhone").ToString
                     .txtCardState.Text = Para.GetCardStatusString(oRow.Item("CardState"))
                     .chkCheckExpire.Checked = CBool(oRow.Item("CheckExpire"))
 
@@ -113,7 +113,7 @@ Public Class frm_Fee_CarStatic
                     End If
 
                     CurrentDep = oRow.Item("Department").ToString
-                    .txtEmail.Text = oRow.Item("Email")
+                    .txtEmail.Text = oRow.Item("Email").ToString
 
                 End With
                 ' Cleared before CarID changes; the empty text makes txtMonthCount_TextChanged
@@ -916,6 +916,9 @@ Public Class frm_Fee_CarStatic
             Me.btnUnFee.Enabled = False
             Me.btnReadCard.Enabled = False
             Me.btnPrint.Enabled = False
+            Me.btn_feeGongtan.Enabled = False
+            Me.btn_feeGongtanUn.Enabled = False
+            Me.btn_feeGongtanPrint.Enabled = False
 
             Return
         End If
@@ -925,11 +928,14 @@ Public Class frm_Fee_CarStatic
             Me.btnFind.Enabled = False
             Me.btnUnFee.Enabled = False
             Me.btnReadCard.Enabled = False
+            Me.btn_feeGongtan.Enabled = False
+            Me.btn_feeGongtanUn.Enabled = False
 
         End If
 
         If Not Acc.Print Then
             Me.btnPrint.Enabled = False
+            Me.btn_feeGongtanPrint.Enabled = False
         End If
     End Sub
 
@@ -944,6 +950,10 @@ Public Class frm_Fee_CarStatic
 
 
     Private Sub btn_feeGongtan_Click(sender As Object, e As EventArgs) Handles btn_feeGongtan.Click
+        If Me.CarID <= 0 Then
+            MessageBox.Show("请先选择车辆")
+            Return
+        End If
 
         If MessageBox.Show("请确认输入的数据是否正确，真的开始缴费吗?" & vbCrLf & vbCrLf & CurrentDep, "确认", MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then
             Return
@@ -1006,9 +1016,9 @@ Public Class frm_Fee_CarStatic
     Private Sub btn_feeGongtanPrint_Click(sender As Object, e As EventArgs) Handles btn_feeGongtanPrint.Click
         Dim sql As String = String.Empty
         If Me.rbtn_water.Checked Then
-            sql = "select top 1 * from DetaiFeeCommonStaticCar where HouseID=" & Me.CarID & " and feeStyle=0 order by AddDate DESC"
+            sql = "select top 1 * from DetaiFeeCommonStaticCar where HouseID=" & Me.CarID & " and feeStyle=0 and flag=0 order by AddDate DESC"
         Else
-            sql = "select top 1 * from DetaiFeeCommonStaticCar where HouseID=" & Me.CarID & " and feeStyle=1 order by AddDate DESC"
+            sql = "select top 1 * from DetaiFeeCommonStaticCar where HouseID=" & Me.CarID & " and feeStyle=1 and flag=0 order by AddDate DESC"
         End If
         Dim tbl As DataTable = Pool.DBCommon.GetDatatable(sql)
         If tbl.Rows.Count <= 0 Then
@@ -1027,7 +1037,7 @@ Public Class frm_Fee_CarStatic
                     .FeeStyle = Para.TypeOfFeeStyle.GreenElectricity
                 End If
 
-                .ExpireDate = tbl.Rows(0).Item("adddate").ToString
+                .ExpireDate = tbl.Rows(0).Item("fcOutdate").ToString
                 .UserName = txtUserName.Text
                 .OwnerDep = CurrentDep
             End With

@@ -83,14 +83,14 @@ Partial Class frm_Fee_Company
         If String.IsNullOrEmpty(edtscchaobiaoDatePower.Text) Then
             '第一次
             _sql = "insert into DetailFeeOwnerPower(HouseID,scchaobiaoDate,scFeeValue,scFeeValueGu,chaobiaoDate,FeeValue,FeeValueGu,FeePowerValue,FeePowerValueGu,Amount,AmountGu,AmountTotal,AddDate,Flag,Operator) values (" & _
-                HouseID & "," & "NULL," & edtscFeeValuePower.Text & "," & edtscFeeValueGuPower.Text & ",'" & edtchaobiaoDatePower.Text & "'," & edtFeeValuePower.Text & "," & edtFeeValueGuPower.Text & "," & edtFeePowerValue.Text & "," & edtFeePowerValueGu.Text & "," & edtAmountPower.Text & "," & edtAmountGuPower.Text & "," & edtAmountTotalPower.Text & ",getdate(),0,'" & UserName & "')"
+                HouseID & ",NULL,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,getdate(),0,@p11)"
         Else
             _sql = "insert into DetailFeeOwnerPower(HouseID,scchaobiaoDate,scFeeValue,scFeeValueGu,chaobiaoDate,FeeValue,FeeValueGu,FeePowerValue,FeePowerValueGu,Amount,AmountGu,AmountTotal,AddDate,Flag,Operator) values (" & _
-                HouseID & "," & "'" & edtscchaobiaoDatePower.Text & "'," & edtscFeeValuePower.Text & "," & edtscFeeValueGuPower.Text & ",'" & edtchaobiaoDatePower.Text & "'," & edtFeeValuePower.Text & "," & edtFeeValueGuPower.Text & "," & edtFeePowerValue.Text & "," & edtFeePowerValueGu.Text & "," & edtAmountPower.Text & "," & edtAmountGuPower.Text & "," & edtAmountTotalPower.Text & ",getdate(),0,'" & UserName & "')"
+                HouseID & ",@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,getdate(),0,@p11)"
         End If
 
 
-        If 1 = DBCommon.ExecuteNonQuery(_sql) Then
+        If 1 = DBCommon.ExecuteNonQuery(_sql, edtscchaobiaoDatePower.Text, edtscFeeValuePower.Text, edtscFeeValueGuPower.Text, edtchaobiaoDatePower.Text, edtFeeValuePower.Text, edtFeeValueGuPower.Text, edtFeePowerValue.Text, edtFeePowerValueGu.Text, edtAmountPower.Text, edtAmountGuPower.Text, edtAmountTotalPower.Text, UserName) Then
             MsgBox("缴费成功")
         End If
 
@@ -178,17 +178,17 @@ Partial Class frm_Fee_Company
 
         If rbtn_others.Checked Then
             _sql = "insert into DetaiFeeCommon(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" & _
-                HouseID & ",'" & edtfcIndate.Text & "','" & edtfcoutdate.Text & "','" & edtfcFee.Text & "',getdate(),0,'" & cbx_feeStyle.Text & "','" & UserName & "')"
+                HouseID & ",@p0,@p1,@p2,getdate(),0,@p3,@p4)"
         ElseIf rbtn_water.Checked Then
             _sql = "insert into DetaiFeeCommon(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" & _
-                HouseID & ",'" & edtfcIndate.Text & "','" & edtfcoutdate.Text & "','" & edtfcFee.Text & "',getdate(),0,'" & "0" & "','" & UserName & "')"
+                HouseID & ",@p0,@p1,@p2,getdate(),0,'0',@p4)"
         Else
             _sql = "insert into DetaiFeeCommon(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" & _
-                HouseID & ",'" & edtfcIndate.Text & "','" & edtfcoutdate.Text & "','" & edtfcFee.Text & "',getdate(),0,'" & "1" & "','" & UserName & "')"
+                HouseID & ",@p0,@p1,@p2,getdate(),0,'1',@p4)"
         End If
 
 
-        If 1 = DBCommon.ExecuteNonQuery(_sql) Then
+        If 1 = DBCommon.ExecuteNonQuery(_sql, edtfcIndate.Text, edtfcoutdate.Text, edtfcFee.Text, cbx_feeStyle.Text, UserName) Then
             MsgBox("缴费成功")
         End If
 
@@ -202,13 +202,13 @@ Partial Class frm_Fee_Company
         Dim _sql2 As String = String.Empty
         Dim ds As DataTable
         If rbtn_others.Checked Then
-            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & cbx_feeStyle.Text & "' and flag=0 order by AddDate DESC"
+            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle=@p0 and flag=0 order by AddDate DESC"
         ElseIf rbtn_water.Checked Then
             _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "0" & "' and flag=0 order by AddDate DESC"
         Else
             _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "1" & "' and flag=0 order by AddDate DESC"
         End If
-        ds = DBCommon.GetDatatable(_sql2)
+        ds = DBCommon.GetDatatable(_sql2, cbx_feeStyle.Text)
 
         If ds.Rows.Count <= 0 Then
             MsgBox("无缴费记录")
@@ -233,13 +233,13 @@ Partial Class frm_Fee_Company
         Dim _sql2 As String = String.Empty
         Dim ds As DataTable
         If rbtn_others.Checked Then
-            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & cbx_feeStyle.Text & "' order by AddDate DESC"
+            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle=@p0 and flag=0 order by AddDate DESC"
         ElseIf rbtn_water.Checked Then
-            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "0" & "' order by AddDate DESC"
+            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "0" & "' and flag=0 order by AddDate DESC"
         Else
-            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "1" & "' order by AddDate DESC"
+            _sql2 = "select top 1 * from DetaiFeeCommon where HouseID=" & HouseID & " and feeStyle='" & "1" & "' and flag=0 order by AddDate DESC"
         End If
-        ds = DBCommon.GetDatatable(_sql2)
+        ds = DBCommon.GetDatatable(_sql2, cbx_feeStyle.Text)
 
         If ds.Rows.Count <= 0 Then
             MsgBox("无缴费记录")
@@ -262,7 +262,7 @@ Partial Class frm_Fee_Company
                 Else
                     .FeeStyle = 6
                 End If
-                .ExpireDate = CDate(ds.Rows(0)("adddate").ToString)
+                .ExpireDate = CDate(ds.Rows(0)("fcOutdate").ToString)
 
                 .UserName = txtHouseUsername.Text.Trim
                 .OwnerDep = CurrentDep

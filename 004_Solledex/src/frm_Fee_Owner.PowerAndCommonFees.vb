@@ -42,14 +42,12 @@ Partial Public Class frm_Fee_Owner
         sql = Nothing
         If String.IsNullOrEmpty(edtscchaobiaoDatePower.Text) Then
             sql = "insert into DetailFeeOwnerPower(HouseID,scchaobiaoDate,scFeeValue,scFeeValueGu,chaobiaoDate,FeeValue,FeeValueGu,FeePowerValue,FeePowerValueGu,Amount,AmountGu,AmountTotal,AddDate,Flag,Operator) values (" + CStr(HouseID) + _
-                ",NULL," & edtscFeeValuePower.Text & "," & edtscFeeValueGuPower.Text & ",'" & edtchaobiaoDatePower.Text & "'," & edtFeeValuePower.Text & "," & edtFeeValueGuPower.Text & _
-                    "," & edtFeePowerValue.Text & "," & edtFeePowerValueGu.Text & "," + edtAmountPower.Text + "," + edtAmountGuPower.Text + "," & edtAmountTotalPower.Text & ",getdate(),0,'" & Func.UserName & "')"
+                ",NULL,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,getdate(),0,@p11)"
         Else
             sql = "insert into DetailFeeOwnerPower(HouseID,scchaobiaoDate,scFeeValue,scFeeValueGu,chaobiaoDate,FeeValue,FeeValueGu,FeePowerValue,FeePowerValueGu,Amount,AmountGu,AmountTotal,AddDate,Flag,Operator) values (" + CStr(HouseID) + _
-               ",'" & edtscchaobiaoDatePower.Text & "'," & edtscFeeValuePower.Text & "," & edtscFeeValueGuPower.Text & ",'" & edtchaobiaoDatePower.Text & "'," & edtFeeValuePower.Text & "," & edtFeeValueGuPower.Text & _
-                    "," & edtFeePowerValue.Text & "," & edtFeePowerValueGu.Text & "," + edtAmountPower.Text + "," + edtAmountGuPower.Text + "," & edtAmountTotalPower.Text & ",getdate(),0,'" & Func.UserName & "')"
+               ",@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,getdate(),0,@p11)"
         End If
-        If DBCommon.ExecuteNonQuery(sql) = 1 Then
+        If DBCommon.ExecuteNonQuery(sql, edtscchaobiaoDatePower.Text, edtscFeeValuePower.Text, edtscFeeValueGuPower.Text, edtchaobiaoDatePower.Text, edtFeeValuePower.Text, edtFeeValueGuPower.Text, edtFeePowerValue.Text, edtFeePowerValueGu.Text, edtAmountPower.Text, edtAmountGuPower.Text, edtAmountTotalPower.Text, Func.UserName) = 1 Then
             MsgBox("缴费成功")
         End If
         RefreshLatestFee()
@@ -103,16 +101,16 @@ Partial Public Class frm_Fee_Owner
         sql = Nothing
         If rbtn_others.Checked = True Then
             sql = "insert into DetaiFeeCommon(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" + CStr(HouseID) + _
-              ",'" & edtfcIndate.Text & "','" & edtfcoutdate.Text & "','" & edtfcFee.Text & "',getdate(),0,'" & cbx_feeStyle.Text & "','" & Func.UserName & "')"
+              ",@p0,@p1,@p2,getdate(),0,@p3,@p4)"
         ElseIf rbtn_water.Checked = True Then
             sql = "insert into DetaiFeeCommon(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" + CStr(HouseID) + _
-              ",'" & edtfcIndate.Text & "','" & edtfcoutdate.Text & "','" & edtfcFee.Text & "',getdate(),0,'0','" & Func.UserName & "')"
+              ",@p0,@p1,@p2,getdate(),0,'0',@p4)"
         Else
             sql = "insert into DetaiFeeCommon(HouseID,fcIndate,fcOutdate,fcFee,adddate,flag,feeStyle,Operator) values (" + CStr(HouseID) + _
-              ",'" & edtfcIndate.Text & "','" & edtfcoutdate.Text & "','" & edtfcFee.Text & "',getdate(),0,'1','" & Func.UserName & "')"
+              ",@p0,@p1,@p2,getdate(),0,'1',@p4)"
         End If
 
-        If DBCommon.ExecuteNonQuery(sql) = 1 Then
+        If DBCommon.ExecuteNonQuery(sql, edtfcIndate.Text, edtfcoutdate.Text, edtfcFee.Text, cbx_feeStyle.Text, Func.UserName) = 1 Then
             MsgBox("缴费成功")
         End If
         RefreshLatestFeeCommon()
@@ -122,14 +120,14 @@ Partial Public Class frm_Fee_Owner
         Dim sql As String
         Dim sql_common As String = String.Empty
         If rbtn_others.Checked = True Then
-            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='" + cbx_feeStyle.Text + "' and flag=0 order by AddDate DESC"
+            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle=@p0 and flag=0 order by AddDate DESC"
         ElseIf rbtn_water.Checked = True Then
             sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='0' and flag=0 order by AddDate DESC"
         Else
             sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='1' and flag=0 order by AddDate DESC"
         End If
 
-        Dim dt As DataTable = DBCommon.GetDatatable(sql_common)
+        Dim dt As DataTable = DBCommon.GetDatatable(sql_common, cbx_feeStyle.Text)
         If dt.Rows.Count <= 0 Then
             MsgBox("无缴费记录")
             Exit Sub
@@ -146,14 +144,14 @@ Partial Public Class frm_Fee_Owner
     Private Sub btn_feeGongtanPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_feeGongtanPrint.Click
         Dim sql_common As String = String.Empty
         If rbtn_others.Checked = True Then
-            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='" + cbx_feeStyle.Text + "' order by AddDate DESC"
+            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle=@p0 and flag=0 order by AddDate DESC"
         ElseIf rbtn_water.Checked = True Then
-            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='0' order by AddDate DESC"
+            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='0' and flag=0 order by AddDate DESC"
         Else
-            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='1' order by AddDate DESC"
+            sql_common = "select top 1 * from DetaiFeeCommon where HouseID=" + CStr(HouseID) + " and feeStyle='1' and flag=0 order by AddDate DESC"
         End If
 
-        Dim dt As DataTable = DBCommon.GetDatatable(sql_common)
+        Dim dt As DataTable = DBCommon.GetDatatable(sql_common, cbx_feeStyle.Text)
         If dt.Rows.Count <= 0 Then MsgBox("无缴费记录") : Exit Sub
         Try
             Dim t As New DetailFeeOwner
@@ -172,7 +170,7 @@ Partial Public Class frm_Fee_Owner
                     End If
                 End If
 
-                .ExpireDate = CDate(dt.Rows(0)("adddate").ToString)
+                .ExpireDate = CDate(dt.Rows(0)("fcOutdate").ToString)
                 .UserName = txtHouseUsername.Text.Trim
                 .OwnerDep = CurrentDep
             End With

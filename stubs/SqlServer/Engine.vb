@@ -719,6 +719,8 @@ Public Class Engine
     End Function
 
     Private Shared Function ToDouble(v As Object) As Double
+        ' An empty text reads as 0, as SQL Server converts it to int and float.
+        If TypeOf v Is String AndAlso CStr(v).Trim() = "" Then Return 0
         Return If(TypeOf v Is String, Double.Parse(CStr(v), Inv), Convert.ToDouble(v, Inv))
     End Function
 

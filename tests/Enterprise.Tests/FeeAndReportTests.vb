@@ -45,8 +45,50 @@ Public Class FeeAndReportTests
         Return Find(Of DataGridView)(Main, Grid).Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(Column).Value)).ToList
     End Function
 
+    ''' <summary>
+    ''' The fee whose receipt the print button drew (its preview closed), or Nothing where it found none.
+    ''' </summary>
+    Private Shared Function Receipt(ByVal Main As Form, ByVal Button As String) As DetailFeeOwner
+        Dim Printed As Reflection.FieldInfo = GetType(frm_Fee_Owner).Assembly.GetType("Solledex.PrintOwnerFee").GetField("En", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Printed.SetValue(Nothing, Nothing)
+        Using D As New Dialogs(OK)
+            D.Answer(Of PrintPreviewDialog)(Sub(F) F.Close())
+            Click(Main, Button)
+        End Using
+        Return CType(Printed.GetValue(Nothing), DetailFeeOwner)
+    End Function
+
+    ''' <summary>
+    ''' On the house and the shop fee forms: power paid from the peak meter alone (the valley boxes left
+    ''' empty), and a fee of the house's own kind whose name holds an apostrophe; that fee's receipt runs
+    ''' to its paid-until date, and once it is undone there is no receipt to print.
+    ''' </summary>
+    Private Shared Sub PowerAndOwnKindOfFeePaid(ByVal Main As Form)
+        Find(Of TabControl)(Main, "TabControl1").SelectedIndex = 2
+        SetText(Main, "edtFeeValuePower", "120", "edtAmountPower", "0.5")
+        Using B As New Dialogs(Yes, OK)
+            Click(Main, "btn_feePower")
+            Assert.Equal("缴费成功", B.Messages.Last)
+        End Using
+        Find(Of TabControl)(Main, "TabControl1").SelectedIndex = 3
+        Find(Of RadioButton)(Main, "rbtn_others").Checked = True
+        Find(Of DateTimePicker)(Main, "edtfcoutdate").Value = Today.AddMonths(1)
+        SetText(Main, "cbx_feeStyle", "Children's park", "edtfcFee", "30")
+        Using B As New Dialogs(Yes, OK)
+            Click(Main, "btn_feeGongtan")
+            Assert.Equal("缴费成功", B.Messages.Last)
+        End Using
+        Dim Fee As DetailFeeOwner = Receipt(Main, "btn_feeGongtanPrint")
+        Assert.Equal({30D, Today.AddMonths(1)}, {CObj(Fee.Amount), CObj(Fee.ExpireDate)})
+        Using B As New Dialogs(Yes, OK)
+            Click(Main, "btn_feeGongtanUn")
+        End Using
+        Assert.Null(Receipt(Main, "btn_feeGongtanPrint"))
+    End Sub
+
     ' Job 15: 1.5 a square metre a month for 80 m², 3 months: 360 paid from the start date, shown in
-    ' the house's history and in 物业缴费明细表; undone, the house has no fee left.
+    ' the house's history and in 物业缴费明细表; undone, the house has no fee left; then its power and a
+    ' fee of its own kind.
     <Fact>
     Public Sub Job15_HouseFeePaid_ShowsInHistoryAndReport_ThenUndone()
         DBStore.AddFeeRatioHouse(New FeeRatio With {.FeeID = 151, .FeeName = "住宅", .FeeValue = 1.5D, .Note = "住宅1.5元"})
@@ -74,11 +116,13 @@ Public Class FeeAndReportTests
             End Using
             Assert.Null(DBStore.GetLatestOwnerFeeDetail(HouseID))
             Assert.Equal({"撤销缴费", "缴费成功"}, Cells(Main, "FeeStateString"))
+            PowerAndOwnKindOfFeePaid(Main)
         End Using
     End Sub
 
     ' Job 16: a shop pays a free amount up to a date of its choosing (缴费方式2), then its water: 30
-    ' units at 2.5 from a first reading of 0 is 75, undone by a reversing row.
+    ' units at 2.5 from a first reading of 0 is 75, undone by a reversing row; then its power and a fee
+    ' of its own kind.
     <Fact>
     Public Sub Job16_ShopPaysAFreeAmountAndItsWater_WaterUndone()
         Dim HouseID As ULong = AddHouse(Para.TypeOfDepartment.Company, "金街商场", "A-16", 0)
@@ -114,12 +158,14 @@ Public Class FeeAndReportTests
             Assert.Equal("", Find(Of TextBox)(Main, "edtscFeeValue").Text)
             Assert.Equal({"撤销记录", "已撤销"}, Cells(Main, "状态", "dgv_waterlist"))
             Assert.Equal({"-75.00", "75.00"}, Cells(Main, "缴费总额", "dgv_waterlist"))
+            PowerAndOwnKindOfFeePaid(Main)
         End Using
     End Sub
 
     ' Job 17: a car whose place has the rate 300 for 3 months, found by its number; 6 months cost 600
-    ' (100 a month) and the new expiry goes onto the car and into 停车缴费明细表; undone; then the car
-    ' prepays its shared water.
+    ' (100 a month) and the new expiry goes onto the car (no phone or mail stored) and into 停车缴费明细表;
+    ' undone; then the car, which a shared fee waits for, prepays its shared water, whose receipt runs
+    ' to the paid-until date and is gone once the fee is undone.
     <Fact>
     Public Sub Job17_FixedCarFeePaid_ShowsInReport_ThenUndone_AndSharedWaterPaid()
         DBStore.AddFeeRatioCar(New FeeRatioCar With {.FeeID = 171, .FeeName = "月租", .FeeValue = 300, .CountNumber = 3, .CountUnit = FeeRatioCar.UnitDefine.月, .Note = "月租300"})
@@ -127,10 +173,18 @@ Public Class FeeAndReportTests
         DBStore.AddOwner(New Owner With {.UserID = 1717, .UserName = "赵六", .DepType = Para.TypeOfPerson.HouseCar, .CardNo = "", .CardState = 1,
                                          .CarNo = "粤B17171", .CarColor = "白", .PersonalPhone = "", .Email = "", .CardExpireFrom = Today, .CardExpireDate = Today})
         Dim CarID As ULong = CULng(DBStore.LoadAllCar(" AND Persons.UserID=1717").Rows(0)("ID"))
+        Pool.DBCommon.ExecuteNonQuery("update Persons set PersonalPhone=NULL,Email=NULL where ID=" & CarID)
         ' A running system has its system parameters; the card type 0 there is the Mifare card, not Bluetooth.
         Pool.DBCommon.ExecuteNonQuery("insert into sysPara(Flag,carCardType) values(0,0)")
         Try
             Using Main As Form = Gate.AddForm(New frm_Fee_CarStatic)
+                Find(Of TabControl)(Main, "TabControl1").SelectedIndex = 1
+                Find(Of TextBox)(Main, "edtfcFee").Text = "120"
+                Using B As New Dialogs(Yes)
+                    Click(Main, "btn_feeGongtan")
+                    Assert.Equal({"请先选择车辆"}, B.Messages)
+                End Using
+                Find(Of TabControl)(Main, "TabControl1").SelectedIndex = 0
                 Using D As New Dialogs()
                     D.Answer(Of frmFindOwner)(Sub(F)
                                                   Find(Of ComboBox)(F, "cmbBox").SelectedValue = "CarNo"
@@ -171,6 +225,11 @@ Public Class FeeAndReportTests
                     Assert.Equal("缴费成功", B.Messages.Last)
                 End Using
                 Assert.Equal({"水费", "120.00"}, {Cells(Main, "类型", "dgv_commonlist")(0), Cells(Main, "缴费总额", "dgv_commonlist")(0)})
+                Assert.Equal(Today.AddMonths(1), Receipt(Main, "btn_feeGongtanPrint").ExpireDate)
+                Using B As New Dialogs(Yes, OK)
+                    Click(Main, "btn_feeGongtanUn")
+                End Using
+                Assert.Null(Receipt(Main, "btn_feeGongtanPrint"))
             End Using
         Finally
             Pool.DBCommon.ExecuteNonQuery("delete from sysPara")
