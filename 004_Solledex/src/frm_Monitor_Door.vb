@@ -5,6 +5,8 @@ Public Class frm_Monitor_Door
     Private OutDoorID As Int32 = 0
     Private InCarID As Int32 = 0
     Private OutCarID As Int32 = 0
+    ' Cleared by SetRight; the gate buttons that LoadConfig enables follow it.
+    Private CanTerminal As Boolean = True
 
     Private Sub frm_Monitor_Door_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         RemoveHandler WelsarexEventCenter.OnIPCameraCapturedInIPEG, AddressOf OnImageRealtime
@@ -24,7 +26,8 @@ Public Class frm_Monitor_Door
 
 
     ''' <summary>
-    ''' A missing or non-numeric setting sets that ID to 0 and disables its button.
+    ''' A missing or non-numeric setting sets that ID to 0 and disables its button; a set one
+    ''' enables it where the user may operate terminals.
     ''' </summary>
     Private Sub LoadConfig()
         Try
@@ -32,7 +35,7 @@ Public Class frm_Monitor_Door
             strTemp = Pool.Func.GetNodeValue("Monitor/Door/InDoorID")
             If IsNumeric(strTemp) Then
                 InDoorID = CInt(strTemp)
-                btnInDoor.Enabled = True
+                btnInDoor.Enabled = CanTerminal
             Else
                 InDoorID = 0
                 btnInDoor.Enabled = False
@@ -41,7 +44,7 @@ Public Class frm_Monitor_Door
             strTemp = Pool.Func.GetNodeValue("Monitor/Door/OutDoorID")
             If IsNumeric(strTemp) Then
                 OutDoorID = CInt(strTemp)
-                btnOutDoor.Enabled = True
+                btnOutDoor.Enabled = CanTerminal
             Else
                 OutDoorID = 0
                 btnOutDoor.Enabled = False
@@ -50,7 +53,7 @@ Public Class frm_Monitor_Door
             strTemp = Pool.Func.GetNodeValue("Monitor/Door/InCarID")
             If IsNumeric(strTemp) Then
                 InCarID = CInt(strTemp)
-                btnInCar.Enabled = True
+                btnInCar.Enabled = CanTerminal
             Else
                 InCarID = 0
                 btnInCar.Enabled = False
@@ -59,7 +62,7 @@ Public Class frm_Monitor_Door
             strTemp = Pool.Func.GetNodeValue("Monitor/Door/OutCarID")
             If IsNumeric(strTemp) Then
                 OutCarID = CInt(strTemp)
-                btnOutCar.Enabled = True
+                btnOutCar.Enabled = CanTerminal
             Else
                 OutCarID = 0
                 btnOutCar.Enabled = False
@@ -247,6 +250,7 @@ Public Class frm_Monitor_Door
     ''' </summary>
     Public Sub SetRight(ByVal Acc As Pool.AppAccession) Implements Pool.IForm.SetRight
         If Acc.Read = False Then
+            CanTerminal = False
             btnInDoor.Enabled = False
             btnOutDoor.Enabled = False
             btnInCar.Enabled = False
@@ -260,6 +264,7 @@ Public Class frm_Monitor_Door
             btnSetting.Enabled = False
         End If
         If Acc.OperateTerminal = False Then
+            CanTerminal = False
             btnInDoor.Enabled = False
             btnOutDoor.Enabled = False
             btnInCar.Enabled = False

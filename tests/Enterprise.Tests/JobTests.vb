@@ -143,12 +143,16 @@ Public Class JobTests
 
     ' Job 8 (MainForm.AddForm, PopDialog) with a user of the role 出纳: a module the role may not read is refused
     ' and nothing opens; one it may read and write opens as it is; one it may only read opens with its edits
-    ' locked, in place of the one before.
+    ' locked (the car fees' shared fees too), in place of the one before; a gate monitor the role may not
+    ' operate keeps its gate buttons off though its doors are set.
     <Fact>
     Public Sub Job8_PermissionGate_RefusesUnreadableModules_LocksReadOnlyOnes()
         Dim Role As New RoleEntity With {.RoleID = 8, .RoleName = "出纳"}
         Role.AccessionList.Add(New RoleEntity.RoleAccession With {.ModuleID = 201, .Accession = 1})
         Role.AccessionList.Add(New RoleEntity.RoleAccession With {.ModuleID = 302, .Accession = 3})
+        Role.AccessionList.Add(New RoleEntity.RoleAccession With {.ModuleID = 304, .Accession = 1})
+        Role.AccessionList.Add(New RoleEntity.RoleAccession With {.ModuleID = 401, .Accession = 3})
+        Pool.Func.WriteConfig("Monitor/Door/InDoorID", "1")
         DBStore.AddRole(Role)
         ' The rights are read once a start; a start of this user has read none yet.
         GetType(Para).GetField("_UserAccessionTable", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
@@ -167,8 +171,13 @@ Public Class JobTests
                 Main.mnuInfo_HouseAndOwner.PerformClick()
                 Assert.IsType(Of frm_HouseAndOwner)(Hosted())
                 Assert.Equal({True, False}, {Find(Of Panel)(Hosted(), "pnlLeft").Enabled, Find(Of Panel)(Hosted(), "pnlTop").Enabled})
+                Main.mnuFee_OwnerCar.PerformClick()
+                Assert.False(Find(Of Button)(Hosted(), "btn_feeGongtan").Enabled)
+                Main.mnuMonitor_Image.PerformClick()
+                Assert.False(Find(Of Button)(Hosted(), "btnInDoor").Enabled)
             End Using
         Finally
+            Pool.Func.WriteConfig("Monitor/Door/InDoorID", "")
             DBStore.DeleteRole(New List(Of Integer) From {8})
             Gate.LogOn()
         End Try
