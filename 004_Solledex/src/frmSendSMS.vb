@@ -232,17 +232,17 @@ Public Class frmSendSMS
                 En.Note = "未找到相关信息"
             Else
                 En.PersonID = CType(Row.Item("ID"), ULong)
-                En.Memo = CType(Row.Item("Department"), String)
+                En.Memo = Convert.ToString(Row.Item("Department"))
 
                 Select Case SendT
                     Case DBData.SMSLog.TypeOfLog.SMS
-                        En.Phone = CType(Row.Item("OwnerPhone"), String)
+                        En.Phone = Convert.ToString(Row.Item("OwnerPhone"))
                     Case DBData.SMSLog.TypeOfLog.Email
                         Select Case DepType
                             Case 0, 1
-                                En.Phone = CType(Row.Item("Email"), String)
+                                En.Phone = Convert.ToString(Row.Item("Email"))
                             Case 2
-                                En.Phone = CType(Row.Item("CarUserEmail"), String)
+                                En.Phone = Convert.ToString(Row.Item("CarUserEmail"))
 
                         End Select
                 End Select
@@ -355,13 +355,13 @@ Public Class frmSendSMS
             End If
             Select Case SendT
                 Case DBData.SMSLog.TypeOfLog.SMS
-                    En.Phone = CType(Row.Item("OwnerPhone"), String)
+                    En.Phone = Convert.ToString(Row.Item("OwnerPhone"))
                 Case DBData.SMSLog.TypeOfLog.Email
                     Select Case DepType
                         Case 0, 1
-                            En.Phone = CType(Row.Item("Email"), String)
+                            En.Phone = Convert.ToString(Row.Item("Email"))
                         Case 2
-                            En.Phone = CType(Row.Item("CarUserEmail"), String)
+                            En.Phone = Convert.ToString(Row.Item("CarUserEmail"))
 
                     End Select
             End Select

@@ -285,7 +285,8 @@ Public Class SettingsTests
     ' Job 76 (AutoSMSControl(Email), one of MainForm's background jobs): at the minute set in frm_Email the
     ' owing check mails the notice to a house whose fee has run out, and logs it, though 邮件通知 mailed a
     ' house whose Did is that house's ID just before (2-201 in department 2, then 2-202 with House.ID 2);
-    ' at the next set minute, with no house owing, a car place owing is mailed.
+    ' at the next set minute, with no house owing, a car place owing is mailed. A house with no address
+    ' is logged as such and the others are still mailed.
     <Fact>
     Public Sub Job76_AutoEmail_OwingNoticeMailedAtTheSetMinute()
         Dim HouseID As ULong = AddHouse(Solledex.Para.TypeOfDepartment.Owner, "欠费小区", "9-901")
@@ -293,6 +294,9 @@ Public Class SettingsTests
         ' The batch mails the first house of that Did, which may be another test's: each gets an address.
         DBStore.AddHouse(New House With {.HouseNo = "9-902", .Department = HouseID.ToString, .Email = "batch@example.com"})
         DBCommon.ExecuteNonQuery("update House set Email=N'batch@example.com' where Department=N'" & HouseID & "'")
+        ' Listed first, a house with no department or address stored is logged as having no address.
+        Dim NoMail As ULong = HouseID + 100000UL
+        DBCommon.ExecuteNonQuery("insert into House(HNo,Department,DepType) values(N'9-903',N'" & NoMail & "',0)")
         ' The timer first ticks a minute after the start, in the minute after this one.
         If Now.Second >= 45 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         Dim SendAt As Date = Now.AddMinutes(1)
@@ -304,7 +308,7 @@ Public Class SettingsTests
                                   Find(Of DateTimePicker)(F, "dtpZQ1").Value = SendAt
                               End Sub)
         Using Server As New StandIn("MailServer", Port, Port.ToString, Folder), Host As New Form
-            Dim Batch As New frmSendSMS("明日停水", SMSLog.TypeOfLog.Email) With {.OwnerList = New List(Of ULong) From {HouseID}}
+            Dim Batch As New frmSendSMS("明日停水", SMSLog.TypeOfLog.Email) With {.OwnerList = New List(Of ULong) From {NoMail, HouseID}}
             Batch.Show()
             Assert.True(WaitUntil(AddressOf BatchSent))
             Host.Controls.Add(New AutoSMSControl(SMSLog.TypeOfLog.Email))
@@ -326,6 +330,7 @@ Public Class SettingsTests
         Assert.Equal("物业费已到期", Text.Encoding.UTF8.GetString(Convert.FromBase64String(Mail(1))))
         Assert.Equal("自动欠费发送", DBCommon.ExecuteScalar("select SendReason from SMSLog where LogType=1 and IsSuccess=1 and DepType=0 and PersonID=" & HouseID))
         Assert.Single(Mails, Function(m) m(0).Contains("To: car@example.com"))
+        Assert.Equal("未设置邮件地址", DBCommon.ExecuteScalar("select top 1 Note from SMSLog where PersonID=(select ID from House where HNo=N'9-903')"))
     End Sub
 
     ' Job 75 (AutoSMSControl(SMS)): a terminal's real-time log of an event chosen in frm_SMS sends the
