@@ -29,10 +29,15 @@ Partial Public Class frm_TerminalAndDoor
             btnDeleteTerminal.Enabled = False
             btnDeleteDoor.Enabled = False
             btnSaveDoor.Enabled = False
+            btnUpdateTerminal.Enabled = False
+            btnUpdateDoor.Enabled = False
             lblTerminalMessage.Visible = False
             lblDoorMessage.Visible = False
             ClearDoor()
             ClearTerminal()
+            SyncLock ReadLock
+                ReadTid = 0
+            End SyncLock
             Select Case DepCtr.SelectedNodeLevel
                 Case Para.DepartmentLevel.Department
                     CurrentTerminalID = 0
@@ -292,7 +297,7 @@ Partial Public Class frm_TerminalAndDoor
         CurrentIndex = CurrentIndex + 1
         Dim request As New Request.GetSystemParameterRequest(CurrentTid, currentCommand)
         Dim Eargz As New Service.ExecuteArgz(CurrentChID, request)
-
+        ReadTid = CurrentTid
         Service.SendingQueue.Send(Eargz)
 
     End Sub
@@ -320,8 +325,12 @@ Partial Public Class frm_TerminalAndDoor
                 ' Replies come through a service event, and controls may only be touched on the UI
                 ' thread, so display is marshalled with BeginInvoke. The next request is sent
                 ' straight away and does not wait for the display.
-                BeginInvoke(New EventHandler(AddressOf DisplayTerminalPara), New Object() {Ea, EventArgs.Empty})
-                ReadTerminal()
+                SyncLock ReadLock
+                    Dim ent As Entity.GetSystemParameterEntity = Ea.CallbackEntity
+                    If Ea.TerminalID <> ReadTid OrElse (ent IsNot Nothing AndAlso ent.DORTAVOParameter <> cmdList(CurrentIndex - 1)) Then Return
+                    BeginInvoke(New EventHandler(AddressOf DisplayTerminalPara), New Object() {Ea, EventArgs.Empty})
+                    ReadTerminal()
+                End SyncLock
             Case Define.CommandType.GetDoorSetting
                 ' A door read is a single reply, so the handler is detached on the first one.
                 RemoveHandler Service.Events.OnEntityDataArrivalEvent, AddressOf HandleGetInfoObject
@@ -453,6 +462,9 @@ Partial Public Class frm_TerminalAndDoor
         Try
             Dim door As Entity.GetDoorSettingEntity = Ea.CallbackEntity
             If Ea.IsCompleted Then
+                ' The door can only be written back after a successful read, though a value that a
+                ' field refuses (a new door's zeros) ends the display below.
+                btnUpdateDoor.Enabled = CanTerminal
                 Dim i As Integer
                 ' Each time-zone index from the device is matched against Zonelst, and the combo
                 ' is set to the position of the match. If a value is not in Zonelst, that combo
@@ -520,9 +532,6 @@ Partial Public Class frm_TerminalAndDoor
 
                 cbo_AccessLogRecord.SelectedIndex = door.AccessLogRecord
                 cbo_DoorSensorMode.SelectedIndex = door.DoorSensorMode
-
-                ' The door can only be written back after a successful read.
-                btnUpdateDoor.Enabled = CanTerminal
             Else
                 MessageBox.Show(Ea.ErrorMessage, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If

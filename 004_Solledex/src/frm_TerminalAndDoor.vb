@@ -13,6 +13,11 @@ Partial Public Class frm_TerminalAndDoor
     Dim CurrentTerminalID As Integer = 0
     Dim cmdList As New List(Of Request.ConfigureSystemParameterRequest.ParameterType)
     Dim CurrentIndex As Integer = 0
+    ' The terminal of the running read chain (0 for none); a reply of another, or to another
+    ' parameter than the one last asked, is dropped. Replies come on service threads, so both
+    ' are checked and changed under ReadLock.
+    Dim ReadTid As Integer = 0
+    Private ReadOnly ReadLock As New Object
 
     Dim CurrentTid As Integer = 0
     Dim CurrentChID As String = String.Empty

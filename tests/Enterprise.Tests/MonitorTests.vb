@@ -194,6 +194,7 @@ Public Class MonitorTests
             D.Input("1")
             Find(Of Button)(Setup, "btnAddTerminal").PerformClick()
             Tree.SelectedNode = Pick("1")
+            Assert.True(WaitUntil(Function() Find(Of Button)(Setup, "btnUpdateTerminal").Enabled))
             D.Input("2")
             Find(Of Button)(Setup, "btnAddDoor").PerformClick()
             Find(Of ComboBox)(Setup, "cbo_AntiDuress").SelectedIndex = 1
@@ -224,6 +225,10 @@ Public Class MonitorTests
             Tree.SelectedNode = Pick("2")
             Assert.True(WaitUntil(Function() Find(Of NumericUpDown)(Setup, "nup_LockReleaseTime").Value = 5))
             Assert.Equal(1, Find(Of ComboBox)(Setup, "cbo_CardOnlyTimeZoneIndex").SelectedIndex)
+            ' Away from the door, its settings can no longer be written.
+            Tree.SelectedNode = Pick("一区")
+            Assert.False(Find(Of Button)(Setup, "btnUpdateDoor").Enabled)
+            Tree.SelectedNode = Pick("2")
             ' Deleting the door, then the zone with its terminal, leaves the terminal tree as it was.
             Find(Of Button)(Setup, "btnDeleteDoor").PerformClick()
             Tree.SelectedNode = Pick("一区")
@@ -372,6 +377,12 @@ Public Class MonitorTests
     Public Sub Devices_Registered_AndTheirMaintenanceRecorded()
         Dim Register As New frm_Devices With {.Tag = 801}
         Using Main As Form = Gate.AddForm(Register)
+            ' One added before any node of the tree is chosen.
+            SetText(Register, "edtDeviceNO", "SB-000", "edtDeviceName", "备用水泵")
+            Using D As New Dialogs()
+                Find(Of Button)(Register, "btnAdd").PerformClick()
+                Assert.Equal({"新增成功"}, D.Messages)
+            End Using
             AddTreeNode(Find(Of TreeView)(Register, "TreeView1"), "水泵房")
             Find(Of TextBox)(Register, "edtDeviceNO").Text = "SB-001"
             Find(Of TextBox)(Register, "edtDeviceName").Text = "一号水泵"
