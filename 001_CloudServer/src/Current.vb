@@ -17,6 +17,7 @@ End Module
   Private Shared listenThread As Thread
   Private Shared channelCollection As New Dictionary(Of String, Worker)
   Friend Shared ReadOnly StaticLength As Integer = 10
+  ' Changed under the lock of channelCollection, as the two change together.
   Private Shared AccountCollection As New Dictionary(Of String, String)
   Public Shared ServerAccount As String = String.Empty
   Public Shared Sub Initialize(ByVal Fun As iFunction)
@@ -165,8 +166,8 @@ End Module
        _StateObject = New StateObject
        _StateObject.workSocket = sck
        sck.BeginReceive(_StateObject.Buffer, 0, _StateObject.BufferSize, SocketFlags.None, AddressOf clientWorker.ReadCallback, _StateObject)
-       AccountCollection.Add(_Client.ChannelID, _Client.Account)
        SyncLock channelCollection
+        AccountCollection.Add(_Client.ChannelID, _Client.Account)
         channelCollection.Add(clientWorker.ChannelID, clientWorker)
        End SyncLock
        channelid = clientWorker.ChannelID
@@ -205,9 +206,11 @@ End Module
     End If
    End SyncLock
    Try
-    If AccountCollection.ContainsKey(ChannelID) = True Then
-     AccountCollection.Remove(ChannelID)
-    End If
+    SyncLock channelCollection
+     If AccountCollection.ContainsKey(ChannelID) = True Then
+      AccountCollection.Remove(ChannelID)
+     End If
+    End SyncLock
     ClientData.OnDisconnected(ChannelID)
     Message.RaiseDisConnected(ChannelID)
    Catch ex As Exception

@@ -490,13 +490,13 @@ Partial Class MSSQLDB
         cmd.Parameters.Add(Param)
 
         Param = cmd.CreateParameter()
-        Param.DbType = DbType.Date
+        Param.DbType = DbType.DateTime
         Param.ParameterName = "@InTime"
         Param.Value = En.InTime
         cmd.Parameters.Add(Param)
 
         Param = cmd.CreateParameter()
-        Param.DbType = DbType.Date
+        Param.DbType = DbType.DateTime
         Param.ParameterName = "@OutTime"
         Param.Value = En.OutTime
         cmd.Parameters.Add(Param)

@@ -157,8 +157,10 @@ Public Class WelsarexEventCenter
             With Para
                 .IP = CameraIP
                 .Port = 8000
-                .UserName = "admin"
-                .Password = "12345"
+                ' The door cameras' account from the settings file; unset, the cameras' factory account.
+                .UserName = Pool.Func.GetNodeValue("Devices/IPCameraUserName")
+                .Password = Pool.Func.GetNodeValue("Devices/IPCameraPassword")
+                If String.IsNullOrEmpty(.UserName) Then .UserName = "admin" : .Password = "12345"
             End With
             Dim CapturedImage As Image = Nothing
             Dim Reason As String = String.Empty
